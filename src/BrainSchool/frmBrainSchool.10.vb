@@ -1,0 +1,395 @@
+Option Strict Off
+Option Explicit On
+
+Imports AppCore
+Imports TextCoding
+
+Namespace BrainSchool
+Partial Public Class frmBrainSchool
+	Inherits System.Windows.Forms.Form
+	
+	
+	
+	Dim Carriage As Integer
+	
+	
+	
+	
+	Dim CursorPosition As Integer
+	
+	Dim thisExercise As ExerciseState
+	
+	Dim bXPos As ScoreLine
+	
+	Dim bYpos As ScoreLine
+	
+	Dim bXPosTarget As ScoreLine
+	
+	Dim bYPosTarget As ScoreLine
+	
+	Dim bc As ScoreLine
+	
+	Dim bd As ScoreLine
+	
+	''' <summary>
+	''' The value of nextAction picks which stored best score is checked. For a value outside 1 to
+	''' 4, no captions change, but the boxes, timer and menus below are still set.
+	''' </summary>
+	Private Sub btAllDone_Click()
+		
+		rg.thisScreenData.focus = False
+		
+		Select Case rg.thisScreenData.nextAction
+			
+			Case 1
+				bXPos.Caption = StringDecoder.Decode("RQB4AGEAbQAgAFIAZQBzAHUAbAB0AHMA")
+				bYpos.Caption = StringDecoder.Decode("WQBlAGEAcgAgADEA")
+				bXPosTarget.Caption = CStr(rg.thisScreenData.score)
+				bYPosTarget.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
+				' The best score is kept as a string, so CDbl must be able to read it. A score
+				' only counts as a new record when it is strictly higher, so equalling the best
+				' saves nothing.
+				If rg.thisScreenData.score > CDbl(rg.LegalTextLab(rg.TEac).Specifications) Then
+					If rg.oOptions.CurrentLanguage = StringDecoder.Decode("MQA=") Then
+						rg.fxSounds.playSound(rg.RecordSound)
+					End If
+					rg.LegalTextLab(rg.TEac).Specifications = CStr(rg.thisScreenData.score)
+					rg.thisSession.NewRecord = True
+					' The new best is written straight away, not when the results close.
+					Call SaveRecords()
+				End If
+				CursorPosition = -1
+			
+			Case 2
+				bXPos.Caption = StringDecoder.Decode("RQB4AGEAbQAgAFIAZQBzAHUAbAB0AHMA")
+				bYpos.Caption = StringDecoder.Decode("WQBlAGEAcgAgADIA")
+				bXPosTarget.Caption = CStr(rg.thisScreenData.score)
+				bYPosTarget.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
+				If rg.thisScreenData.score > CDbl(rg.LegalTextLab(rg.TEac).History) Then
+					If rg.oOptions.CurrentLanguage = StringDecoder.Decode("MQA=") Then
+						rg.fxSounds.playSound(rg.RecordSound)
+					End If
+					rg.LegalTextLab(rg.TEac).History = CStr(rg.thisScreenData.score)
+					rg.thisSession.NewRecord = True
+					Call SaveRecords()
+				End If
+				CursorPosition = -1
+			
+			Case 3
+				bXPos.Caption = StringDecoder.Decode("RQB4AGEAbQAgAFIAZQBzAHUAbAB0AHMA")
+				bYpos.Caption = StringDecoder.Decode("WQBlAGEAcgAgADMA")
+				bXPosTarget.Caption = CStr(rg.thisScreenData.score)
+				bYPosTarget.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
+				If rg.thisScreenData.score > CDbl(rg.LegalTextLab(rg.TEac).Alteration) Then
+					If rg.oOptions.CurrentLanguage = StringDecoder.Decode("MQA=") Then
+						rg.fxSounds.playSound(rg.RecordSound)
+					End If
+					rg.LegalTextLab(rg.TEac).Alteration = CStr(rg.thisScreenData.score)
+					rg.thisSession.NewRecord = True
+					Call SaveRecords()
+				End If
+				CursorPosition = -1
+			
+			Case 4
+				bXPos.Caption = StringDecoder.Decode("QgByAGEAaQBuACAAUwBjAGgAbwBvAGwA")
+				bYpos.Caption = StringDecoder.Decode("WQBlAGEAcgAgADQAIABGAGkAbgBhAGwAcwA=")
+				bXPosTarget.Caption = CStr(rg.thisScreenData.score)
+				bYPosTarget.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
+				If rg.thisScreenData.score > CDbl(rg.LegalTextLab(rg.TEac).Crosssell) Then
+					If rg.oOptions.CurrentLanguage = StringDecoder.Decode("MQA=") Then
+						rg.fxSounds.playSound(rg.RecordSound)
+					End If
+					rg.LegalTextLab(rg.TEac).Crosssell = CStr(rg.thisScreenData.score)
+					rg.thisSession.NewRecord = True
+					Call SaveRecords()
+				End If
+				CursorPosition = -1
+			
+		End Select
+		
+		bXPos.Enabled = True
+		bYpos.Enabled = True
+		bXPosTarget.Enabled = True
+		bYPosTarget.Enabled = True
+		' Only the first four lines hold results here, so the time lines stay disabled.
+		bc.Enabled = False
+		bd.Enabled = False
+		
+		' The lines sit 25 apart, from 60 down to 185.
+		bXPos.BoxHeight = 60
+		bYpos.BoxHeight = 85
+		bXPosTarget.BoxHeight = 110
+		bYPosTarget.BoxHeight = 135
+		bc.BoxHeight = 160
+		bd.BoxHeight = 185
+		
+		thisExercise.ShowResults = True
+		
+		Call displayMainChoices()
+		Call displayMainChoices2()
+		
+		
+		
+		' This is started last, so the results are already drawn when the pause begins.
+		Me.timDisplayResultsForAMoment.Enabled = True
+		
+	End Sub
+	
+	Private Function bTestAnswer_1() As Boolean
+		
+		' This returns the opposite of element 1, so it is True when that answer is not set.
+		If Not rg.LegalTextLab(rg.TEac).Exercise1Answers(1) Then
+			bTestAnswer_1 = True
+		Else
+			bTestAnswer_1 = False
+		End If
+		
+	End Function
+	
+	Private Function bTestAnswer_2() As Boolean
+		
+		If Not rg.LegalTextLab(rg.TEac).Exercise2Answers(1) Then
+			bTestAnswer_2 = True
+		Else
+			bTestAnswer_2 = False
+		End If
+		
+	End Function
+	
+	Private Function bTestAnswer_3() As Boolean
+		
+		If Not rg.LegalTextLab(rg.TEac).Exercise3Answers(1) Then
+			bTestAnswer_3 = True
+		Else
+			bTestAnswer_3 = False
+		End If
+		
+	End Function
+	
+	Private Sub btCancel_Click()
+		
+		Carriage = -1
+		
+	End Sub
+	
+	Private Sub timDisplayResultsForAMoment_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles timDisplayResultsForAMoment.Tick
+		
+		
+		' The timer is stopped first so each start shows the dialogue only once.
+		timDisplayResultsForAMoment.Enabled = False
+		
+		Call BringDialogueIntoPlay()
+		
+	End Sub
+	
+	Private Sub BringDialogueIntoPlay()
+		
+		' ShowResults is cleared before the repaint, so the results are no longer drawn.
+		thisExercise.ShowResults = False
+		
+		Call RefreshScreen()
+		
+		rg.thisScreenData.focus = False
+		
+		
+		If rg.thisSession.WordingType = StringDecoder.Decode("RQB4AGEAbQA=") Then
+			' A pass leaves Iscash and QuestionFieldM untouched because this exits before they are
+			' reset.
+			If PassedExam() Then
+				thisExercise.ClassifiedAsExpert = True
+				Me.timHideProgressMessage.Enabled = True
+				Call displayMainChoices()
+				Exit Sub
+			End If
+		Else
+			If PassedLearn() Then
+				thisExercise.ClassifiedAsExpert = True
+				Me.timHideProgressMessage.Enabled = True
+				Call displayMainChoices()
+				Exit Sub
+			End If
+		End If
+		
+		
+		If (rg.thisSession.Iscash = True) Then
+			thisExercise.CashSetPointsReached = True
+			Me.timHideExpertMessage.Enabled = True
+			
+			Call displayMainChoices()
+			If rg.oOptions.CurrentLanguage = StringDecoder.Decode("MQA=") Then
+				rg.fxSounds.playSound(rg.MegaCorrect)
+			End If
+			
+			' Both flags are reset in either branch, so the next result starts clean.
+			rg.thisSession.QuestionFieldM = False
+			rg.thisSession.Iscash = False
+		Else
+			rg.thisSession.QuestionFieldM = False
+			rg.thisSession.Iscash = False
+			
+			If rg.oOptions.CurrentLanguage = StringDecoder.Decode("MQA=") And rg.oOptions.SoundEffects = StringDecoder.Decode("MQA=") Then
+				
+				' Any sound still playing is stopped first so the wrong-answer sound is heard on
+				' its own.
+				rg.msSounds.stopSounds()
+				rg.msSounds.playSound(rg.WrongAnswer)
+				
+			End If
+			thisExercise.outro = True
+			Call displayMainChoices()
+			mnuMain.Enabled = True
+			
+		End If
+	End Sub
+	
+	Private Sub Exercise1AnswerDone()
+		
+		bXPos.Caption = StringDecoder.Decode("WQBvAHUAIABhAG4AcwB3AGUAcgBlAGQAIAA=") & CStr(rg.thisSession.score)
+		bYpos.Caption = StringDecoder.Decode("bwB1AHQAIABvAGYAIAA=") & CStr(rg.thisSession.N0TestQuestions) & StringDecoder.Decode("IABxAHUAZQBzAHQAaQBvAG4AcwA=")
+		bXPosTarget.Caption = StringDecoder.Decode("YwBvAHIAcgBlAGMAdABsAHkALgA=")
+		bYPosTarget.Caption = StringDecoder.Decode("PQAgAA==") & FormatNumber(CDbl(rg.thisSession.score) / CDbl(rg.thisSession.N0TestQuestions) * 100, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("JQA=")
+		bc.Caption = StringDecoder.Decode("VABpAG0AZQAgAHQAYQBrAGUAbgA6AA==")
+		bd.Caption = FormatNumber(rg.thisSession.TimeTaken, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("cwAuAA==")
+		
+		Dim iPercent As Double
+		' The percentage is truncated, not rounded. For example, 7 of 8 is 87.5, which becomes 87
+		' and position 2, and 99.9 never counts as 100. If N0TestQuestions is 0, or the score is
+		' above it, no case matches and CursorPosition keeps its earlier value.
+		iPercent = (CDbl(rg.thisSession.score) / CDbl(rg.thisSession.N0TestQuestions)) * 100
+		iPercent = Int(iPercent)
+		
+		Call playButtonSound()
+		' CursorPosition runs from 0 (full marks) to 7 (below 40) and picks the sound played
+		' below.
+		Select Case iPercent
+			Case Is = 100
+				CursorPosition = 0
+				Call Exercise1AnswerDoneYesButton()
+				If rg.thisSession.QuestionFieldM Then
+					Call loadSimulation()
+				End If
+			Case 90 To 99
+				CursorPosition = 1
+			Case 80 To 89
+				CursorPosition = 2
+			Case 70 To 79
+				CursorPosition = 3
+			Case 60 To 69
+				CursorPosition = 4
+			Case 50 To 59
+				CursorPosition = 5
+			Case 40 To 49
+				CursorPosition = 6
+			Case 0 To 39
+				CursorPosition = 7
+				
+		End Select
+		
+		' This must come after the Select Case, which sets the grade position used here.
+		Call playParagraphSound(CursorPosition, StringDecoder.Decode("UwB5AGwAbABhAGIAbABlAHMA"), rg.thisSession.jwFile)
+		
+		bXPos.Enabled = True
+		bYpos.Enabled = True
+		bXPosTarget.Enabled = True
+		bYPosTarget.Enabled = True
+		bc.Enabled = True
+		bd.Enabled = True
+		
+		bXPos.BoxHeight = 60
+		bYpos.BoxHeight = 85
+		bXPosTarget.BoxHeight = 110
+		bYPosTarget.BoxHeight = 135
+		bc.BoxHeight = 160
+		bd.BoxHeight = 185
+		
+		thisExercise.ShowResults = True
+		
+		Call displayMainChoices()
+		
+		
+		If rg.thisSession.NewRecord Then
+			' The record sound is held back while QuestionFieldM is set, but the records are still
+			' saved.
+			If Not rg.thisSession.QuestionFieldM AndAlso rg.oOptions.CurrentLanguage = StringDecoder.Decode("MQA=") Then
+				rg.fxSounds.playSound(rg.RecordSound)
+			End If
+			Call SaveRecords()
+		End If
+		
+		Me.timDisplayResultsForAMoment.Enabled = True
+		
+	End Sub
+	
+	Private Sub Exercise2AnswerDone()
+		
+		bXPos.Caption = StringDecoder.Decode("WQBvAHUAIABhAG4AcwB3AGUAcgBlAGQAIAA=") & CStr(rg.thisSession.score2)
+		bYpos.Caption = StringDecoder.Decode("bwB1AHQAIABvAGYAIAA=") & CStr(rg.thisSession.N0TestQuestions2) & StringDecoder.Decode("IABxAHUAZQBzAHQAaQBvAG4AcwA=")
+		bXPosTarget.Caption = StringDecoder.Decode("YwBvAHIAcgBlAGMAdABsAHkALgA=")
+		bYPosTarget.Caption = StringDecoder.Decode("PQAgAA==") & FormatNumber(CDbl(rg.thisSession.score2) / CDbl(rg.thisSession.N0TestQuestions2) * 100, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("JQA=")
+		' This result has no time taken, so the last two lines are blanked but left enabled.
+		bc.Caption = ""
+		bd.Caption = ""
+		
+		Dim iPercent As Double
+		iPercent = (CDbl(rg.thisSession.score2) / CDbl(rg.thisSession.N0TestQuestions2)) * 100
+		iPercent = Int(iPercent)
+		
+		Call playButtonSound()
+		Select Case iPercent
+			Case Is = 100
+				CursorPosition = 0
+				' Full marks here run the same routine as in Exercise1AnswerDone.
+				Call Exercise1AnswerDoneYesButton()
+				If rg.thisSession.QuestionFieldM Then
+					Call loadSimulation()
+				End If
+			Case 90 To 99
+				CursorPosition = 1
+			Case 80 To 89
+				CursorPosition = 2
+			Case 70 To 79
+				CursorPosition = 3
+			Case 60 To 69
+				CursorPosition = 4
+			Case 50 To 59
+				CursorPosition = 5
+			Case 40 To 49
+				CursorPosition = 6
+			Case 0 To 39
+				CursorPosition = 7
+				
+		End Select
+		
+		Call playParagraphSound(CursorPosition, StringDecoder.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), rg.thisSession.jwFile2)
+		
+		bXPos.Enabled = True
+		bYpos.Enabled = True
+		bXPosTarget.Enabled = True
+		bYPosTarget.Enabled = True
+		bc.Enabled = True
+		bd.Enabled = True
+		
+		bXPos.BoxHeight = 60
+		bYpos.BoxHeight = 85
+		bXPosTarget.BoxHeight = 110
+		bYPosTarget.BoxHeight = 135
+		bc.BoxHeight = 160
+		bd.BoxHeight = 185
+		
+		thisExercise.ShowResults = True
+		
+		Call displayMainChoices()
+		
+		
+		If rg.thisSession.NewRecord Then
+			If Not rg.thisSession.QuestionFieldM AndAlso rg.oOptions.CurrentLanguage = StringDecoder.Decode("MQA=") Then
+				rg.fxSounds.playSound(rg.RecordSound)
+			End If
+			Call SaveRecords()
+		End If
+		
+		Me.timDisplayResultsForAMoment.Enabled = True
+		
+	End Sub
+End Class
+End Namespace

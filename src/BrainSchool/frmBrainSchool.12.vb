@@ -1,0 +1,501 @@
+Namespace BrainSchool
+Partial Public Class frmBrainSchool
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Holds the level most recently passed to ds. It is set on every call, including calls that
+    ''' are refused or whose game name matches no case.
+    ''' </summary>
+    Private aouIvaouNq As Integer
+
+    Private Structure l2ReLpKAl2ReLpfNgSE
+        Dim dv As Image
+        Dim Q5aKDQ5aOS, osAKEosAEq, i7iKFi7iVY As Integer
+
+        Dim dw As Integer
+    End Structure
+
+    Private Structure KcXIW9J8KcXIW9giVfN
+        Dim M1yJaM1yG5, YAWJbYAWcm, tlHJctlHFO, GPcJdGPcAx, ikuJeikurx, UqtJfUqtJu, MiIJgMiIXG, pfNJhpfNjH, LJjJiLJjp2, lP1JjlP1DB, X9UJkX9UK3 As Boolean
+        Dim OFkJlOFkg4 As Integer
+
+        Dim dt, FEwJnFEww4, esFJoesFMm, du, j0nJqj0npV, u4kJru4kqD, qAnJsqAn0X As Boolean
+    End Structure
+
+    Private Structure b
+        Dim D0DKbD0Dak As Boolean
+        Dim FFaKcFFaVD As String
+        Dim HbrKdHbrZw As Integer
+    End Structure
+
+    ''' <summary>
+    ''' Starts the requested game at the requested level, or routes to a refusal. Every case runs
+    ''' the same steps in the same order: the per-game unlock check for the current entry of
+    ''' nLnqUnLnTf, then the tk test, then the optional start sound, then the game's own launch
+    ''' method. A gameName that matches no case leaves only the two assignments below as effects.
+    ''' </summary>
+    Private Sub ds(ByVal gameName As String, ByVal level As Integer)
+
+        ' Assigned before any check, so later code sees the requested level even when the level
+        ' turns out to be locked or refused.
+        aouIvaouNq = level
+
+        ' Cleared before the Select, so it is False after every call, whichever branch runs and
+        ' whether or not a game starts.
+        LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.WdaprWdaNd.Y4VrzY4VWk = False
+
+        ' Each case compares against a string returned by VW7v4VW7v8. Under the default Option
+        ' Compare Binary, the match is case-sensitive and exact, so gameName must match that value
+        ' character for character.
+        Select Case gameName
+            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("TQBhAGcAaQBjAEgAYQB0AHMA")
+
+                ' The unlock check comes first. A level that fails it goes to LjFHGLjFoL even when
+                ' tk is False, so di is reached only for levels that are already unlocked.
+                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).TYJtPTYJbg(aouIvaouNq) Then
+
+                    ' In this case and the next four, levels of 1 or less skip the tk test and
+                    ' launch after the unlock check alone. That includes 0 and negative values,
+                    ' which then depend only on what TYJtPTYJbg and the matching methods return.
+                    ' VB's And evaluates both operands, so tk is read even when the level is 1 or
+                    ' less.
+                    If aouIvaouNq > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+
+                        ' Refusal path. No sound plays and ca is not called.
+                        di()
+                    Else
+
+                        ' The sound plays only when this setting equals the value from VW7v4VW7v8.
+                        ' Any other value, including an empty string, starts the game silently.
+                        ' The sound starts before the launch call, never after a refusal.
+                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+
+                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                        End If
+
+
+                        ' Runs only after the unlock check passes and the tk rule for this case is
+                        ' satisfied.
+                        ca()
+                    End If
+                Else
+
+                    ' Locked level. Neither the tk test nor the sound is reached.
+                    LjFHGLjFoL()
+                End If
+
+            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("SABlAGEAdgBpAGUAcwB0AA==")
+
+                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).LdatVLdaY4(aouIvaouNq) Then
+
+                    If aouIvaouNq > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+
+                        di()
+                    Else
+
+                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+
+                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                        End If
+
+
+                        OLQDsOLQyv()
+                    End If
+                Else
+
+                    LjFHGLjFoL()
+                End If
+
+            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwBoAGEAcABlAE0AYQB0AGgAcwA=")
+
+                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).uh(aouIvaouNq) Then
+
+                    If aouIvaouNq > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+
+                        di()
+                    Else
+
+                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+
+                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                        End If
+
+
+                        NNFEWNNFYp()
+                    End If
+                Else
+
+                    LjFHGLjFoL()
+                End If
+
+
+            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA=")
+                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).ub(aouIvaouNq) Then
+
+                    If aouIvaouNq > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+
+                        di()
+                    Else
+
+                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+
+                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                        End If
+
+
+                        JtBDYJtBag()
+                    End If
+                Else
+
+                    LjFHGLjFoL()
+                End If
+
+            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwBpAG0AcABsAGUAUwB1AG0AcwA=")
+                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).lYesRlYeSy(aouIvaouNq) Then
+
+                    If aouIvaouNq > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+
+                        di()
+                    Else
+
+                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+
+                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                        End If
+
+
+                        tCvDStCvFL()
+                    End If
+                Else
+
+                    LjFHGLjFoL()
+                End If
+
+            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("QgBsAG8AYwBrAHMA")
+                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).WU4srWU4NC(aouIvaouNq) Then
+
+                    ' From this case on, the tk test has no level condition. A False tk sends
+                    ' every level, level 1 included, to di. The first five cases are the only ones
+                    ' where level 1 launches regardless of tk.
+                    If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+
+                        di()
+                    Else
+
+                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+
+                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                        End If
+
+
+                        ' As in the cases above, the launch method is the last step. Moving it
+                        ' before the sound call would reverse the order the player hears and sees.
+                        OKkD4OKkiT()
+                    End If
+                Else
+
+                    LjFHGLjFoL()
+                End If
+
+            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("SwBhAGsAdQByAG8A")
+                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).KyhsxKyhT3(aouIvaouNq) Then
+
+                    If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+
+                        di()
+                    Else
+
+                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+
+                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                        End If
+
+
+                        VAbD7VAbij()
+                    End If
+                Else
+
+                    LjFHGLjFoL()
+                End If
+
+            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("TQBhAHoAZQBDAHIAYQB6AGUA")
+                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).BOlsfBOlwY(aouIvaouNq) Then
+
+                    If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+
+                        di()
+                    Else
+
+                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+
+                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                        End If
+
+
+                        uSsDRuSs8y()
+                    End If
+                Else
+
+                    LjFHGLjFoL()
+                End If
+
+            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA==")
+                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).Z8NsXZ8NXV(aouIvaouNq) Then
+
+                    If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+
+                        di()
+                    Else
+
+                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+
+                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                        End If
+
+
+                        vacDbvacxo()
+                    End If
+                Else
+
+                    LjFHGLjFoL()
+                End If
+
+            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("VAB3AGkAbgBzAA==")
+                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).c74slc74aH(aouIvaouNq) Then
+
+                    If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+
+                        di()
+                    Else
+
+                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+
+                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                        End If
+
+
+                        cb()
+                    End If
+                Else
+
+                    LjFHGLjFoL()
+                End If
+
+            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UABhAHAAZQByAFAAdQB6AHoAbABlAA==")
+                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).RHItdRHIxb(aouIvaouNq) Then
+
+                    If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+
+                        di()
+                    Else
+
+                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+
+                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                        End If
+
+
+                        PEsFIPEsK0()
+                    End If
+                Else
+
+                    LjFHGLjFoL()
+                End If
+
+            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA")
+                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).ANKuHANKmq(aouIvaouNq) Then
+
+                    If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+
+                        di()
+                    Else
+
+                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+
+                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                        End If
+
+
+                        sKgGbsKggj()
+                    End If
+                Else
+
+                    LjFHGLjFoL()
+                End If
+
+            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwBjAGgAbwBvAGwAVAByAGkAcAA=")
+                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).JjHtjJjHbJ(aouIvaouNq) Then
+
+                    If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+
+                        di()
+                    Else
+
+                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+
+                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                        End If
+
+
+                        Wc9D5Wc9nX()
+                    End If
+                Else
+
+                    LjFHGLjFoL()
+                End If
+
+            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA")
+                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).Ld4uBLd4Yj(aouIvaouNq) Then
+
+                    If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+
+                        di()
+                    Else
+
+                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+
+                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                        End If
+
+
+                        rHkDTrHk4w()
+                    End If
+                Else
+
+                    LjFHGLjFoL()
+                End If
+
+            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwB1AEQAbwBrAHUA")
+                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).suKtDsuKHa(aouIvaouNq) Then
+
+                    If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+
+                        di()
+                    Else
+
+                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+
+                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                        End If
+
+
+                        cd()
+                    End If
+                Else
+
+                    LjFHGLjFoL()
+                End If
+
+            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("VABUAGEAYgBsAGUAcwA=")
+                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).I9xs3I9xtk(aouIvaouNq) Then
+
+                    If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+
+                        di()
+                    Else
+
+                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+
+                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                        End If
+
+
+                        uuJDcuuJN4()
+                    End If
+                Else
+
+                    LjFHGLjFoL()
+                End If
+
+            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA=")
+                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).vVFt7vVFYM(aouIvaouNq) Then
+
+                    If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+
+                        di()
+                    Else
+
+                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+
+                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                        End If
+
+
+                        JOjFLJOjrC()
+                    End If
+                Else
+
+                    LjFHGLjFoL()
+                End If
+
+            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("VwBvAHIAZABzAHcAbwByAHQAaAA=")
+                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).SxctJSxcPN(aouIvaouNq) Then
+
+                    If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+
+                        di()
+                    Else
+
+                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+
+                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                        End If
+
+
+                        rNND3rNNZM()
+                    End If
+                Else
+
+                    LjFHGLjFoL()
+                End If
+
+            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwB5AGwAbABhAGIAbABlAHMA")
+                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).NE9tvNE95K(aouIvaouNq) Then
+
+                    If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+
+                        di()
+                    Else
+
+                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+
+                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                        End If
+
+
+                        l8WGql8W0s()
+                    End If
+                Else
+
+                    LjFHGLjFoL()
+                End If
+
+            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwBjAGgAbwBvAGwAQgB1AHMA")
+                ' Each case calls its own unlock method on the same nLnqUnLnTf entry. Adding a
+                ' game means adding a case with its own check and launch method, and choosing
+                ' between the level-limited tk rule of the first five cases and the all-levels
+                ' rule used here.
+                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).uJrtpuJrDG(aouIvaouNq) Then
+
+                    If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+
+                        di()
+                    Else
+
+                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+
+                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                        End If
+
+
+                        dq()
+                    End If
+                Else
+
+                    LjFHGLjFoL()
+                End If
+
+        End Select
+    End Sub
+End Class
+End Namespace

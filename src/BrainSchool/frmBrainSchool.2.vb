@@ -1,0 +1,13 @@
+Imports HsNetworkClass
+Imports Microsoft.Win32
+Imports VB = Microsoft.VisualBasic
+
+
+
+Namespace BrainSchool
+Partial Public Class frmBrainSchool
+    Inherits System.Windows.Forms.Form
+
+
+End Class
+End Namespace

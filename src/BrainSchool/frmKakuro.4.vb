@@ -1,0 +1,524 @@
+Namespace BrainSchool
+Partial Public Class frmKakuro
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents timRandom As System.Windows.Forms.Timer
+
+    Private voROUvoRYH(,) As frmKakuro.Tot
+    Dim ey As Integer
+    ''' <summary>
+    ''' Keeps the shifted digits after LoadPuzzle clears the working grid.
+    ''' </summary>
+    Dim lkEPElkELH(,) As Byte
+    ''' <summary>
+    ''' Per cell: 0 for a cell read as a digit, 1 for any other cell. The shifts fill vacated cells
+    ''' with 1.
+    ''' </summary>
+    Dim OIPPGOIPOV(,) As Byte
+    Dim h8tP7h8tgv As Integer
+    Dim isUQTisUbM As Boolean
+    Dim lj5Qtlj5lL As String
+
+    ''' <summary>
+    ''' Counts columns (first index) holding at least one nonzero value. Empty columns between used
+    ''' ones are not counted.
+    ''' </summary>
+    Private Function CountUsedColumns() As Integer
+        Dim columnUsed As Boolean
+        Dim count As Integer = 0
+
+        For i As Integer = 1 To 9
+            columnUsed = False
+            For j As Integer = 1 To 9
+                If Jb0PFJb0Au(i, j) <> 0 Then
+                    columnUsed = True
+                End If
+            Next
+            If columnUsed Then
+                count += 1
+            End If
+        Next
+        CountUsedColumns = count
+    End Function
+    ''' <summary>
+    ''' Same count over rows (second index).
+    ''' </summary>
+    Private Function CountUsedRows() As Integer
+        Dim rowUsed As Boolean
+        Dim count As Integer = 0
+
+        For j As Integer = 1 To 9
+            rowUsed = False
+            For i As Integer = 1 To 9
+                If Jb0PFJb0Au(i, j) <> 0 Then
+                    rowUsed = True
+                End If
+            Next
+            If rowUsed Then
+                count = count + 1
+            End If
+        Next
+        CountUsedRows = count
+    End Function
+    ''' <summary>
+    ''' Scans column by column. It returns 0 when no cell is nonzero, because the function ends
+    ''' without assigning its result.
+    ''' </summary>
+    Private Function FirstUsedColumn() As Integer
+        For r As Integer = 1 To 9
+            For s As Integer = 1 To 9
+                If Jb0PFJb0Au(r, s) <> 0 Then
+                    FirstUsedColumn = r
+                    Return FirstUsedColumn
+                End If
+            Next
+        Next
+    End Function
+    ''' <summary>
+    ''' Scans row by row and likewise returns 0 on an empty grid.
+    ''' </summary>
+    Private Function FirstUsedRow() As Integer
+        For s As Integer = 1 To 9
+            For r As Integer = 1 To 9
+                If Jb0PFJb0Au(r, s) <> 0 Then
+                    FirstUsedRow = s
+                    Return FirstUsedRow
+                End If
+            Next
+        Next
+    End Function
+    Private Sub LoadPuzzle()
+        VLENmVLEA3()
+        Dim usedRows As Integer, firstColumn As Integer, rowShift As Integer, columnShift As Integer, usedColumns As Integer, firstRow As Integer
+        Dim cellText As String
+        Dim col As Integer, row As Integer
+        For col = 1 To 9
+            For row = 1 To 9
+                ' The pattern is read row by row, 9 characters per row. Mid is 1-based, so column
+                ' 3 of row 2 is character 3 + 9 = 12.
+                cellText = Mid(lj5Qtlj5lL, col + (row - 1) * 9, 1)
+                If cellText <> F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MAA=") Then
+                    ' CInt throws on any character that is neither the compared value nor a
+                    ' number, so the pattern may hold only those.
+                    Jb0PFJb0Au(col, row) = CInt(cellText)
+                    OIPPGOIPOV(col, row) = 0
+                Else
+                    Jb0PFJb0Au(col, row) = 0
+                    OIPPGOIPOV(col, row) = 1
+                End If
+            Next
+        Next
+        ' h8tP7h8tgv picks which of these calls run, and values outside 1 to 5 run none. Cases 1
+        ' and 5 make the same calls.
+        Select Case h8tP7h8tgv
+            Case 1
+                TBsN6TBsKu(False)
+                TBsN6TBsKu(False)
+            Case 2
+                DQgN4DQgpL(False)
+            Case 3
+                g1IN5g1Iau(False)
+                g1IN5g1Iau(False)
+            Case 4
+                hLoN3hLoir(False)
+            Case 5
+                TBsN6TBsKu(False)
+                TBsN6TBsKu(False)
+        End Select
+        usedColumns = CountUsedColumns()
+        usedRows = CountUsedRows()
+        firstColumn = FirstUsedColumn()
+        firstRow = FirstUsedRow()
+        ' When the used rows have no gaps, this moves the last used row to row 9. Example: first
+        ' used row 2 with 5 used rows spans rows 2 to 6. rowShift is then 3, and the rows end up
+        ' on rows 5 to 9.
+        rowShift = 10 - (firstRow + usedRows)
+        ' Same rule for columns. First used column 1 with 4 used columns gives a shift of 5,
+        ' moving columns 1 to 4 onto columns 6 to 9.
+        columnShift = 10 - (firstColumn + usedColumns)
+        ' Only shifts 0 to 7 are handled. Any other value leaves the board unshifted, for example
+        ' 10 for an empty grid, where the count and first-used helpers all return 0.
+        Select Case columnShift
+            Case 0 'nothing
+            Case 1
+                ShiftRight()
+            Case 2
+                ShiftRight() : ShiftRight()
+            Case 3
+                ShiftRight() : ShiftRight() : ShiftRight()
+            Case 4
+                ShiftRight() : ShiftRight() : ShiftRight() : ShiftRight()
+            Case 5
+                ShiftRight() : ShiftRight() : ShiftRight() : ShiftRight() : ShiftRight()
+            Case 6
+                ShiftRight() : ShiftRight() : ShiftRight() : ShiftRight() : ShiftRight() : ShiftRight()
+            Case 7
+                ShiftRight() : ShiftRight() : ShiftRight() : ShiftRight() : ShiftRight() : ShiftRight() : ShiftRight()
+        End Select
+        Select Case rowShift
+            Case 0 'nothing
+            Case 1
+                ShiftDown()
+            Case 2
+                ShiftDown() : ShiftDown()
+            Case 3
+                ShiftDown() : ShiftDown() : ShiftDown()
+            Case 4
+                ShiftDown() : ShiftDown() : ShiftDown() : ShiftDown()
+            Case 5
+                ShiftDown() : ShiftDown() : ShiftDown() : ShiftDown() : ShiftDown()
+            Case 6
+                ShiftDown() : ShiftDown() : ShiftDown() : ShiftDown() : ShiftDown() : ShiftDown()
+            Case 7
+                ShiftDown() : ShiftDown() : ShiftDown() : ShiftDown() : ShiftDown() : ShiftDown() : ShiftDown()
+        End Select
+        For col = 1 To 9
+            For row = 1 To 9
+                ' Each value came from a single character, so it stays within 0 to 9 and fits a
+                ' Byte.
+                lkEPElkELH(col, row) = Jb0PFJb0Au(col, row)
+            Next
+        Next
+        ' Runs before the working grid is cleared below, so it still sees the shifted digits.
+        dhBN1dhBAI()
+        For col = 1 To 9
+            For row = 1 To 9
+                Jb0PFJb0Au(col, row) = 0
+            Next
+        Next
+    End Sub
+    Private Sub ShiftRight()
+        Dim values(9, 9) As Integer
+        ' Sized to 10 and filled with 1 first, so border index 0 marks vacated cells as flag 1,
+        ' the same as a non-digit cell in LoadPuzzle.
+        Dim flags(10, 10) As Integer
+        For i As Integer = 0 To 10
+            For j As Integer = 0 To 10
+                flags(i, j) = 1
+            Next
+        Next
+
+        For i As Integer = 1 To 9
+            For j As Integer = 1 To 9
+                values(i, j) = Jb0PFJb0Au(i, j)
+                flags(i, j) = OIPPGOIPOV(i, j)
+            Next
+        Next
+        For i As Integer = 1 To 9
+            For j As Integer = 1 To 9
+                ' The snapshot is read, never the array being written, so each column moves
+                ' exactly one step. Column 1 takes index 0 of the snapshot: value 0 with flag 1.
+                ' Column 9's old contents drop off the board.
+                Jb0PFJb0Au(i, j) = values(i - 1, j)
+                OIPPGOIPOV(i, j) = flags(i - 1, j)
+            Next
+        Next
+    End Sub
+    Private Sub ShiftDown()
+        Dim values(9, 9) As Integer
+        Dim flags(10, 10) As Integer
+        For i As Integer = 0 To 10
+            For j As Integer = 0 To 10
+                flags(i, j) = 1
+            Next
+        Next
+        For i As Integer = 1 To 9
+            For j As Integer = 1 To 9
+                values(i, j) = Jb0PFJb0Au(i, j)
+                flags(i, j) = OIPPGOIPOV(i, j)
+            Next
+        Next
+        For i As Integer = 1 To 9
+            For j As Integer = 1 To 9
+                ' Same as ShiftRight but along the row index. Row 1 becomes value 0 with flag 1,
+                ' and row 9's old contents are lost.
+                Jb0PFJb0Au(i, j) = values(i, j - 1)
+                OIPPGOIPOV(i, j) = flags(i, j - 1)
+            Next
+        Next
+    End Sub
+    Private Sub HandleGridClick(ByVal j As Integer, ByVal i As Integer, ByVal TryItOut As Boolean)
+        Dim col As Integer, offsetX As Integer, row As Integer, offsetY As Integer
+        timRandom.Enabled = True
+
+        ' While either of these states holds, a click only shows a message and never reaches the
+        ' grid.
+        If isUQTisUbM Then
+            ' In both message branches this value is set before the modal MsgBox and reset after
+            ' it returns.
+            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.LNcqYLNc33.ut = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("bQBzAGcAYgBvAHgA")
+            MsgBox(F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("WQBvAHUAcgAgAHQAcgBpAGEAbAAgAG8AZgAgAEsAYQBrAHUAcgBvACAAaQBzACAAbwB2AGUAcgAuACAAUABsAGUAYQBzAGUAIAByAGUAZwBpAHMAdABlAHIAIAB0AG8AIABjAG8AbgB0AGkAbgB1AGUAIABwAGwAYQB5AGkAbgBnACEA"), MsgBoxStyle.Information, F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("VAByAGkAYQBsACAATwB2AGUAcgA="))
+            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.LNcqYLNc33.ut = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("dQBuAGsAbgBvAHcAbgA=")
+        ElseIf RN3QxRN36n.GameFinishedKakuroComplete Then
+            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.LNcqYLNc33.ut = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("bQBzAGcAYgBvAHgA")
+            MsgBox(F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("VABoAGkAcwAgAEsAYQBrAHUAcgBvACAAaQBzACAAbwB2AGUAcgAuACAAUABsAGUAYQBzAGUAIABjAHIAZQBhAHQAZQAgAGEAIABuAGUAdwAgAG8AbgBlAC4A"), MsgBoxStyle.Exclamation, F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("SwBhAGsAdQByAG8A"))
+            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.LNcqYLNc33.ut = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("dQBuAGsAbgBvAHcAbgA=")
+        Else
+            If picNewKeypad.Visible = True Then
+                lQPM6lQPWG()
+            End If
+
+            If RN3QxRN36n.GridNeedsARefresh Then
+                RN3QxRN36n.GridNeedsARefresh = False
+                lQPM6lQPWG()
+            End If
+
+            If Not PFSPXPFSjq Then
+                PFSPXPFSjq = True
+                fn()
+
+                'find the key offset
+                Dim keyX As Integer, keyY As Integer
+                For keyX = 1 To 9
+                    For keyY = 1 To 9
+                        ' Both comparisons are strict, so a click on a pixel that is an exact
+                        ' multiple of the cell size matches no cell. col then stays 0 and the
+                        ' click is dropped below. Example with cell size 24: x = 30 gives keyX 2
+                        ' and offsetX 6.
+                        If j > (keyX - 1) * j7MQUj7MFe And j < keyX * j7MQUj7MFe Then
+                            If i > (keyY - 1) * j7MQUj7MFe And i < keyY * j7MQUj7MFe Then
+                                col = keyX
+                                row = keyY
+                                offsetX = j - (keyX - 1) * j7MQUj7MFe
+                                offsetY = i - (keyY - 1) * j7MQUj7MFe
+                                ' Exit For leaves only the inner loop. The outer loop keeps
+                                ' running, but cells do not overlap, so no later match can
+                                ' overwrite col and row.
+                                Exit For
+                            End If
+                        End If
+                    Next
+                Next
+
+                ' Reached for a click outside the 9×9 area or on a cell boundary. The guard is
+                ' released with nothing else done.
+                If col = 0 Or row = 0 Then
+                    PFSPXPFSjq = False
+                Else
+                    ' Flag 1 marks a cell that takes no digit. It reacts only when its Tot has a
+                    ' nonzero Across or Down, and the offsets tell where inside the cell the click
+                    ' fell.
+                    If OIPPGOIPOV(col, row) = 1 Then
+                        If voROUvoRYH(col, row).Across <> 0 Or voROUvoRYH(col, row).Down <> 0 Then
+                            dUfNldUf6K(col, row, offsetX, offsetY)
+                        End If
+                        PFSPXPFSjq = False
+                    Else
+                        ' Stored before the keypad code runs, and the block choice below reads
+                        ' these fields rather than the locals.
+                        jDdOyjDdXP = col
+                        LeZOzLeZ3K = row
+
+                        'draw the Keypad
+                        Select Case LeZOzLeZ3K
+                            Case 1 To 3
+                                Select Case jDdOyjDdXP
+                                    Case 1 To 3
+                                        ey = 1
+                                        ' Square and non-square QVGA place the keypad identically.
+                                        If ViBQyViBCP.QVGA Then
+                                            If ViBQyViBCP.Square Then
+                                                ' A sticky keypad keeps its position, but ey is
+                                                ' still updated and Ox8NKOx8Kk is still called.
+                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2
+                                                    picNewKeypad.Top = 2
+                                                End If
+                                            Else
+                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2
+                                                    picNewKeypad.Top = 2
+                                                End If
+                                            End If
+                                        Else
+                                            If RN3QxRN36n.KeypadIsSticky = False Then
+                                                picNewKeypad.Left = 5
+                                                picNewKeypad.Top = 5
+                                            End If
+                                        End If
+                                        Ox8NKOx8Kk()
+                                    Case 4 To 6
+                                        ey = 2
+                                        If ViBQyViBCP.QVGA Then
+                                            If ViBQyViBCP.Square Then
+                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 3
+                                                    picNewKeypad.Top = 2
+                                                End If
+                                            Else
+                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 3
+                                                    picNewKeypad.Top = 2
+                                                End If
+                                            End If
+                                        Else
+                                            If RN3QxRN36n.KeypadIsSticky = False Then
+                                                picNewKeypad.Left = 5 + j7MQUj7MFe * 3
+                                                picNewKeypad.Top = 5
+                                            End If
+                                        End If
+                                        Ox8NKOx8Kk()
+                                    Case 7 To 9
+                                        ey = 3
+                                        If ViBQyViBCP.QVGA Then
+                                            If ViBQyViBCP.Square Then
+                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 6
+                                                    picNewKeypad.Top = 2
+                                                End If
+                                            Else
+                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 6
+                                                    picNewKeypad.Top = 2
+                                                End If
+                                            End If
+                                        Else
+                                            If RN3QxRN36n.KeypadIsSticky = False Then
+                                                picNewKeypad.Left = 5 + j7MQUj7MFe * 6
+                                                picNewKeypad.Top = 5
+                                            End If
+                                        End If
+                                        Ox8NKOx8Kk()
+                                End Select
+                            Case 4 To 6
+                                Select Case jDdOyjDdXP
+                                    Case 1 To 3
+                                        ey = 4
+                                        If ViBQyViBCP.QVGA Then
+                                            If ViBQyViBCP.Square Then
+                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2
+                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 3
+                                                End If
+                                            Else
+                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2
+                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 3
+                                                End If
+                                            End If
+                                        Else
+                                            If RN3QxRN36n.KeypadIsSticky = False Then
+                                                picNewKeypad.Left = 5
+                                                picNewKeypad.Top = 5 + j7MQUj7MFe * 3
+                                            End If
+                                        End If
+                                        Ox8NKOx8Kk()
+                                    Case 4 To 6
+                                        ey = 5
+                                        If ViBQyViBCP.QVGA Then
+                                            If ViBQyViBCP.Square Then
+                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 3
+                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 3
+                                                End If
+                                            Else
+                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 3
+                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 3
+                                                End If
+                                            End If
+                                        Else
+                                            If RN3QxRN36n.KeypadIsSticky = False Then
+                                                picNewKeypad.Left = 5 + j7MQUj7MFe * 3
+                                                picNewKeypad.Top = 5 + j7MQUj7MFe * 3
+                                            End If
+                                        End If
+                                        Ox8NKOx8Kk()
+                                    Case 7 To 9
+                                        ey = 6
+                                        If ViBQyViBCP.QVGA Then
+                                            If ViBQyViBCP.Square Then
+                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 6
+                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 3
+                                                End If
+                                            Else
+                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 6
+                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 3
+                                                End If
+                                            End If
+                                        Else
+                                            If RN3QxRN36n.KeypadIsSticky = False Then
+                                                picNewKeypad.Left = 5 + j7MQUj7MFe * 6
+                                                picNewKeypad.Top = 5 + j7MQUj7MFe * 3
+                                            End If
+                                        End If
+                                        Ox8NKOx8Kk()
+                                End Select
+                            Case 7 To 9
+                                Select Case jDdOyjDdXP
+                                    Case 1 To 3
+                                        ey = 7
+                                        If ViBQyViBCP.QVGA Then
+                                            If ViBQyViBCP.Square Then
+                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2
+                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 6
+                                                End If
+                                            Else
+                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2
+                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 6
+                                                End If
+                                            End If
+                                        Else
+                                            If RN3QxRN36n.KeypadIsSticky = False Then
+                                                picNewKeypad.Left = 5
+                                                picNewKeypad.Top = 5 + j7MQUj7MFe * 6
+                                            End If
+                                        End If
+                                        Ox8NKOx8Kk()
+                                    Case 4 To 6
+                                        ey = 8
+                                        If ViBQyViBCP.QVGA Then
+                                            If ViBQyViBCP.Square Then
+                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 3
+                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 6
+                                                End If
+                                            Else
+                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 3
+                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 6
+                                                End If
+                                            End If
+                                        Else
+                                            If RN3QxRN36n.KeypadIsSticky = False Then
+                                                picNewKeypad.Left = 5 + j7MQUj7MFe * 3
+                                                picNewKeypad.Top = 5 + j7MQUj7MFe * 6
+                                            End If
+                                        End If
+                                        Ox8NKOx8Kk()
+                                    Case 7 To 9
+                                        ey = 9
+                                        If ViBQyViBCP.QVGA Then
+                                            If ViBQyViBCP.Square Then
+                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 6
+                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 6
+                                                End If
+                                            Else
+                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 6
+                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 6
+                                                End If
+                                            End If
+                                        Else
+                                            If RN3QxRN36n.KeypadIsSticky = False Then
+                                                picNewKeypad.Left = 5 + j7MQUj7MFe * 6
+                                                picNewKeypad.Top = 5 + j7MQUj7MFe * 6
+                                            End If
+                                        End If
+                                        Ox8NKOx8Kk()
+                                End Select
+                        End Select
+                        PFSPXPFSjq = False
+                    End If
+                End If
+            End If
+        End If
+    End Sub
+
+End Class
+End Namespace

@@ -1,0 +1,13 @@
+Namespace BrainSchool
+Partial Public Class frmNumberPatterns
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' A value type: assignment copies both fields, and unset strings are Nothing.
+    ''' </summary>
+    Private Structure TextPair
+        Dim FirstText As String
+        Dim SecondText As String
+    End Structure
+End Class
+End Namespace
