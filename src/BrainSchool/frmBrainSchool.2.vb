@@ -1,5 +1,3 @@
-Imports HsNetworkClass
-Imports Microsoft.Win32
 Imports VB = Microsoft.VisualBasic
 
 

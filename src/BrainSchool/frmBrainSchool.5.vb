@@ -1,18 +1,8 @@
-Imports hsEnumerators
-Imports hsIniVariables
-Imports hsKeyPressHandler
-Imports hsMath
-Imports hsMP3Player
-Imports hsPerformance
-Imports hsResourceStrings
-Imports hsSkinControls
-Imports hsTypingTutorControls
 Imports System.Threading
 
 Namespace BrainSchool
 Partial Public Class frmBrainSchool : Inherits Form
 #Region "Variable Declarations"
-    Private m_LevelState As frmBrainSchool.LevelDisplayState
 #End Region
 
     Private Sub timDelayB4WeDisplayTargetInfo_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timDelayB4WeDisplayTargetInfo.Tick
@@ -21,8 +11,8 @@ Partial Public Class frmBrainSchool : Inherits Form
         timDelayB4WeDisplayTargetInfo.Enabled = False
         timDisplayLevelAndTargetInfoForAMomentLonger.Enabled = True
         ' Set before the refresh so the redraw includes the target details.
-        m_LevelState.ShowTargetInfo = True
-        RefreshLevelAndTargetInfo()
+        _state.TargetInfoShown = True
+        DisplayTargetInfo()
     End Sub
 
 End Class

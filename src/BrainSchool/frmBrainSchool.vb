@@ -1,6 +1,5 @@
 #Region "Namespaces"
 
-Imports hssNET.CommsPort
 Imports hssNET.HSSX
 
 #End Region

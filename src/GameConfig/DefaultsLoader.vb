@@ -11,6 +11,7 @@ Module DefaultsLoader
     ''' changed since. Fields this method does not assign keep whatever value they already had.
     ''' </summary>
     Public Sub LoadDefaults()
+        AppState.SizeGrids()
 
         ' The six times fall from beginner to grand master. Each of the first four is half the one
         ' before it (1000, 500, 250, 125), and the last two drop to 50 and 10 instead of

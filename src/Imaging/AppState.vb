@@ -38,7 +38,7 @@ Module AppState
     Public CellHeight As Integer
     Public Columns As Integer
     Public UserName As String
-    Public FilePath As String
+    Public AppFolder As String
     Public ExportPath As String
     Public Title As String
     Public Caption As String
@@ -104,12 +104,12 @@ Module AppState
     Public RightSpeaker As hssNET.Speaker
     Public CellBounds As MarginBounds
     Public Structure MarginBounds
-        Public Left As Double
-        Public Top As Double
-        Public Right As Double
-        Public Bottom As Double
-        Public Padding As Double
-        Public Spacing As Double
+        Public BeginnerTime As Double
+        Public IntermediateTime As Double
+        Public AdvancedTime As Double
+        Public ExpertTime As Double
+        Public MasterTime As Double
+        Public GrandMasterTime As Double
     End Structure
     Public IsSoundOn As Boolean
     Public AudioChannel As hssNET.Channel
@@ -119,7 +119,7 @@ Module AppState
     ''' </summary>
     Public ClickSound As hssNET.Sound
     Public HoverSound As hssNET.Sound
-    Public SelectSound As hssNET.Sound
+    Public AnswerSound As hssNET.Sound
     Public ErrorSound As hssNET.Sound
     Public SuccessSound As hssNET.Sound
     Public StartSound As hssNET.Sound
@@ -146,14 +146,14 @@ Module AppState
     ''' detaches it.
     ''' </summary>
     Public Structure TextGrid
-        Public RowIndexes() As Integer
-        Public ColumnIndexes() As Integer
-        Public WidthValues() As Integer
-        Public HeightValues() As Integer
-        Public Texts() As String
-        Public Tags() As String
-        Public CellHints() As String
-        Public IsOccupied() As Boolean
+        Public MaxNumber() As Integer
+        Public MinNumber() As Integer
+        Public QuizLength() As Integer
+        Public TargetNumber() As Integer
+        Public MathSentence() As String
+        Public QuizString() As String
+        Public Answer() As String
+        Public CustomQuestion() As Boolean
     End Structure
     Public FirstGrid As TextGrid
     Public SecondGrid As TextGrid
@@ -181,15 +181,15 @@ Module AppState
     ''' made on a copy leaves LayoutInfo unchanged.
     ''' </summary>
     Public Structure LayoutData
-        Public SourceX As Integer
-        Public SourceY As Integer
+        Public WorldLevel As Integer
+        Public BlocksLevel As Integer
         Public ScaleX As Double
-        Public TargetX As Integer
-        Public TargetY As Integer
-        Public Depth As Integer
+        Public BlocksScore As Integer
+        Public BlocksTarget As Integer
+        Public TrackLevel As Integer
         Public ScaleY As Double
-        Public RowSpan As Integer
-        Public ColumnSpan As Integer
+        Public TrackScore As Integer
+        Public TrackTarget As Integer
         Public LeftMargin As Integer
         Public TopMargin As Integer
         Public RightMargin As Integer
@@ -208,7 +208,7 @@ Module AppState
         Public Ammo As Integer
         Public Shield As Integer
         Public Angle As Double
-        Public IsFlipped As Boolean
+        Public Completed As Boolean
         Public Level As Integer
         Public Rate As Double
         Public Experience As Integer
@@ -252,13 +252,13 @@ Module AppState
         Public Temperature As Double
         Public Width As Integer
         Public Height As Integer
-        Public Message As String
-        Public IsHidden As Boolean
-        Public IsSelected As Boolean
-        Public IsAnimating As Boolean
-        Public IsSolid As Boolean
-        Public IsTransparent As Boolean
-        Public Text As String
+        Public GameName As String
+        Public Aborted As Boolean
+        Public IsTestMode As Boolean
+        Public RoundFinished As Boolean
+        Public FinalLevelCompleted As Boolean
+        Public NewlyCompleted As Boolean
+        Public CurrentActivity As String
         Public Tooltip As String
     End Structure
     ''' <summary>
@@ -275,7 +275,7 @@ Module AppState
     End Structure
     Public CurrentItem As ItemState
     Public Structure ItemState
-        Public Label As String
+        Public Status As String
         Public IsChecked As Boolean
         Public IsHovered As Boolean
     End Structure
@@ -318,10 +318,10 @@ Module AppState
     Public AlertBrush As New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(225, 0, 0))
     Public CurrentRecord As RecordInfo
     Public Structure RecordInfo
-        Public FileName As String
-        Public DisplayName As String
+        Public SoundsEnabled As String
+        Public PianoEnabled As String
         Public IsRequired As Boolean
-        Public Description As String
+        Public QuitRequested As String
         Public Category As String
     End Structure
     ''' <summary>
@@ -336,138 +336,138 @@ Module AppState
     ''' </summary>
     Public Structure LanguageTable
         Public Caption As String
-        Public VisibleFlags() As Boolean
-        Public EnabledFlags() As Boolean
-        Public Labels() As String
-        Public Tooltips() As String
-        Public Keys() As String
-        Public Values() As String
-        Public SelectedFlags() As Boolean
-        Public LockedFlags() As Boolean
-        Public Titles() As String
-        Public Hints() As String
-        Public Prompts() As String
-        Public Messages() As String
-        Public ReadOnlyFlags() As Boolean
-        Public HiddenFlags() As Boolean
-        Public Notes() As String
-        Public Remarks() As String
-        Public Errors() As String
-        Public Warnings() As String
-        Public CheckedFlags() As Boolean
-        Public DefaultFlags() As Boolean
-        Public Headers() As String
-        Public Footers() As String
-        Public Subtitles() As String
-        Public Names() As String
-        Public ExpandedFlags() As Boolean
-        Public FocusFlags() As Boolean
-        Public Aliases() As String
-        Public Formats() As String
-        Public Units() As String
-        Public Codes() As String
-        Public RequiredFlags() As Boolean
-        Public OptionalFlags() As Boolean
-        Public Paths() As String
-        Public Sources() As String
-        Public Targets() As String
-        Public Outputs() As String
-        Public ExportFlags() As Boolean
-        Public ImportFlags() As Boolean
-        Public Identifiers() As String
-        Public Categories() As String
-        Public Groups() As String
-        Public Sections() As String
-        Public CollapsedFlags() As Boolean
-        Public PinnedFlags() As Boolean
-        Public Prefixes() As String
-        Public Suffixes() As String
-        Public Tokens() As String
-        Public Signatures() As String
-        Public SortFlags() As Boolean
-        Public FilterFlags() As Boolean
-        Public Phrases() As String
-        Public Words() As String
-        Public Lines() As String
-        Public Rows() As String
-        Public AnimatedFlags() As Boolean
-        Public LoopFlags() As Boolean
-        Public Cues() As String
-        Public Scripts() As String
-        Public Dialogs() As String
-        Public Replies() As String
-        Public ChoiceFlags() As Boolean
-        Public SkipFlags() As Boolean
-        Public Triggers() As String
-        Public Conditions() As String
-        Public Effects() As String
-        Public Notices() As String
-        Public VisitedFlags() As Boolean
-        Public CompletedFlags() As Boolean
-        Public Rewards() As String
-        Public Costs() As String
-        Public Stats() As String
-        Public Modifiers() As String
-        Public StackableFlags() As Boolean
-        Public EquippedFlags() As Boolean
-        Public Equipment() As String
-        Public Inventory() As String
-        Public Abilities() As String
-        Public Traits() As String
-        Public LearnedFlags() As Boolean
-        Public UnlockedFlags() As Boolean
-        Public Requirements() As String
-        Public Benefits() As String
-        Public Drawbacks() As String
-        Public Pools() As String
-        Public RandomFlags() As Boolean
-        Public RepeatFlags() As Boolean
-        Public Spawns() As String
-        Public Layers() As String
-        Public Zones() As String
-        Public Regions() As String
-        Public TransparentFlags() As Boolean
-        Public SolidFlags() As Boolean
-        Public Anchors() As String
-        Public Offsets() As String
-        Public Scales() As String
-        Public Colors() As String
-        Public GlowFlags() As Boolean
-        Public ShadowFlags() As Boolean
-        Public Fonts() As String
-        Public Sizes() As String
-        Public Alignments() As String
-        Public Margins() As String
-        Public WrapFlags() As Boolean
-        Public BoldFlags() As Boolean
-        Public Placeholders() As String
-        Public Defaults() As String
-        Public Maximums() As String
-        Public Minimums() As String
-        Public MultiFlags() As Boolean
-        Public ReadyFlags() As Boolean
-        Public Timers() As String
-        Public Delays() As String
-        Public Durations() As String
-        Public Cooldowns() As String
-        Public ExpiredFlags() As Boolean
-        Public PausedFlags() As Boolean
-        Public Keywords() As String
-        Public Glossary() As String
-        Public Citations() As String
-        Public References() As String
-        Public PrimaryName As String
-        Public SecondaryName As String
-        Public Nickname As String
-        Public Subject As String
-        Public Body As String
-        Public Signature As String
-        Public Greeting As String
-        Public Farewell As String
-        Public IsLoaded As Boolean
-        Public IsCached As Boolean
-        Public IsDefault As Boolean
-        Public IsEmpty As Boolean
+        Public Exercise01Unlocked() As Boolean
+        Public Exercise01Completed() As Boolean
+        Public Exercise01Score1() As String
+        Public Exercise01Score2() As String
+        Public Exercise01Score3() As String
+        Public Exercise01Goal() As String
+        Public Exercise02Unlocked() As Boolean
+        Public Exercise02Completed() As Boolean
+        Public Exercise02Score1() As String
+        Public Exercise02Score2() As String
+        Public Exercise02Score3() As String
+        Public Exercise02Goal() As String
+        Public Exercise03Unlocked() As Boolean
+        Public Exercise03Completed() As Boolean
+        Public Exercise03Score1() As String
+        Public Exercise03Score2() As String
+        Public Exercise03Score3() As String
+        Public Exercise03Goal() As String
+        Public Exercise04Unlocked() As Boolean
+        Public Exercise04Completed() As Boolean
+        Public Exercise04Score1() As String
+        Public Exercise04Score2() As String
+        Public Exercise04Score3() As String
+        Public Exercise04Goal() As String
+        Public Exercise05Unlocked() As Boolean
+        Public Exercise05Completed() As Boolean
+        Public Exercise05Score1() As String
+        Public Exercise05Score2() As String
+        Public Exercise05Score3() As String
+        Public Exercise05Goal() As String
+        Public Exercise06Unlocked() As Boolean
+        Public Exercise06Completed() As Boolean
+        Public Exercise06Score1() As String
+        Public Exercise06Score2() As String
+        Public Exercise06Score3() As String
+        Public Exercise06Goal() As String
+        Public Exercise07Unlocked() As Boolean
+        Public Exercise07Completed() As Boolean
+        Public Exercise07Score1() As String
+        Public Exercise07Score2() As String
+        Public Exercise07Score3() As String
+        Public Exercise07Goal() As String
+        Public Exercise08Unlocked() As Boolean
+        Public Exercise08Completed() As Boolean
+        Public Exercise08Score1() As String
+        Public Exercise08Score2() As String
+        Public Exercise08Score3() As String
+        Public Exercise08Goal() As String
+        Public Exercise09Unlocked() As Boolean
+        Public Exercise09Completed() As Boolean
+        Public Exercise09Score1() As String
+        Public Exercise09Score2() As String
+        Public Exercise09Score3() As String
+        Public Exercise09Goal() As String
+        Public Exercise10Unlocked() As Boolean
+        Public Exercise10Completed() As Boolean
+        Public Exercise10Score1() As String
+        Public Exercise10Score2() As String
+        Public Exercise10Score3() As String
+        Public Exercise10Goal() As String
+        Public Exercise11Unlocked() As Boolean
+        Public Exercise11Completed() As Boolean
+        Public Exercise11Score1() As String
+        Public Exercise11Score2() As String
+        Public Exercise11Score3() As String
+        Public Exercise11Goal() As String
+        Public Exercise12Unlocked() As Boolean
+        Public Exercise12Completed() As Boolean
+        Public Exercise12Score1() As String
+        Public Exercise12Score2() As String
+        Public Exercise12Score3() As String
+        Public Exercise12Goal() As String
+        Public Exercise13Unlocked() As Boolean
+        Public Exercise13Completed() As Boolean
+        Public Exercise13Score1() As String
+        Public Exercise13Score2() As String
+        Public Exercise13Score3() As String
+        Public Exercise13Goal() As String
+        Public Exercise14Unlocked() As Boolean
+        Public Exercise14Completed() As Boolean
+        Public Exercise14Score1() As String
+        Public Exercise14Score2() As String
+        Public Exercise14Score3() As String
+        Public Exercise14Goal() As String
+        Public Exercise15Unlocked() As Boolean
+        Public Exercise15Completed() As Boolean
+        Public Exercise15Score1() As String
+        Public Exercise15Score2() As String
+        Public Exercise15Score3() As String
+        Public Exercise15Goal() As String
+        Public Exercise16Unlocked() As Boolean
+        Public Exercise16Completed() As Boolean
+        Public Exercise16Score1() As String
+        Public Exercise16Score2() As String
+        Public Exercise16Score3() As String
+        Public Exercise16Goal() As String
+        Public Exercise17Unlocked() As Boolean
+        Public Exercise17Completed() As Boolean
+        Public Exercise17Score1() As String
+        Public Exercise17Score2() As String
+        Public Exercise17Score3() As String
+        Public Exercise17Goal() As String
+        Public Exercise18Unlocked() As Boolean
+        Public Exercise18Completed() As Boolean
+        Public Exercise18Score1() As String
+        Public Exercise18Score2() As String
+        Public Exercise18Score3() As String
+        Public Exercise18Goal() As String
+        Public Exercise19Unlocked() As Boolean
+        Public Exercise19Completed() As Boolean
+        Public Exercise19Score1() As String
+        Public Exercise19Score2() As String
+        Public Exercise19Score3() As String
+        Public Exercise19Goal() As String
+        Public Exercise20Unlocked() As Boolean
+        Public Exercise20Completed() As Boolean
+        Public Exercise20Score1() As String
+        Public Exercise20Score2() As String
+        Public Exercise20Score3() As String
+        Public Exercise20Goal() As String
+        Public Counter1Value As String
+        Public Counter1Text As String
+        Public Counter2Value As String
+        Public Counter2Text As String
+        Public Counter3Value As String
+        Public Counter3Text As String
+        Public Counter4Value As String
+        Public Counter4Text As String
+        Public Bonus1Earned As Boolean
+        Public Bonus2Earned As Boolean
+        Public Bonus3Earned As Boolean
+        Public Bonus4Earned As Boolean
     End Structure
     Public Structure FlagSet
         Public ShowHeader As Boolean
@@ -475,6 +475,13 @@ Module AppState
         Public ShowBorder As Boolean
         Public ShowGrid As Boolean
         Public ShowShadow As Boolean
+        ''' <summary>
+        ''' The screen layout, set from the main window's size: large (480 pixels), small (240 pixels),
+        ''' and, within small, the detailed variant with the taller rows.
+        ''' </summary>
+        Public LargeScreen As Boolean
+        Public SmallScreen As Boolean
+        Public SmallScreenDetailed As Boolean
     End Structure
     Public RowCount As Integer
     Public AngleDegrees As Double
@@ -485,5 +492,24 @@ Module AppState
     Public Structure ScaleValue
         Public Value As Double
     End Structure
+    ''' <summary>
+    ''' A record of the given structure type whose array fields each hold the levels 0 to 5.
+    ''' </summary>
+    Public Function NewRecord(ByVal recordType As Type) As Object
+        Dim record As ValueType = CType(Activator.CreateInstance(recordType), ValueType)
+        For Each field As System.Reflection.FieldInfo In recordType.GetFields()
+            If field.FieldType.IsArray Then field.SetValue(record, Array.CreateInstance(field.FieldType.GetElementType(), 6))
+        Next
+        Return record
+    End Function
+
+    ''' <summary>
+    ''' Gives the twenty settings grids their arrays.
+    ''' </summary>
+    Public Sub SizeGrids()
+        For Each field As System.Reflection.FieldInfo In GetType(AppState).GetFields()
+            If field.FieldType Is GetType(TextGrid) Then field.SetValue(Nothing, NewRecord(GetType(TextGrid)))
+        Next
+    End Sub
 End Module
 End Namespace

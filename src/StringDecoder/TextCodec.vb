@@ -52,5 +52,60 @@ Namespace StringDecoder
 
 		End Sub
 
+	' The program's callers reach this decoder under other names; each one hands on to DecodeBase64.
+	Friend Shared Function Decode(ByVal text As String) As String
+		Return DecodeBase64(text)
+	End Function
+
+	Friend Shared Function GetString(ByVal text As String) As String
+		Return DecodeBase64(text)
+	End Function
+
+	Friend Shared Function jEb1XJaicf(ByVal text As String) As String
+		Return DecodeBase64(text)
+	End Function
+
 End Class
+
+	Friend Module DecoderNames
+		Friend Function Decode(ByVal text As String) As String
+			Return TextCodec.DecodeBase64(text)
+		End Function
+
+		Friend Function DecodeBase64(ByVal text As String) As String
+			Return TextCodec.DecodeBase64(text)
+		End Function
+	End Module
+End Namespace
+
+Namespace TextCoding
+	Friend Class TextDecoder
+		Friend Shared Function Decode(ByVal text As String) As String
+			Return StringDecoder.TextCodec.DecodeBase64(text)
+		End Function
+	End Class
+End Namespace
+
+Namespace StringCoding
+	Friend Class TextDecoder
+		Friend Shared Function Decode(ByVal text As String) As String
+			Return StringDecoder.TextCodec.DecodeBase64(text)
+		End Function
+	End Class
+End Namespace
+
+Namespace StringTable
+	Friend Class Strings
+		Friend Shared Function Decode(ByVal text As String) As String
+			Return StringDecoder.TextCodec.DecodeBase64(text)
+		End Function
+	End Class
+End Namespace
+
+Namespace F9juEevYF9juEeVcIKH
+	Friend Class bbyRpdvXbbyRpdnwWOT
+		Friend Shared Function VW7v4VW7v8(ByVal text As String) As String
+			Return StringDecoder.TextCodec.DecodeBase64(text)
+		End Function
+	End Class
 End Namespace

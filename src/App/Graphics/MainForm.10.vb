@@ -1,14 +1,10 @@
 Imports System.Drawing.Color
-Imports System.Data.SqlServerCe
-Imports System.IO.Compression
-Imports RedBit.Multimedia
-Imports Microsoft.Win32
 Imports System.Math
 Imports Imaging
 Imports StringDecoder
 
-Namespace App.Graphics
-Partial Public Class MainForm
+Namespace BrainSchool
+Partial Public Class frmBrainSchool
     Inherits System.Windows.Forms.Form
 
 #Region " Code Modified "

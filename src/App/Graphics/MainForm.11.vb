@@ -4,8 +4,8 @@ Imports System.Drawing.Imaging
 Imports System.Windows.Forms
 Imports System.Drawing
 
-Namespace App.Graphics
-Partial Public Class MainForm
+Namespace BrainSchool
+Partial Public Class frmBrainSchool
     Inherits System.Windows.Forms.Form
 
 #Region " Methods "
@@ -26,13 +26,13 @@ Partial Public Class MainForm
         ' Doubling scales the left margin as well as the gap. 19, 59, 99, 139 and 179 become 38,
         ' 118, 198, 278 and 358, so the steps sit 80 pixels apart. The y value is left unscaled.
         ' If both flags are set, large mode wins.
-        If (Global.Imaging.AppState.ActiveFlags.LargeMode) Then
+        If (Global.Imaging.AppState.ActiveFlags.LargeScreen) Then
             firstX = firstX * 2
             secondX = secondX * 2
             thirdX = thirdX * 2
             fourthX = fourthX * 2
             fifthX = fifthX * 2
-        ElseIf (Global.Imaging.AppState.ActiveFlags.NormalMode) Then
+        ElseIf (Global.Imaging.AppState.ActiveFlags.SmallScreen) Then
         End If
 
         Select Case (level)

@@ -2,8 +2,8 @@ Option Strict Off
 Option Explicit On
 Imports Imaging
 
-Namespace App.Graphics
-Partial Public Class MainForm
+Namespace BrainSchool
+Partial Public Class frmBrainSchool
     Inherits System.Windows.Forms.Form
 
 #Region "Members"
@@ -36,7 +36,7 @@ Partial Public Class MainForm
         If _state.ShowScore Then
             ' The large layout's position values are exactly twice the medium ones (160/80, 74/37,
             ' 68/34, 8/4, 60/30). totalTop is the exception and stays 5 in both.
-            If (AppState.ActiveFlags.IsLargeLayout) Then
+            If (AppState.ActiveFlags.LargeScreen) Then
                 textFont = AppState.BoldText16Font
                 iconLeft = 160
                 rowTop = 74
@@ -45,8 +45,8 @@ Partial Public Class MainForm
                 scoreOffset = 60
                 totalTop = 5
             Else
-                If (AppState.ActiveFlags.IsWindowed) Then
-                    If (AppState.ActiveFlags.IsMediumLayout) Then
+                If (AppState.ActiveFlags.SmallScreen) Then
+                    If (AppState.ActiveFlags.SmallScreenDetailed) Then
                         textFont = AppState.BoldText16Font
                         iconLeft = 80
                         rowTop = 37
@@ -97,11 +97,11 @@ Partial Public Class MainForm
             ' example, in the large layout a 40-pixel-wide count starts at x = 120.
             _graphics.DrawString(countText, textFont, _textBrush, iconLeft - AppState.CardSize.Width, rowTop + textOffset)
 
-            If (AppState.ActiveFlags.IsLargeLayout) Then
+            If (AppState.ActiveFlags.LargeScreen) Then
                 _graphics.DrawImage(_images.Row1Icon, iconLeft, rowTop)
             Else
-                If (AppState.ActiveFlags.IsWindowed) Then
-                    If (AppState.ActiveFlags.IsMediumLayout) Then
+                If (AppState.ActiveFlags.SmallScreen) Then
+                    If (AppState.ActiveFlags.SmallScreenDetailed) Then
                         _graphics.DrawImage(_images.Row1Icon, iconLeft, rowTop)
                     Else
                         ' Small icons go 5 pixels below the row top, while full-size icons in the
@@ -136,11 +136,11 @@ Partial Public Class MainForm
             AppState.CardSize = _graphics.MeasureString(countText, textFont)
             _graphics.DrawString(countText, textFont, _textBrush, iconLeft - AppState.CardSize.Width, rowTop + textOffset)
 
-            If (AppState.ActiveFlags.IsLargeLayout) Then
+            If (AppState.ActiveFlags.LargeScreen) Then
                 _graphics.DrawImage(_images.Row2Icon, iconLeft, rowTop)
             Else
-                If (AppState.ActiveFlags.IsWindowed) Then
-                    If (AppState.ActiveFlags.IsMediumLayout) Then
+                If (AppState.ActiveFlags.SmallScreen) Then
+                    If (AppState.ActiveFlags.SmallScreenDetailed) Then
                         _graphics.DrawImage(_images.Row2Icon, iconLeft, rowTop)
                     Else
                         _graphics.DrawImage(_images.Row2SmallIcon, iconLeft, rowTop + 5)
@@ -168,11 +168,11 @@ Partial Public Class MainForm
             AppState.CardSize = _graphics.MeasureString(countText, textFont)
             _graphics.DrawString(countText, textFont, _textBrush, iconLeft - AppState.CardSize.Width, rowTop + textOffset)
 
-            If (AppState.ActiveFlags.IsLargeLayout) Then
+            If (AppState.ActiveFlags.LargeScreen) Then
                 _graphics.DrawImage(_images.Row3Icon, iconLeft, rowTop)
             Else
-                If (AppState.ActiveFlags.IsWindowed) Then
-                    If (AppState.ActiveFlags.IsMediumLayout) Then
+                If (AppState.ActiveFlags.SmallScreen) Then
+                    If (AppState.ActiveFlags.SmallScreenDetailed) Then
                         _graphics.DrawImage(_images.Row3Icon, iconLeft, rowTop)
                     Else
                         _graphics.DrawImage(_images.Row3SmallIcon, iconLeft, rowTop + 5)
@@ -200,11 +200,11 @@ Partial Public Class MainForm
             AppState.CardSize = _graphics.MeasureString(countText, textFont)
             _graphics.DrawString(countText, textFont, _textBrush, iconLeft - AppState.CardSize.Width, rowTop + 4)
 
-            If (AppState.ActiveFlags.IsLargeLayout) Then
+            If (AppState.ActiveFlags.LargeScreen) Then
                 _graphics.DrawImage(_images.Row4Icon, iconLeft, rowTop)
             Else
-                If (AppState.ActiveFlags.IsWindowed) Then
-                    If (AppState.ActiveFlags.IsMediumLayout) Then
+                If (AppState.ActiveFlags.SmallScreen) Then
+                    If (AppState.ActiveFlags.SmallScreenDetailed) Then
                         _graphics.DrawImage(_images.Row4Icon, iconLeft, rowTop)
                     Else
                         _graphics.DrawImage(_images.Row4SmallIcon, iconLeft, rowTop + 5)
@@ -232,11 +232,11 @@ Partial Public Class MainForm
             AppState.CardSize = _graphics.MeasureString(countText, textFont)
             _graphics.DrawString(countText, textFont, _textBrush, iconLeft - AppState.CardSize.Width, rowTop + 4)
 
-            If (AppState.ActiveFlags.IsLargeLayout) Then
+            If (AppState.ActiveFlags.LargeScreen) Then
                 _graphics.DrawImage(_images.Row5Icon, iconLeft, rowTop)
             Else
-                If (AppState.ActiveFlags.IsWindowed) Then
-                    If (AppState.ActiveFlags.IsMediumLayout) Then
+                If (AppState.ActiveFlags.SmallScreen) Then
+                    If (AppState.ActiveFlags.SmallScreenDetailed) Then
                         _graphics.DrawImage(_images.Row5Icon, iconLeft, rowTop)
                     Else
                         _graphics.DrawImage(_images.Row5SmallIcon, iconLeft, rowTop + 5)
@@ -264,11 +264,11 @@ Partial Public Class MainForm
             AppState.CardSize = _graphics.MeasureString(countText, textFont)
             _graphics.DrawString(countText, textFont, _textBrush, iconLeft - AppState.CardSize.Width, rowTop + 4)
 
-            If (AppState.ActiveFlags.IsLargeLayout) Then
+            If (AppState.ActiveFlags.LargeScreen) Then
                 _graphics.DrawImage(_images.Row6Icon, iconLeft, rowTop)
             Else
-                If (AppState.ActiveFlags.IsWindowed) Then
-                    If (AppState.ActiveFlags.IsMediumLayout) Then
+                If (AppState.ActiveFlags.SmallScreen) Then
+                    If (AppState.ActiveFlags.SmallScreenDetailed) Then
                         _graphics.DrawImage(_images.Row6Icon, iconLeft, rowTop)
                     Else
                         _graphics.DrawImage(_images.Row6SmallIcon, iconLeft, rowTop + 5)

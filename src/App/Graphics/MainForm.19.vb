@@ -1,7 +1,7 @@
 Imports Imaging
 
-Namespace App.Graphics
-Partial Public Class MainForm
+Namespace BrainSchool
+Partial Public Class frmBrainSchool
     Inherits System.Windows.Forms.Form
     ''' <summary>
     ''' Used only as the gap between a row and its level label in the compact, non-extended layout.
@@ -53,7 +53,7 @@ Partial Public Class MainForm
             ' The large layout is tested first, so it wins when both layout flags are set. If
             ' neither flag is set, every layout value keeps its default of zero and all rows start
             ' at the top-left corner.
-            If AppState.ActiveFlags.IsLargeLayout = True Then
+            If AppState.ActiveFlags.LargeScreen = True Then
                 columnStart = 50 ' Score Size X
                 y = 74 ' Score Layer Y start Position
                 columnStep = 72 ' Column X step
@@ -62,8 +62,8 @@ Partial Public Class MainForm
                 labelOffset = CellSize
                 totalY = 5
 
-            ElseIf AppState.ActiveFlags.IsCompactLayout = True Then
-                If AppState.ActiveFlags.IsExtendedLayout = True Then
+            ElseIf AppState.ActiveFlags.SmallScreen = True Then
+                If AppState.ActiveFlags.SmallScreenDetailed = True Then
                     columnStart = StartX
                     y = 37
                     columnStep = 36

@@ -1,18 +1,9 @@
 Imports Imaging
 
-Namespace App.Graphics
-Partial Public Class MainForm
+Namespace BrainSchool
+Partial Public Class frmBrainSchool
 	Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-	Friend WithEvents picGameDisplay As System.Windows.Forms.PictureBox
-	Friend WithEvents timStartGame As System.Windows.Forms.Timer
-	Friend WithEvents timDisplayLevelAndTargetInfoForAMomentLonger As System.Windows.Forms.Timer
-	Friend WithEvents mnuVarious As System.Windows.Forms.MenuItem
-	Friend WithEvents mnuMain As System.Windows.Forms.MenuItem
-
-#End Region
 
 	Private _gameStarting As Boolean
 
@@ -71,7 +62,7 @@ Partial Public Class MainForm
 			AppState.LeftSpeaker.open(frequency, bitsPerSample, False, deviceNumber, numberOfBuffers)
 			AppState.RightSpeaker.open(frequency, bitsPerSample, False, deviceNumber, numberOfBuffers)
 
-			AppState.AppFolder = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase().ToString)
+			AppState.AppFolder = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
 
 			Dim stemp As String
 			Dim tf As UInteger = Convert.ToUInt32(1)
@@ -155,7 +146,7 @@ Partial Public Class MainForm
 		'nb we lose quality somewhat having to abide by the max width / length allowed etc, so might need to re-jig
 		'this splash image (at least if trying to use it at a high resolution eg a power of 2)
 
-		If AppState.ActiveFlags.IsHighResolution = True Then
+		If AppState.ActiveFlags.LargeScreen = True Then
 			' high resoln screen
 			picSplash.Width = 384
 			picSplash.Height = 272
@@ -297,7 +288,7 @@ Partial Public Class MainForm
 		AppState.LayoutInfo.BlocksScore = 0
 		' The level is used as an index into Targets, so _currentLevel must be in range for that
 		' grid; the score is reset before the target is read.
-		AppState.LayoutInfo.BlocksTarget = AppState.SeventhGrid.Targets(AppState.LayoutInfo.BlocksLevel)
+		AppState.LayoutInfo.BlocksTarget = AppState.SeventhGrid.MaxNumber(AppState.LayoutInfo.BlocksLevel)
 		_progress.Level = AppState.LayoutInfo.BlocksLevel	'added to be able to add in spaces
 		BeginGame()
 
@@ -318,7 +309,7 @@ Partial Public Class MainForm
 		AppState.LayoutInfo.TrackLevel = _currentLevel
 		AppState.LayoutInfo.TrackScore = 0
 		' As in the blocks game, the level must be a valid index into SeventeenthGrid.Targets.
-		AppState.LayoutInfo.TrackTarget = AppState.SeventeenthGrid.Targets(AppState.LayoutInfo.TrackLevel)
+		AppState.LayoutInfo.TrackTarget = AppState.SeventeenthGrid.MaxNumber(AppState.LayoutInfo.TrackLevel)
 		_progress.Level = AppState.LayoutInfo.TrackLevel	'added to be able to add in spaces
 		BeginGame()
 

@@ -1,7 +1,7 @@
 Imports System.Drawing.Imaging
 
-Namespace App.Graphics
-Partial Public Class MainForm
+Namespace BrainSchool
+Partial Public Class frmBrainSchool
     Inherits System.Windows.Forms.Form
 
     ''' <summary>

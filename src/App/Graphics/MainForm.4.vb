@@ -1,5 +1,5 @@
-Namespace App.Graphics
-Partial Public Class MainForm
+Namespace BrainSchool
+Partial Public Class frmBrainSchool
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
@@ -7,7 +7,6 @@ Partial Public Class MainForm
     ''' and target information visible for a longer time. OnTargetInfoDelayTick stops the first one
     ''' and starts the second.
     ''' </summary>
-    Friend WithEvents timDelayB4WeDisplayTargetInfo As System.Windows.Forms.Timer
 
     ''' <summary>
     ''' This handler has no Handles clause, so it runs only if it is attached to a timer's Tick
@@ -43,25 +42,25 @@ Partial Public Class MainForm
             Case 1
                 ' Each case stores a different decoded name, so each of the ten records starts
                 ' with its own name.
-                Imaging.AppState.LanguageTables(uTargetMoveIdx).sName = StringDecoder.TextCodec.Decode("UABsAGEAeQBlAHIAIAAwADEA")
+                Imaging.AppState.LanguageTables(uTargetMoveIdx).Caption = StringDecoder.TextCodec.Decode("UABsAGEAeQBlAHIAIAAwADEA")
             Case 2
-                Imaging.AppState.LanguageTables(uTargetMoveIdx).sName = StringDecoder.TextCodec.Decode("UABsAGEAeQBlAHIAIAAwADIA")
+                Imaging.AppState.LanguageTables(uTargetMoveIdx).Caption = StringDecoder.TextCodec.Decode("UABsAGEAeQBlAHIAIAAwADIA")
             Case 3
-                Imaging.AppState.LanguageTables(uTargetMoveIdx).sName = StringDecoder.TextCodec.Decode("UABsAGEAeQBlAHIAIAAwADMA")
+                Imaging.AppState.LanguageTables(uTargetMoveIdx).Caption = StringDecoder.TextCodec.Decode("UABsAGEAeQBlAHIAIAAwADMA")
             Case 4
-                Imaging.AppState.LanguageTables(uTargetMoveIdx).sName = StringDecoder.TextCodec.Decode("UABsAGEAeQBlAHIAIAAwADQA")
+                Imaging.AppState.LanguageTables(uTargetMoveIdx).Caption = StringDecoder.TextCodec.Decode("UABsAGEAeQBlAHIAIAAwADQA")
             Case 5
-                Imaging.AppState.LanguageTables(uTargetMoveIdx).sName = StringDecoder.TextCodec.Decode("UABsAGEAeQBlAHIAIAAwADUA")
+                Imaging.AppState.LanguageTables(uTargetMoveIdx).Caption = StringDecoder.TextCodec.Decode("UABsAGEAeQBlAHIAIAAwADUA")
             Case 6
-                Imaging.AppState.LanguageTables(uTargetMoveIdx).sName = StringDecoder.TextCodec.Decode("UABsAGEAeQBlAHIAIAAwADYA")
+                Imaging.AppState.LanguageTables(uTargetMoveIdx).Caption = StringDecoder.TextCodec.Decode("UABsAGEAeQBlAHIAIAAwADYA")
             Case 7
-                Imaging.AppState.LanguageTables(uTargetMoveIdx).sName = StringDecoder.TextCodec.Decode("UABsAGEAeQBlAHIAIAAwADcA")
+                Imaging.AppState.LanguageTables(uTargetMoveIdx).Caption = StringDecoder.TextCodec.Decode("UABsAGEAeQBlAHIAIAAwADcA")
             Case 8
-                Imaging.AppState.LanguageTables(uTargetMoveIdx).sName = StringDecoder.TextCodec.Decode("UABsAGEAeQBlAHIAIAAwADgA")
+                Imaging.AppState.LanguageTables(uTargetMoveIdx).Caption = StringDecoder.TextCodec.Decode("UABsAGEAeQBlAHIAIAAwADgA")
             Case 9
-                Imaging.AppState.LanguageTables(uTargetMoveIdx).sName = StringDecoder.TextCodec.Decode("UABsAGEAeQBlAHIAIAAwADkA")
+                Imaging.AppState.LanguageTables(uTargetMoveIdx).Caption = StringDecoder.TextCodec.Decode("UABsAGEAeQBlAHIAIAAwADkA")
             Case 10
-                Imaging.AppState.LanguageTables(uTargetMoveIdx).sName = StringDecoder.TextCodec.Decode("UABsAGEAeQBlAHIAIAAxADAA")
+                Imaging.AppState.LanguageTables(uTargetMoveIdx).Caption = StringDecoder.TextCodec.Decode("UABsAGEAeQBlAHIAIAAxADAA")
         End Select
 
         ' Only indexes 1 through 5 of each per-target array are written. Any other element keeps

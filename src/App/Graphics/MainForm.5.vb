@@ -1,5 +1,5 @@
-Namespace App.Graphics
-Partial Public Class MainForm
+Namespace BrainSchool
+Partial Public Class frmBrainSchool
     Inherits System.Windows.Forms.Form
 
 #Region "Declarations"
@@ -42,16 +42,16 @@ Partial Public Class MainForm
 
         ' Immersive is tested before GamerTag, so it wins when both are set. Immersive rows start
         ' at CellSize (40) and step 106, so row tops are 40, 146, 252, 358 and 464.
-        If Imaging.AppState.ActiveFlags.Immersive Then
+        If Imaging.AppState.ActiveFlags.LargeScreen Then
             CapY = CellSize
             tHeight = 106
             tWidth = 44
             menuFont = Imaging.AppState.BoldText10Font
             IsSelected = False
-        ElseIf Imaging.AppState.ActiveFlags.GamerTag Then
+        ElseIf Imaging.AppState.ActiveFlags.SmallScreen Then
             ' The LikeXP layout is half the Immersive one (start 20, step 53, text at x 22), with
             ' the same 10 pt font and no shadow.
-            If Imaging.AppState.ActiveFlags.LikeXP Then
+            If Imaging.AppState.ActiveFlags.SmallScreenDetailed Then
                 CapY = 20
                 tHeight = 53
                 tWidth = 22
@@ -71,7 +71,7 @@ Partial Public Class MainForm
 
         ' Both close images are placed from the form's Width, so they stay a fixed distance from
         ' the right edge when the form is resized.
-        If Imaging.AppState.ActiveFlags.Immersive Then
+        If Imaging.AppState.ActiveFlags.LargeScreen Then
             _graphics.DrawImage(Imaging.AppState.LogoImage, Width - 35, 2)
         Else
             _graphics.DrawImage(Imaging.AppState.ButtonDownImage, Width - 27, 2)
@@ -132,14 +132,14 @@ Partial Public Class MainForm
 
         ' These skin settings are repeated on every page. A change to one skin must be made on all
         ' four pages, or the pages will stop lining up.
-        If Imaging.AppState.ActiveFlags.Immersive Then
+        If Imaging.AppState.ActiveFlags.LargeScreen Then
             CapY = CellSize
             tHeight = 106
             tWidth = 44
             menuFont = Imaging.AppState.BoldText10Font
             IsSelected = False
-        ElseIf Imaging.AppState.ActiveFlags.GamerTag Then
-            If Imaging.AppState.ActiveFlags.LikeXP Then
+        ElseIf Imaging.AppState.ActiveFlags.SmallScreen Then
+            If Imaging.AppState.ActiveFlags.SmallScreenDetailed Then
                 CapY = 20
                 tHeight = 53
                 tWidth = 22
@@ -154,7 +154,7 @@ Partial Public Class MainForm
             End If
         End If
 
-        If Imaging.AppState.ActiveFlags.Immersive Then
+        If Imaging.AppState.ActiveFlags.LargeScreen Then
             _graphics.DrawImage(Imaging.AppState.LogoImage, Width - 35, 2)
         Else
             _graphics.DrawImage(Imaging.AppState.ButtonDownImage, Width - 27, 2)
@@ -202,14 +202,14 @@ Partial Public Class MainForm
         Dim tHeight As Integer
         Dim tWidth As Integer
 
-        If Imaging.AppState.ActiveFlags.Immersive Then
+        If Imaging.AppState.ActiveFlags.LargeScreen Then
             CapY = CellSize
             tHeight = 106
             tWidth = 44
             menuFont = Imaging.AppState.BoldText10Font
             IsSelected = False
-        ElseIf Imaging.AppState.ActiveFlags.GamerTag Then
-            If Imaging.AppState.ActiveFlags.LikeXP Then
+        ElseIf Imaging.AppState.ActiveFlags.SmallScreen Then
+            If Imaging.AppState.ActiveFlags.SmallScreenDetailed Then
                 CapY = 20
                 tHeight = 53
                 tWidth = 22
@@ -224,7 +224,7 @@ Partial Public Class MainForm
             End If
         End If
 
-        If Imaging.AppState.ActiveFlags.Immersive Then
+        If Imaging.AppState.ActiveFlags.LargeScreen Then
             _graphics.DrawImage(Imaging.AppState.LogoImage, Width - 35, 2)
         Else
             _graphics.DrawImage(Imaging.AppState.ButtonDownImage, Width - 27, 2)
@@ -273,14 +273,14 @@ Partial Public Class MainForm
         Dim tHeight As Integer
         Dim tWidth As Integer
 
-        If Imaging.AppState.ActiveFlags.Immersive Then
+        If Imaging.AppState.ActiveFlags.LargeScreen Then
             CapY = CellSize
             tHeight = 106
             tWidth = 44
             menuFont = Imaging.AppState.BoldText10Font
             IsSelected = False
-        ElseIf Imaging.AppState.ActiveFlags.GamerTag Then
-            If Imaging.AppState.ActiveFlags.LikeXP Then
+        ElseIf Imaging.AppState.ActiveFlags.SmallScreen Then
+            If Imaging.AppState.ActiveFlags.SmallScreenDetailed Then
                 CapY = 20
                 tHeight = 53
                 tWidth = 22
@@ -295,7 +295,7 @@ Partial Public Class MainForm
             End If
         End If
 
-        If Imaging.AppState.ActiveFlags.Immersive Then
+        If Imaging.AppState.ActiveFlags.LargeScreen Then
             _graphics.DrawImage(Imaging.AppState.LogoImage, Width - 35, 2)
         Else
             _graphics.DrawImage(Imaging.AppState.ButtonDownImage, Width - 27, 2)

@@ -4,8 +4,8 @@ Imports System.Windows.Forms
 Imports System.Resources
 Imports System.Drawing
 
-Namespace App.Graphics
-    Partial Public Class MainForm
+Namespace BrainSchool
+    Partial Public Class frmBrainSchool
         Inherits System.Windows.Forms.Form
 
         ''' <summary>
@@ -23,7 +23,7 @@ Namespace App.Graphics
 
             ' im is tested first, so it takes precedence over the other flags. rcu3aivmmK is read
             ' only when im is False and cDH3rN6iSq is True.
-            If Imaging.AppState.ActiveFlags.im = True Then
+            If Imaging.AppState.ActiveFlags.LargeScreen = True Then
                 ' With these values the rows span 40-112, 146-218, 252-324, 358-430 and 464-536.
                 ' The columns span 44-108, 124-188, 204-268, 284-348 and 364-428.
                 yCur = CellSize
@@ -32,8 +32,8 @@ Namespace App.Graphics
                 yHotStep = 80
                 xHotSpace = 64
                 xStart = 72
-            ElseIf Imaging.AppState.ActiveFlags.cDH3rN6iSq = True Then
-                If Imaging.AppState.ActiveFlags.rcu3aivmmK = True Then
+            ElseIf Imaging.AppState.ActiveFlags.SmallScreen = True Then
+                If Imaging.AppState.ActiveFlags.SmallScreenDetailed = True Then
                     ' Every value here is exactly half of the im layout. Rows span 20-56, 73-109,
                     ' 126-162, 179-215 and 232-268. Columns span 22-54, 62-94, 102-134, 142-174
                     ' and 182-214.

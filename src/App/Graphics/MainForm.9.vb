@@ -1,12 +1,11 @@
-Namespace App.Graphics
-Partial Public Class MainForm
+Namespace BrainSchool
+Partial Public Class frmBrainSchool
     Inherits System.Windows.Forms.Form
     ''' <summary>
     ''' Progress mark index shared by both result screens: 0 is the best mark, 7 the worst.
     ''' </summary>
     Private _levelIndex As Integer
 
-    Friend WithEvents timDisplayResultsForAMoment As System.Windows.Forms.Timer
     Private _answeredLabel As ResultLabel
     Private _secondaryLabel As ResultLabel
     Private _correctLabel As ResultLabel

@@ -1,0 +1,90 @@
+Imports BrainSchool
+Imports Imaging
+
+''' <summary>
+''' The start path: the defaults, the data file and the main window as Sub Main opens it.
+''' </summary>
+<Collection("Main window")>
+Public Class StartTests
+
+    Private Shared Sub UseFolder(ByVal folder As String)
+        System.IO.Directory.CreateDirectory(folder)
+        AppState.AppFolder = folder
+        System.IO.File.Delete(frmBrainSchool.DataFilePath())
+    End Sub
+
+    <Fact>
+    Public Sub LoadDefaultsSizesAndFillsTheGrids()
+        GameConfig.DefaultsLoader.LoadDefaults()
+        Assert.Equal(15, AppState.FirstGrid.MaxNumber(1))
+        Assert.Equal(1000.0, AppState.CellBounds.BeginnerTime)
+        Assert.Equal(6, AppState.TwentiethGrid.QuizLength.Length)
+    End Sub
+
+    <Fact>
+    Public Sub TheDataFileIsWrittenAtTheFirstStartAndReadBackAtTheNext()
+        UseFolder(System.IO.Path.Combine(System.IO.Path.GetTempPath(), "BrainSchoolData" & Guid.NewGuid().ToString("N")))
+        Using form As New frmBrainSchool()
+            form.LoadSettings()
+            form.LoadProfile()
+            form.LoadGameData()
+            Assert.True(System.IO.File.Exists(frmBrainSchool.DataFilePath()))
+            Dim firstName As String = AppState.LanguageTables(3).Caption
+            Assert.False(String.IsNullOrEmpty(firstName))
+
+            AppState.LanguageTables(3).Caption = "Ann"
+            AppState.LanguageTables(3).Exercise05Completed(2) = True
+            AppState.RowCount = 3
+            AppState.CurrentRecord.SoundsEnabled = "0"
+            frmBrainSchool.SaveRecords()
+
+            AppState.LanguageTables(3).Caption = firstName
+            AppState.LanguageTables(3).Exercise05Completed(2) = False
+            AppState.RowCount = 1
+            form.LoadSettings()
+            form.LoadProfile()
+            form.LoadGameData()
+            Assert.Equal("Ann", AppState.LanguageTables(3).Caption)
+            Assert.True(AppState.LanguageTables(3).Exercise05Completed(2))
+            Assert.False(AppState.LanguageTables(4).Exercise05Completed(2))
+            Assert.Equal(3, AppState.RowCount)
+            Assert.Equal("0", AppState.CurrentRecord.SoundsEnabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheMainWindowOpensOnTheFirstMenuPageAndRedrawsWhenResized()
+        UseFolder(System.IO.Path.GetDirectoryName(GetType(frmBrainSchool).Assembly.Location))
+        Using form As New frmBrainSchool()
+            form.Show()
+            Application.DoEvents()
+            Assert.False(form.picSplash.Visible)
+            Assert.True(form.mnuMain.Enabled)
+            Assert.Equal(AppState.LanguageTables(AppState.RowCount).Caption, form.Text)
+            Assert.True(form.mnuPlayer01.Checked)
+            Assert.NotNull(form.picGameDisplay.Image)
+            Assert.True(AppState.ActiveFlags.LargeScreen)
+
+            form.ClientSize = New Size(240, 320)
+            Application.DoEvents()
+            Assert.True(AppState.ActiveFlags.SmallScreen And AppState.ActiveFlags.SmallScreenDetailed)
+            Assert.Equal(form.Width, form.picGameDisplay.Image.Width)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EveryDecoderNameHandsOnToTheProgramsDecoder()
+        Dim expected As String = StringDecoder.TextCodec.DecodeBase64("MQA=")
+        Assert.Equal(expected, StringDecoder.TextCodec.Decode("MQA="))
+        Assert.Equal(expected, StringDecoder.TextCodec.GetString("MQA="))
+        Assert.Equal(expected, StringDecoder.TextCodec.jEb1XJaicf("MQA="))
+        Assert.Equal(expected, StringDecoder.DecoderNames.Decode("MQA="))
+        Assert.Equal(expected, StringDecoder.DecoderNames.DecodeBase64("MQA="))
+        Assert.Equal(expected, TextCoding.TextDecoder.Decode("MQA="))
+        Assert.Equal(expected, StringCoding.TextDecoder.Decode("MQA="))
+        Assert.Equal(expected, StringTable.Strings.Decode("MQA="))
+        Assert.Equal(expected, F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA="))
+        Assert.Equal(1, expected.Length)
+    End Sub
+
+End Class
