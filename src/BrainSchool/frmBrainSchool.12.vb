@@ -42,7 +42,7 @@ Partial Public Class frmBrainSchool
 
         ' Cleared before the Select, so it is False after every call, whichever branch runs and
         ' whether or not a game starts.
-        LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.WdaprWdaNd.Y4VrzY4VWk = False
+        _gameStarting = False
 
         ' Each case compares against a string returned by VW7v4VW7v8. Under the default Option
         ' Compare Binary, the match is case-sensitive and exact, so gameName must match that value
@@ -52,7 +52,7 @@ Partial Public Class frmBrainSchool
 
                 ' The unlock check comes first. A level that fails it goes to LjFHGLjFoL even when
                 ' tk is False, so di is reached only for levels that are already unlocked.
-                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).TYJtPTYJbg(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise01Unlocked(aouIvaouNq) Then
 
                     ' In this case and the next four, levels of 1 or less skip the tk test and
                     ' launch after the unlock check alone. That includes 0 and negative values,
@@ -68,9 +68,9 @@ Partial Public Class frmBrainSchool
                         ' The sound plays only when this setting equals the value from VW7v4VW7v8.
                         ' Any other value, including an empty string, starts the game silently.
                         ' The sound starts before the launch call, never after a refusal.
-                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
 
-                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
 
 
@@ -86,16 +86,16 @@ Partial Public Class frmBrainSchool
 
             Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("SABlAGEAdgBpAGUAcwB0AA==")
 
-                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).LdatVLdaY4(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise02Unlocked(aouIvaouNq) Then
 
                     If aouIvaouNq > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
 
-                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
 
-                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
 
 
@@ -108,16 +108,16 @@ Partial Public Class frmBrainSchool
 
             Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwBoAGEAcABlAE0AYQB0AGgAcwA=")
 
-                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).uh(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise05Unlocked(aouIvaouNq) Then
 
                     If aouIvaouNq > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
 
-                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
 
-                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
 
 
@@ -130,16 +130,16 @@ Partial Public Class frmBrainSchool
 
 
             Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA=")
-                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).ub(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise04Unlocked(aouIvaouNq) Then
 
                     If aouIvaouNq > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
 
-                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
 
-                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
 
 
@@ -151,16 +151,16 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwBpAG0AcABsAGUAUwB1AG0AcwA=")
-                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).lYesRlYeSy(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise03Unlocked(aouIvaouNq) Then
 
                     If aouIvaouNq > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
 
-                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
 
-                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
 
 
@@ -172,7 +172,7 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("QgBsAG8AYwBrAHMA")
-                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).WU4srWU4NC(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise07Unlocked(aouIvaouNq) Then
 
                     ' From this case on, the tk test has no level condition. A False tk sends
                     ' every level, level 1 included, to di. The first five cases are the only ones
@@ -182,15 +182,15 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
 
-                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
 
 
                         ' As in the cases above, the launch method is the last step. Moving it
                         ' before the sound call would reverse the order the player hears and sees.
-                        OKkD4OKkiT()
+                        StartLevelByIndex()
                     End If
                 Else
 
@@ -198,16 +198,16 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("SwBhAGsAdQByAG8A")
-                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).KyhsxKyhT3(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise18Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
 
-                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
 
-                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
 
 
@@ -219,16 +219,16 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("TQBhAHoAZQBDAHIAYQB6AGUA")
-                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).BOlsfBOlwY(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise20Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
 
-                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
 
-                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
 
 
@@ -240,16 +240,16 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA==")
-                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).Z8NsXZ8NXV(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise14Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
 
-                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
 
-                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
 
 
@@ -261,16 +261,16 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("VAB3AGkAbgBzAA==")
-                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).c74slc74aH(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise09Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
 
-                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
 
-                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
 
 
@@ -282,16 +282,16 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UABhAHAAZQByAFAAdQB6AHoAbABlAA==")
-                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).RHItdRHIxb(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise10Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
 
-                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
 
-                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
 
 
@@ -303,16 +303,16 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA")
-                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).ANKuHANKmq(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise17Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
 
-                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
 
-                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
 
 
@@ -324,20 +324,20 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwBjAGgAbwBvAGwAVAByAGkAcAA=")
-                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).JjHtjJjHbJ(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise11Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
 
-                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
 
-                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
 
 
-                        Wc9D5Wc9nX()
+                        StartTrackGame()
                     End If
                 Else
 
@@ -345,16 +345,16 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA")
-                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).Ld4uBLd4Yj(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise16Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
 
-                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
 
-                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
 
 
@@ -366,16 +366,16 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwB1AEQAbwBrAHUA")
-                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).suKtDsuKHa(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise19Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
 
-                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
 
-                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
 
 
@@ -387,16 +387,16 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("VABUAGEAYgBsAGUAcwA=")
-                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).I9xs3I9xtk(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise06Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
 
-                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
 
-                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
 
 
@@ -408,16 +408,16 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA=")
-                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).vVFt7vVFYM(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise08Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
 
-                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
 
-                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
 
 
@@ -429,20 +429,20 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("VwBvAHIAZABzAHcAbwByAHQAaAA=")
-                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).SxctJSxcPN(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise15Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
 
-                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
 
-                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
 
 
-                        rNND3rNNZM()
+                        StartWorldGame()
                     End If
                 Else
 
@@ -450,16 +450,16 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwB5AGwAbABhAGIAbABlAHMA")
-                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).NE9tvNE95K(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise13Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
 
-                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
 
-                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
 
 
@@ -475,16 +475,16 @@ Partial Public Class frmBrainSchool
                 ' game means adding a case with its own check and launch method, and choosing
                 ' between the level-limited tk rule of the first five cases and the all-levels
                 ' rule used here.
-                If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.nLnqUnLnTf(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.Q8uqVQ8uqU).uJrtpuJrDG(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise12Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
 
-                        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
 
-                            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.BgCpRBgCa5)
+                            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
 
 

@@ -169,7 +169,7 @@ Partial Public Class frmBrainSchool
     End Sub
 
     Private Sub PrepareLevel()
-        _currentLevel = 1
+        aouIvaouNq = 1
         _progress.Level = 1
     End Sub
 

@@ -2,7 +2,7 @@ Imports System.Drawing.Imaging
 
 Namespace BrainSchool
 Partial Public Class frmKakuro
-    Inherits Form
+    Inherits GameForm(Of frmKakuro)
 
 #Region " Variables etc "
 

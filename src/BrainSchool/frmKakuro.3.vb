@@ -1,6 +1,6 @@
 Namespace BrainSchool
 Partial Public Class frmKakuro
-    Inherits System.Windows.Forms.Form
+    Inherits GameForm(Of frmKakuro)
 
     Private EKkOvEKkNH(,) As Image
     Private VmNQJVmNUf As Image

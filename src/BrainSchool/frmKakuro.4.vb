@@ -1,6 +1,6 @@
 Namespace BrainSchool
 Partial Public Class frmKakuro
-    Inherits System.Windows.Forms.Form
+    Inherits GameForm(Of frmKakuro)
 
     Friend WithEvents timRandom As System.Windows.Forms.Timer
 

@@ -1,6 +1,6 @@
 Namespace BrainSchool
 Partial Public Class frmKakuro
-    Inherits System.Windows.Forms.Form
+    Inherits GameForm(Of frmKakuro)
 
     Private ClearAttributes As System.Drawing.Imaging.ImageAttributes
     Private m_NotesGraphics As Image

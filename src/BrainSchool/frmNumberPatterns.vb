@@ -1,6 +1,6 @@
 Namespace BrainSchool
 Partial Public Class frmNumberPatterns
-    Inherits System.Windows.Forms.Form
+    Inherits GameForm(Of frmNumberPatterns)
 
     ''' <summary>
     ''' Fills MyPattern(pos) with a random pattern for the current user's level: shown terms go to

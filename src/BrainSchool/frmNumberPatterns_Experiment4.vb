@@ -1,6 +1,6 @@
 Namespace BrainSchool
 Partial Public Class frmNumberPatterns
-    Inherits System.Windows.Forms.Form
+    Inherits GameForm(Of frmNumberPatterns)
 
     ''' <summary>
     ''' A value type: assignment copies both fields, and unset strings are Nothing.

@@ -1,6 +1,6 @@
 Namespace BrainSchool
 Partial Public Class frmRomanHistory
-    Inherits System.Windows.Forms.Form
+    Inherits GameForm(Of frmRomanHistory)
 
     ''' <summary>
     ''' A default instance has Flag False and Text Nothing.

@@ -7,7 +7,7 @@ Partial Public Class frmBrainSchool
 
 	Private _gameStarting As Boolean
 
-	Private _currentLevel As Integer, _selectedIndex As Integer
+	Private _selectedIndex As Integer
 	''' <summary>
 	''' The splash stream is kept in a field because a GDI+ Bitmap built from a stream needs that
 	''' stream open for the bitmap's whole life.
@@ -266,7 +266,7 @@ Partial Public Class frmBrainSchool
 		ClearGameDisplay()
 		AppState.LayoutInfo.GameName = StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA=")
 
-		AppState.LayoutInfo.WorldLevel = _currentLevel
+		AppState.LayoutInfo.WorldLevel = aouIvaouNq
 		' _progress.Level is set before BeginGame runs, so the game starts with the chosen level.
 		_progress.Level = AppState.LayoutInfo.WorldLevel	'added to be able to add in spaces
 		BeginGame()
@@ -284,9 +284,9 @@ Partial Public Class frmBrainSchool
 		ClearGameDisplay()
 		AppState.LayoutInfo.GameName = StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA")
 
-		AppState.LayoutInfo.BlocksLevel = _currentLevel
+		AppState.LayoutInfo.BlocksLevel = aouIvaouNq
 		AppState.LayoutInfo.BlocksScore = 0
-		' The level is used as an index into Targets, so _currentLevel must be in range for that
+		' The level is used as an index into Targets, so aouIvaouNq must be in range for that
 		' grid; the score is reset before the target is read.
 		AppState.LayoutInfo.BlocksTarget = AppState.SeventhGrid.MaxNumber(AppState.LayoutInfo.BlocksLevel)
 		_progress.Level = AppState.LayoutInfo.BlocksLevel	'added to be able to add in spaces
@@ -306,7 +306,7 @@ Partial Public Class frmBrainSchool
 		ClearGameDisplay()
 		AppState.LayoutInfo.GameName = StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA=")
 
-		AppState.LayoutInfo.TrackLevel = _currentLevel
+		AppState.LayoutInfo.TrackLevel = aouIvaouNq
 		AppState.LayoutInfo.TrackScore = 0
 		' As in the blocks game, the level must be a valid index into SeventeenthGrid.Targets.
 		AppState.LayoutInfo.TrackTarget = AppState.SeventeenthGrid.MaxNumber(AppState.LayoutInfo.TrackLevel)

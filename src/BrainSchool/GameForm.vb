@@ -1,0 +1,44 @@
+Namespace BrainSchool
+    ''' <summary>
+    ''' A game's own form. DefInstance is its one open instance, made anew once the last one has been
+    ''' closed; a game that closes before it is completed is aborted.
+    ''' </summary>
+    Public Class GameForm(Of TForm As {GameForm(Of TForm), New})
+        Inherits System.Windows.Forms.Form
+
+        Private Shared mInstance As TForm
+
+        Public Shared Property DefInstance() As TForm
+            Get
+                If mInstance Is Nothing OrElse mInstance.IsDisposed Then mInstance = New TForm()
+                Return mInstance
+            End Get
+            Set(ByVal value As TForm)
+                mInstance = value
+            End Set
+        End Property
+
+        Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
+            If Not Imaging.AppState.LayoutInfo.Completed Then Imaging.AppState.LayoutInfo.Aborted = True
+            MyBase.OnFormClosed(e)
+        End Sub
+    End Class
+
+    ' The games of which the tree holds no code: each is its plain form.
+    Public Class frmSimpleSums : Inherits GameForm(Of frmSimpleSums) : End Class
+    Public Class frmShapeMaths : Inherits GameForm(Of frmShapeMaths) : End Class
+    Public Class frmTTables : Inherits GameForm(Of frmTTables) : End Class
+    Public Class frmMaze : Inherits GameForm(Of frmMaze) : End Class
+    Public Class frmMagicHats : Inherits GameForm(Of frmMagicHats) : End Class
+    Public Class frmTwins : Inherits GameForm(Of frmTwins) : End Class
+    Public Class frmPlasticPuzzle : Inherits GameForm(Of frmPlasticPuzzle) : End Class
+    Public Class frmWordsworth : Inherits GameForm(Of frmWordsworth) : End Class
+    Public Class frmBlocks : Inherits GameForm(Of frmBlocks) : End Class
+    Public Class frmHeaviest : Inherits GameForm(Of frmHeaviest) : End Class
+    Public Class frmPaperPuzzle : Inherits GameForm(Of frmPaperPuzzle) : End Class
+    Public Class frmClassRegister : Inherits GameForm(Of frmClassRegister) : End Class
+    Public Class frmSchoolTrip : Inherits GameForm(Of frmSchoolTrip) : End Class
+    Public Class frmMusicLessons : Inherits GameForm(Of frmMusicLessons) : End Class
+    Public Class frmSyllables : Inherits GameForm(Of frmSyllables) : End Class
+    Public Class frmSchoolBus : Inherits GameForm(Of frmSchoolBus) : End Class
+End Namespace

@@ -1,0 +1,197 @@
+Namespace BrainSchool
+Partial Public Class frmBrainSchool
+    Inherits System.Windows.Forms.Form
+
+#Region "Starting a game"
+    ' The games on the menu pages, by page and row, as DoHelp2 names them.
+    Private ReadOnly gszMagicHat As String = StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA")
+    Private ReadOnly gszMagicHat2 As String = StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA==")
+    Private ReadOnly gszSpipleSums As String = StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA=")
+    Private ReadOnly gszPlasticPupple As String = StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA=")
+    Private ReadOnly gszCarAadrasPause As String = StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA=")
+    Private ReadOnly gszTables As String = StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA=")
+    Private ReadOnly gszTables2 As String = StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA")
+    Private ReadOnly gszClassResister As String = StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA=")
+    Private ReadOnly gszTwins As String = StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA==")
+    Private ReadOnly gszTwins2 As String = StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA==")
+    Private ReadOnly gszSchoolTrip As String = StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA=")
+    Private ReadOnly gszSchoolTrip2 As String = StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA")
+    Private ReadOnly gszSchoolBus As String = StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA")
+    Private ReadOnly gszNumberPatterns As String = StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA==")
+    Private ReadOnly gszNumberPatterns2 As String = StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA=")
+    Private ReadOnly gszRomanHistory As String = StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA")
+    Private ReadOnly gszRomanHistory2 As String = StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA")
+    Private ReadOnly gszVideo As String = StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A")
+    Private ReadOnly gszPaperScissors As String = StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA")
+    Private ReadOnly gszPaperScissors2 As String = StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA")
+
+    Private Sub picGameDisplay_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles picGameDisplay.MouseDown
+        If Not mnuMain.Enabled Then Exit Sub
+        DoHelp2(e.X, e.Y, _selectedIndex + 1)
+    End Sub
+
+    ''' <summary>
+    ''' DoHelp2 and HandleGridHit hand the chosen game and level to the one dispatcher, ds.
+    ''' </summary>
+    Private Sub DoSilly(ByVal gameName As String, ByVal level As Integer)
+        ds(gameName, level)
+    End Sub
+
+    Private Sub P4Wn3ngYnY(ByVal gameName As String, ByVal level As Integer)
+        ds(gameName, level)
+    End Sub
+
+    Private Sub LjFHGLjFoL()
+        MsgBox("This level is locked. Get full marks at the level before it to unlock it.", MsgBoxStyle.Exclamation, "Locked")
+    End Sub
+
+    Private Sub di()
+        MsgBox("This game is not available in the unregistered version. Choose Register from the Help menu.", MsgBoxStyle.Exclamation, "Unregistered")
+    End Sub
+
+    ''' <summary>
+    ''' Starts the chosen game at the chosen level, as StartWorldGame, StartLevelByIndex and
+    ''' StartTrackGame do for theirs.
+    ''' </summary>
+    Private Sub LaunchGame(ByVal gameName As String)
+        mnuMain.Enabled = False
+        Imaging.AppState.RightSpeaker.stopSounds()
+        Imaging.AppState.LayoutInfo.Completed = False
+        Imaging.AppState.LayoutInfo.Aborted = False
+        ClearGameDisplay()
+        Imaging.AppState.LayoutInfo.GameName = gameName
+        _progress.Level = aouIvaouNq
+        BeginGame()
+    End Sub
+
+    Private Sub ca()
+        LaunchGame(StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA"))
+    End Sub
+
+    Private Sub OLQDsOLQyv()
+        LaunchGame(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="))
+    End Sub
+
+    Private Sub NNFEWNNFYp()
+        LaunchGame(StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA="))
+    End Sub
+
+    Private Sub JtBDYJtBag()
+        LaunchGame(StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="))
+    End Sub
+
+    Private Sub tCvDStCvFL()
+        LaunchGame(StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA="))
+    End Sub
+
+    Private Sub VAbD7VAbij()
+        LaunchGame(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"))
+    End Sub
+
+    Private Sub uSsDRuSs8y()
+        LaunchGame(StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA"))
+    End Sub
+
+    Private Sub vacDbvacxo()
+        LaunchGame(StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="))
+    End Sub
+
+    Private Sub cb()
+        LaunchGame(StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA=="))
+    End Sub
+
+    Private Sub PEsFIPEsK0()
+        LaunchGame(StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="))
+    End Sub
+
+    Private Sub sKgGbsKggj()
+        LaunchGame(StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"))
+    End Sub
+
+    Private Sub rHkDTrHk4w()
+        LaunchGame(StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"))
+    End Sub
+
+    Private Sub cd()
+        LaunchGame(StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA"))
+    End Sub
+
+    Private Sub uuJDcuuJN4()
+        LaunchGame(StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA="))
+    End Sub
+
+    Private Sub JOjFLJOjrC()
+        LaunchGame(StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="))
+    End Sub
+
+    Private Sub l8WGql8W0s()
+        LaunchGame(StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA"))
+    End Sub
+
+    Private Sub dq()
+        LaunchGame(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"))
+    End Sub
+
+    Private Sub timDisplayLevelInfo_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timDisplayLevelInfo.Tick
+        timDisplayLevelInfo.Enabled = False
+        timDelayB4WeDisplayTargetInfo.Enabled = True
+    End Sub
+
+    Private Sub timDisplayLevelAndTargetInfoForAMomentLonger_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timDisplayLevelAndTargetInfoForAMomentLonger.Tick
+        timDisplayLevelAndTargetInfoForAMomentLonger.Enabled = False
+        timStartGame.Enabled = True
+    End Sub
+
+    Private Sub timStartGame_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timStartGame.Tick
+        timStartGame.Enabled = False
+        _state.TargetInfoShown = False
+        StartGame()
+    End Sub
+#End Region
+
+#Region "Progress"
+    Private Sub DoRefresh()
+        mProgressVars = New PS2
+    End Sub
+
+    ''' <summary>
+    ''' Shows the chosen year's page with the pupil's gauges and the levels completed there, or the
+    ''' levels completed on each page for the overall view.
+    ''' </summary>
+    Private Sub ShowProgress()
+        Dim pupil As String = Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Caption
+        If mProgressVars.ShowLevel2 Then
+            _graphics.Clear(Color.White)
+            _graphics.DrawString(pupil & ": overall progress", Imaging.AppState.BoldText12Font, _textBrush, 10, 10)
+            For year As Integer = 1 To 4
+                _graphics.DrawString("Year " & year & ": " & LevelsCompleted(year) & " of 25 levels", Imaging.AppState.Text12Font, _textBrush, 10, 20 + 30 * year)
+            Next
+        Else
+            Dim year As Integer = 1
+            If mProgressVars.ShowKS2 Then year = 2
+            If mProgressVars.ShowKS0 Then year = 3
+            If mProgressVars.ShowKS3 Then year = 4
+            _selectedIndex = year - 1
+            DrawMenuPage()
+            _graphics.DrawString(pupil & ", year " & year & ": " & LevelsCompleted(year) & " of 25 levels", Imaging.AppState.BoldText10Font, _textBrush, 4, Me.ClientSize.Height - 24)
+        End If
+        picGameDisplay.Image = _backBuffer
+        picGameDisplay.Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' The levels the current pupil has completed in the five games of a year's page.
+    ''' </summary>
+    Friend Function LevelsCompleted(ByVal year As Integer) As Integer
+        Dim record As ValueType = Imaging.AppState.LanguageTables(Imaging.AppState.RowCount)
+        For game As Integer = year * 5 - 4 To year * 5
+            Dim completed() As Boolean = CType(record.GetType().GetField("Exercise" & game.ToString("00") & "Completed").GetValue(record), Boolean())
+            For level As Integer = 1 To 5
+                If completed(level) Then LevelsCompleted += 1
+            Next
+        Next
+    End Function
+#End Region
+
+End Class
+End Namespace

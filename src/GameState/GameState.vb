@@ -1,0 +1,65 @@
+Namespace GameState
+    ''' <summary>
+    ''' The game being started is the one LayoutInfo names; Current is the exam's game while an exam
+    ''' runs.
+    ''' </summary>
+    Module Games
+        Public Property Selected() As String
+            Get
+                Return Imaging.AppState.LayoutInfo.GameName
+            End Get
+            Set(ByVal value As String)
+                Imaging.AppState.LayoutInfo.GameName = value
+            End Set
+        End Property
+
+        Public Current As String
+    End Module
+
+    Module Player
+        Public Property Activity() As String
+            Get
+                Return Imaging.AppState.LayoutInfo.CurrentActivity
+            End Get
+            Set(ByVal value As String)
+                Imaging.AppState.LayoutInfo.CurrentActivity = value
+            End Set
+        End Property
+    End Module
+
+    ''' <summary>
+    ''' The exam: its kind (1 to 4, the year), level, score and time left; Running is LayoutInfo's test
+    ''' mode.
+    ''' </summary>
+    Module Exam
+        Public Finished As Boolean
+        Public Level As Integer
+        Public Score As Integer
+        Public Kind As Integer
+        Public ExamTimeLeft As Integer
+
+        Public Property Running() As Boolean
+            Get
+                Return Imaging.AppState.LayoutInfo.IsTestMode
+            End Get
+            Set(ByVal value As Boolean)
+                Imaging.AppState.LayoutInfo.IsTestMode = value
+            End Set
+        End Property
+    End Module
+
+    Structure FormState
+        Public MenuShown As Boolean
+        Public HelpShown As Boolean
+        Public OptionsShown As Boolean
+    End Structure
+End Namespace
+
+Namespace LYMDvtoCLYMDvtYahaX
+    Module DSwuDqoBDSwuDqTNX9i
+        ''' <summary>
+        ''' The registration flag that the game gate tests.
+        ''' </summary>
+        Public tk As Boolean
+    End Module
+End Namespace
