@@ -2,7 +2,8 @@ Imports BrainSchool
 Imports Imaging
 
 ''' <summary>
-''' Opens the main window as Sub Main does, on a fresh data file in the program's folder.
+''' Opens the main window as Sub Main does, on a fresh data file in the program's folder, and works it
+''' as a user would.
 ''' </summary>
 Public Module MainWindow
     Public Function Open() As frmBrainSchool
@@ -26,10 +27,15 @@ Public Module MainWindow
         Return again
     End Function
 
-    ''' <summary>
-    ''' Clicks the item and returns the caption of the message box it shows, closing the box.
-    ''' </summary>
     Public Function MessageCaption(ByVal item As MenuItem) As String
+        Return MessageCaption(AddressOf item.PerformClick)
+    End Function
+
+    ''' <summary>
+    ''' Runs the action and returns the caption of the message box it shows, closing the box; Nothing
+    ''' when it shows none.
+    ''' </summary>
+    Public Function MessageCaption(ByVal action As Action) As String
         Dim caption As String = Nothing
         Dim closer As New Timer With {.Interval = 200}
         AddHandler closer.Tick, Sub()
@@ -43,8 +49,36 @@ Public Module MainWindow
                                     Next
                                 End Sub
         closer.Start()
-        item.PerformClick()
+        action()
         closer.Dispose()
         Return caption
+    End Function
+
+    ''' <summary>
+    ''' Clicks level 1 to 5 of a row (0 to 4) on the menu page shown, as the mouse does in the large
+    ''' layout.
+    ''' </summary>
+    Public Sub ClickGame(ByVal form As frmBrainSchool, ByVal row As Integer, ByVal level As Integer)
+        Dim handler As Reflection.MethodInfo = GetType(frmBrainSchool).GetMethod("picGameDisplay_MouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        handler.Invoke(form, {form.picGameDisplay, New MouseEventArgs(MouseButtons.Left, 1, 50 + 80 * (level - 1), 45 + 106 * row, 0)})
+    End Sub
+
+    ''' <summary>
+    ''' Lets the window's timers run quickly until the condition holds or a few seconds pass.
+    ''' </summary>
+    Public Function WaitFor(ByVal form As frmBrainSchool, ByVal condition As Func(Of Boolean)) As Boolean
+        For Each timer As Timer In {form.timDisplayLevelInfo, form.timDelayB4WeDisplayTargetInfo, form.timDisplayLevelAndTargetInfoForAMomentLonger, form.timStartGame, form.timDisplayResultsForAMoment, form.timHideProgressMessage, form.timHideExpertMessage}
+            timer.Interval = 1
+        Next
+        Dim limit As Date = Now.AddSeconds(5)
+        Do Until condition() Or Now > limit
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        Loop
+        Return condition()
+    End Function
+
+    Public Function IsOpen(ByVal formType As Type) As Boolean
+        Return Application.OpenForms.Cast(Of Form)().Any(Function(open) open.GetType() Is formType)
     End Function
 End Module

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Imports AppCore
+Imports GameState
 Imports TextCoding
 
 Namespace BrainSchool
@@ -37,24 +37,24 @@ Partial Public Class frmBrainSchool
 	''' </summary>
 	Private Sub btAllDone_Click()
 		
-		rg.thisScreenData.focus = False
+		formState.MenuShown = False
 		
-		Select Case rg.thisScreenData.nextAction
+		Select Case Exam.Kind
 			
 			Case 1
 				bXPos.Caption = StringDecoder.Decode("RQB4AGEAbQAgAFIAZQBzAHUAbAB0AHMA")
 				bYpos.Caption = StringDecoder.Decode("WQBlAGEAcgAgADEA")
-				bXPosTarget.Caption = CStr(rg.thisScreenData.score)
+				bXPosTarget.Caption = CStr(Exam.Score)
 				bYPosTarget.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
 				' The best score is kept as a string, so CDbl must be able to read it. A score
 				' only counts as a new record when it is strictly higher, so equalling the best
 				' saves nothing.
-				If rg.thisScreenData.score > CDbl(rg.LegalTextLab(rg.TEac).Specifications) Then
-					If rg.oOptions.CurrentLanguage = StringDecoder.Decode("MQA=") Then
-						rg.fxSounds.playSound(rg.RecordSound)
+				If Exam.Score > CDbl(Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Counter1Value) Then
+					If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") Then
+						Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
 					End If
-					rg.LegalTextLab(rg.TEac).Specifications = CStr(rg.thisScreenData.score)
-					rg.thisSession.NewRecord = True
+					Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Counter1Value = CStr(Exam.Score)
+					Imaging.AppState.LayoutInfo.NewRecord = True
 					' The new best is written straight away, not when the results close.
 					Call SaveRecords()
 				End If
@@ -63,14 +63,14 @@ Partial Public Class frmBrainSchool
 			Case 2
 				bXPos.Caption = StringDecoder.Decode("RQB4AGEAbQAgAFIAZQBzAHUAbAB0AHMA")
 				bYpos.Caption = StringDecoder.Decode("WQBlAGEAcgAgADIA")
-				bXPosTarget.Caption = CStr(rg.thisScreenData.score)
+				bXPosTarget.Caption = CStr(Exam.Score)
 				bYPosTarget.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
-				If rg.thisScreenData.score > CDbl(rg.LegalTextLab(rg.TEac).History) Then
-					If rg.oOptions.CurrentLanguage = StringDecoder.Decode("MQA=") Then
-						rg.fxSounds.playSound(rg.RecordSound)
+				If Exam.Score > CDbl(Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Counter2Value) Then
+					If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") Then
+						Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
 					End If
-					rg.LegalTextLab(rg.TEac).History = CStr(rg.thisScreenData.score)
-					rg.thisSession.NewRecord = True
+					Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Counter2Value = CStr(Exam.Score)
+					Imaging.AppState.LayoutInfo.NewRecord = True
 					Call SaveRecords()
 				End If
 				CursorPosition = -1
@@ -78,14 +78,14 @@ Partial Public Class frmBrainSchool
 			Case 3
 				bXPos.Caption = StringDecoder.Decode("RQB4AGEAbQAgAFIAZQBzAHUAbAB0AHMA")
 				bYpos.Caption = StringDecoder.Decode("WQBlAGEAcgAgADMA")
-				bXPosTarget.Caption = CStr(rg.thisScreenData.score)
+				bXPosTarget.Caption = CStr(Exam.Score)
 				bYPosTarget.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
-				If rg.thisScreenData.score > CDbl(rg.LegalTextLab(rg.TEac).Alteration) Then
-					If rg.oOptions.CurrentLanguage = StringDecoder.Decode("MQA=") Then
-						rg.fxSounds.playSound(rg.RecordSound)
+				If Exam.Score > CDbl(Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Counter3Value) Then
+					If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") Then
+						Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
 					End If
-					rg.LegalTextLab(rg.TEac).Alteration = CStr(rg.thisScreenData.score)
-					rg.thisSession.NewRecord = True
+					Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Counter3Value = CStr(Exam.Score)
+					Imaging.AppState.LayoutInfo.NewRecord = True
 					Call SaveRecords()
 				End If
 				CursorPosition = -1
@@ -93,14 +93,14 @@ Partial Public Class frmBrainSchool
 			Case 4
 				bXPos.Caption = StringDecoder.Decode("QgByAGEAaQBuACAAUwBjAGgAbwBvAGwA")
 				bYpos.Caption = StringDecoder.Decode("WQBlAGEAcgAgADQAIABGAGkAbgBhAGwAcwA=")
-				bXPosTarget.Caption = CStr(rg.thisScreenData.score)
+				bXPosTarget.Caption = CStr(Exam.Score)
 				bYPosTarget.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
-				If rg.thisScreenData.score > CDbl(rg.LegalTextLab(rg.TEac).Crosssell) Then
-					If rg.oOptions.CurrentLanguage = StringDecoder.Decode("MQA=") Then
-						rg.fxSounds.playSound(rg.RecordSound)
+				If Exam.Score > CDbl(Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Counter4Value) Then
+					If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") Then
+						Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
 					End If
-					rg.LegalTextLab(rg.TEac).Crosssell = CStr(rg.thisScreenData.score)
-					rg.thisSession.NewRecord = True
+					Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Counter4Value = CStr(Exam.Score)
+					Imaging.AppState.LayoutInfo.NewRecord = True
 					Call SaveRecords()
 				End If
 				CursorPosition = -1
@@ -123,9 +123,9 @@ Partial Public Class frmBrainSchool
 		bc.BoxHeight = 160
 		bd.BoxHeight = 185
 		
-		thisExercise.ShowResults = True
+		_state.ShowingResults = True
 		
-		Call displayMainChoices()
+		Call timCRaster()
 		Call displayMainChoices2()
 		
 		
@@ -138,7 +138,7 @@ Partial Public Class frmBrainSchool
 	Private Function bTestAnswer_1() As Boolean
 		
 		' This returns the opposite of element 1, so it is True when that answer is not set.
-		If Not rg.LegalTextLab(rg.TEac).Exercise1Answers(1) Then
+		If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise01Completed(1) Then
 			bTestAnswer_1 = True
 		Else
 			bTestAnswer_1 = False
@@ -148,7 +148,7 @@ Partial Public Class frmBrainSchool
 	
 	Private Function bTestAnswer_2() As Boolean
 		
-		If Not rg.LegalTextLab(rg.TEac).Exercise2Answers(1) Then
+		If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise02Completed(1) Then
 			bTestAnswer_2 = True
 		Else
 			bTestAnswer_2 = False
@@ -158,7 +158,7 @@ Partial Public Class frmBrainSchool
 	
 	Private Function bTestAnswer_3() As Boolean
 		
-		If Not rg.LegalTextLab(rg.TEac).Exercise3Answers(1) Then
+		If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise03Completed(1) Then
 			bTestAnswer_3 = True
 		Else
 			bTestAnswer_3 = False
@@ -185,58 +185,58 @@ Partial Public Class frmBrainSchool
 	Private Sub BringDialogueIntoPlay()
 		
 		' ShowResults is cleared before the repaint, so the results are no longer drawn.
-		thisExercise.ShowResults = False
+		_state.ShowingResults = False
 		
 		Call RefreshScreen()
 		
-		rg.thisScreenData.focus = False
+		formState.MenuShown = False
 		
 		
-		If rg.thisSession.WordingType = StringDecoder.Decode("RQB4AGEAbQA=") Then
+		If Imaging.AppState.LayoutInfo.GameName = StringDecoder.Decode("RQB4AGEAbQA=") Then
 			' A pass leaves Iscash and QuestionFieldM untouched because this exits before they are
 			' reset.
 			If PassedExam() Then
 				thisExercise.ClassifiedAsExpert = True
 				Me.timHideProgressMessage.Enabled = True
-				Call displayMainChoices()
+				Call timCRaster()
 				Exit Sub
 			End If
 		Else
 			If PassedLearn() Then
 				thisExercise.ClassifiedAsExpert = True
 				Me.timHideProgressMessage.Enabled = True
-				Call displayMainChoices()
+				Call timCRaster()
 				Exit Sub
 			End If
 		End If
 		
 		
-		If (rg.thisSession.Iscash = True) Then
+		If (Imaging.AppState.LayoutInfo.FinalLevelCompleted = True) Then
 			thisExercise.CashSetPointsReached = True
 			Me.timHideExpertMessage.Enabled = True
 			
-			Call displayMainChoices()
-			If rg.oOptions.CurrentLanguage = StringDecoder.Decode("MQA=") Then
-				rg.fxSounds.playSound(rg.MegaCorrect)
+			Call timCRaster()
+			If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") Then
+				Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.SuccessSound)
 			End If
 			
 			' Both flags are reset in either branch, so the next result starts clean.
-			rg.thisSession.QuestionFieldM = False
-			rg.thisSession.Iscash = False
+			Imaging.AppState.LayoutInfo.IsTestMode = False
+			Imaging.AppState.LayoutInfo.FinalLevelCompleted = False
 		Else
-			rg.thisSession.QuestionFieldM = False
-			rg.thisSession.Iscash = False
+			Imaging.AppState.LayoutInfo.IsTestMode = False
+			Imaging.AppState.LayoutInfo.FinalLevelCompleted = False
 			
-			If rg.oOptions.CurrentLanguage = StringDecoder.Decode("MQA=") And rg.oOptions.SoundEffects = StringDecoder.Decode("MQA=") Then
+			If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") And Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") Then
 				
 				' Any sound still playing is stopped first so the wrong-answer sound is heard on
 				' its own.
-				rg.msSounds.stopSounds()
-				rg.msSounds.playSound(rg.WrongAnswer)
+				Imaging.AppState.RightSpeaker.stopSounds()
+				Imaging.AppState.RightSpeaker.playSound(Imaging.AppState.ErrorSound)
 				
 			End If
 			thisExercise.outro = True
-			Call displayMainChoices()
+			Call timCRaster()
 			mnuMain.Enabled = True
 			
 		End If
@@ -244,18 +244,18 @@ Partial Public Class frmBrainSchool
 	
 	Private Sub Exercise1AnswerDone()
 		
-		bXPos.Caption = StringDecoder.Decode("WQBvAHUAIABhAG4AcwB3AGUAcgBlAGQAIAA=") & CStr(rg.thisSession.score)
-		bYpos.Caption = StringDecoder.Decode("bwB1AHQAIABvAGYAIAA=") & CStr(rg.thisSession.N0TestQuestions) & StringDecoder.Decode("IABxAHUAZQBzAHQAaQBvAG4AcwA=")
+		bXPos.Caption = StringDecoder.Decode("WQBvAHUAIABhAG4AcwB3AGUAcgBlAGQAIAA=") & CStr(Imaging.AppState.LayoutInfo.CorrectCount)
+		bYpos.Caption = StringDecoder.Decode("bwB1AHQAIABvAGYAIAA=") & CStr(Imaging.AppState.LayoutInfo.QuestionCount) & StringDecoder.Decode("IABxAHUAZQBzAHQAaQBvAG4AcwA=")
 		bXPosTarget.Caption = StringDecoder.Decode("YwBvAHIAcgBlAGMAdABsAHkALgA=")
-		bYPosTarget.Caption = StringDecoder.Decode("PQAgAA==") & FormatNumber(CDbl(rg.thisSession.score) / CDbl(rg.thisSession.N0TestQuestions) * 100, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("JQA=")
+		bYPosTarget.Caption = StringDecoder.Decode("PQAgAA==") & FormatNumber(CDbl(Imaging.AppState.LayoutInfo.CorrectCount) / CDbl(Imaging.AppState.LayoutInfo.QuestionCount) * 100, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("JQA=")
 		bc.Caption = StringDecoder.Decode("VABpAG0AZQAgAHQAYQBrAGUAbgA6AA==")
-		bd.Caption = FormatNumber(rg.thisSession.TimeTaken, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("cwAuAA==")
+		bd.Caption = FormatNumber(Imaging.AppState.LayoutInfo.SecondsTaken, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("cwAuAA==")
 		
 		Dim iPercent As Double
 		' The percentage is truncated, not rounded. For example, 7 of 8 is 87.5, which becomes 87
 		' and position 2, and 99.9 never counts as 100. If N0TestQuestions is 0, or the score is
 		' above it, no case matches and CursorPosition keeps its earlier value.
-		iPercent = (CDbl(rg.thisSession.score) / CDbl(rg.thisSession.N0TestQuestions)) * 100
+		iPercent = (CDbl(Imaging.AppState.LayoutInfo.CorrectCount) / CDbl(Imaging.AppState.LayoutInfo.QuestionCount)) * 100
 		iPercent = Int(iPercent)
 		
 		Call playButtonSound()
@@ -264,9 +264,9 @@ Partial Public Class frmBrainSchool
 		Select Case iPercent
 			Case Is = 100
 				CursorPosition = 0
-				Call Exercise1AnswerDoneYesButton()
-				If rg.thisSession.QuestionFieldM Then
-					Call loadSimulation()
+				Call ApplyUnlockSelection()
+				If Imaging.AppState.LayoutInfo.IsTestMode Then
+					Call lookAtTheScore()
 				End If
 			Case 90 To 99
 				CursorPosition = 1
@@ -286,7 +286,7 @@ Partial Public Class frmBrainSchool
 		End Select
 		
 		' This must come after the Select Case, which sets the grade position used here.
-		Call playParagraphSound(CursorPosition, StringDecoder.Decode("UwB5AGwAbABhAGIAbABlAHMA"), rg.thisSession.jwFile)
+		Call showProgressMark(CursorPosition, StringDecoder.Decode("UwB5AGwAbABhAGIAbABlAHMA"), Imaging.AppState.LayoutInfo.Level)
 		
 		bXPos.Enabled = True
 		bYpos.Enabled = True
@@ -302,16 +302,16 @@ Partial Public Class frmBrainSchool
 		bc.BoxHeight = 160
 		bd.BoxHeight = 185
 		
-		thisExercise.ShowResults = True
+		_state.ShowingResults = True
 		
-		Call displayMainChoices()
+		Call timCRaster()
 		
 		
-		If rg.thisSession.NewRecord Then
+		If Imaging.AppState.LayoutInfo.NewRecord Then
 			' The record sound is held back while QuestionFieldM is set, but the records are still
 			' saved.
-			If Not rg.thisSession.QuestionFieldM AndAlso rg.oOptions.CurrentLanguage = StringDecoder.Decode("MQA=") Then
-				rg.fxSounds.playSound(rg.RecordSound)
+			If Not Imaging.AppState.LayoutInfo.IsTestMode AndAlso Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") Then
+				Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
 			End If
 			Call SaveRecords()
 		End If
@@ -322,16 +322,16 @@ Partial Public Class frmBrainSchool
 	
 	Private Sub Exercise2AnswerDone()
 		
-		bXPos.Caption = StringDecoder.Decode("WQBvAHUAIABhAG4AcwB3AGUAcgBlAGQAIAA=") & CStr(rg.thisSession.score2)
-		bYpos.Caption = StringDecoder.Decode("bwB1AHQAIABvAGYAIAA=") & CStr(rg.thisSession.N0TestQuestions2) & StringDecoder.Decode("IABxAHUAZQBzAHQAaQBvAG4AcwA=")
+		bXPos.Caption = StringDecoder.Decode("WQBvAHUAIABhAG4AcwB3AGUAcgBlAGQAIAA=") & CStr(Imaging.AppState.LayoutInfo.CorrectCount)
+		bYpos.Caption = StringDecoder.Decode("bwB1AHQAIABvAGYAIAA=") & CStr(Imaging.AppState.LayoutInfo.QuestionCount) & StringDecoder.Decode("IABxAHUAZQBzAHQAaQBvAG4AcwA=")
 		bXPosTarget.Caption = StringDecoder.Decode("YwBvAHIAcgBlAGMAdABsAHkALgA=")
-		bYPosTarget.Caption = StringDecoder.Decode("PQAgAA==") & FormatNumber(CDbl(rg.thisSession.score2) / CDbl(rg.thisSession.N0TestQuestions2) * 100, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("JQA=")
+		bYPosTarget.Caption = StringDecoder.Decode("PQAgAA==") & FormatNumber(CDbl(Imaging.AppState.LayoutInfo.CorrectCount) / CDbl(Imaging.AppState.LayoutInfo.QuestionCount) * 100, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("JQA=")
 		' This result has no time taken, so the last two lines are blanked but left enabled.
 		bc.Caption = ""
 		bd.Caption = ""
 		
 		Dim iPercent As Double
-		iPercent = (CDbl(rg.thisSession.score2) / CDbl(rg.thisSession.N0TestQuestions2)) * 100
+		iPercent = (CDbl(Imaging.AppState.LayoutInfo.CorrectCount) / CDbl(Imaging.AppState.LayoutInfo.QuestionCount)) * 100
 		iPercent = Int(iPercent)
 		
 		Call playButtonSound()
@@ -339,9 +339,9 @@ Partial Public Class frmBrainSchool
 			Case Is = 100
 				CursorPosition = 0
 				' Full marks here run the same routine as in Exercise1AnswerDone.
-				Call Exercise1AnswerDoneYesButton()
-				If rg.thisSession.QuestionFieldM Then
-					Call loadSimulation()
+				Call ApplyUnlockSelection()
+				If Imaging.AppState.LayoutInfo.IsTestMode Then
+					Call lookAtTheScore()
 				End If
 			Case 90 To 99
 				CursorPosition = 1
@@ -360,7 +360,7 @@ Partial Public Class frmBrainSchool
 				
 		End Select
 		
-		Call playParagraphSound(CursorPosition, StringDecoder.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), rg.thisSession.jwFile2)
+		Call showProgressMark(CursorPosition, StringDecoder.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), Imaging.AppState.LayoutInfo.Level)
 		
 		bXPos.Enabled = True
 		bYpos.Enabled = True
@@ -376,14 +376,14 @@ Partial Public Class frmBrainSchool
 		bc.BoxHeight = 160
 		bd.BoxHeight = 185
 		
-		thisExercise.ShowResults = True
+		_state.ShowingResults = True
 		
-		Call displayMainChoices()
+		Call timCRaster()
 		
 		
-		If rg.thisSession.NewRecord Then
-			If Not rg.thisSession.QuestionFieldM AndAlso rg.oOptions.CurrentLanguage = StringDecoder.Decode("MQA=") Then
-				rg.fxSounds.playSound(rg.RecordSound)
+		If Imaging.AppState.LayoutInfo.NewRecord Then
+			If Not Imaging.AppState.LayoutInfo.IsTestMode AndAlso Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") Then
+				Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
 			End If
 			Call SaveRecords()
 		End If

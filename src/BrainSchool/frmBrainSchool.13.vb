@@ -52,6 +52,7 @@ Partial Public Class frmBrainSchool
         _textBrush = Imaging.AppState.BlackBrush
         _shadowBrush = brushGrey
         _images = New IconSet
+        CreateResultLines()
         SetLayoutFlags()
         OnSplashLoaded(sender, e)
         LoadImages()
@@ -71,6 +72,7 @@ Partial Public Class frmBrainSchool
 
     Private Sub frmBrainSchool_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         If _graphics Is Nothing OrElse picSplash.Visible Then Exit Sub
+        If ShowRoundResult() Then Exit Sub
         DrawMenuPage()
         mnuMain.Enabled = True
     End Sub
@@ -221,7 +223,7 @@ Partial Public Class frmBrainSchool
         Dim existed As Boolean = System.IO.File.Exists(DataFilePath())
         Dim entries = ReadDataFile()
         For pupil As Integer = 0 To 10
-            Imaging.AppState.LanguageTables(pupil) = CType(Imaging.AppState.NewRecord(GetType(Imaging.AppState.LanguageTable)), Imaging.AppState.LanguageTable)
+            Imaging.AppState.LanguageTables(pupil) = CType(Imaging.AppState.NewSizedRecord(GetType(Imaging.AppState.LanguageTable)), Imaging.AppState.LanguageTable)
             If pupil > 0 Then InitializeLevel(pupil)
             Dim record As ValueType = Imaging.AppState.LanguageTables(pupil)
             For Each field As System.Reflection.FieldInfo In record.GetType().GetFields()
@@ -278,9 +280,50 @@ Partial Public Class frmBrainSchool
     End Sub
 #End Region
 
-    Private Class ResultLabel
+    ''' <summary>
+    ''' A line of the results screen. The older results code sets its Caption, Enabled and BoxHeight,
+    ''' which are its text, whether it shows and its top.
+    ''' </summary>
+    Private Class ScoreLine
         Inherits Label
+
+        Public Property Caption() As String
+            Get
+                Return Text
+            End Get
+            Set(ByVal value As String)
+                Text = value
+            End Set
+        End Property
+
+        Public Shadows Property Enabled() As Boolean
+            Get
+                Return Visible
+            End Get
+            Set(ByVal value As Boolean)
+                Visible = value
+            End Set
+        End Property
+
+        Public Property BoxHeight() As Integer
+            Get
+                Return Top
+            End Get
+            Set(ByVal value As Integer)
+                Top = value
+            End Set
+        End Property
     End Class
+
+    Private Class ResultLabel
+        Inherits ScoreLine
+    End Class
+
+    Private Structure ExerciseState
+        Public ClassifiedAsExpert As Boolean
+        Public CashSetPointsReached As Boolean
+        Public outro As Boolean
+    End Structure
 
     ''' <summary>
     ''' The 24 images that LoadImages cuts; the menu gauges and the reports read them under the names

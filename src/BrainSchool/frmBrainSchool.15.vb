@@ -60,6 +60,7 @@ Partial Public Class frmBrainSchool
         Imaging.AppState.LayoutInfo.Aborted = False
         ClearGameDisplay()
         Imaging.AppState.LayoutInfo.GameName = gameName
+        Imaging.AppState.LayoutInfo.Level = aouIvaouNq
         _progress.Level = aouIvaouNq
         BeginGame()
     End Sub

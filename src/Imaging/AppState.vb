@@ -181,12 +181,12 @@ Module AppState
     ''' made on a copy leaves LayoutInfo unchanged.
     ''' </summary>
     Public Structure LayoutData
-        Public WorldLevel As Integer
-        Public BlocksLevel As Integer
+        Public SourceX As Integer
+        Public SourceY As Integer
         Public ScaleX As Double
         Public BlocksScore As Integer
         Public BlocksTarget As Integer
-        Public TrackLevel As Integer
+        Public Depth As Integer
         Public ScaleY As Double
         Public TrackScore As Integer
         Public TrackTarget As Integer
@@ -198,7 +198,7 @@ Module AppState
         Public ZOrder As Integer
         Public Frames As Integer
         Public FrameRate As Integer
-        Public Speed As Double
+        Public SecondsTaken As Double
         Public Delay As Integer
         Public Repeat As Integer
         Public Loops As Integer
@@ -217,7 +217,7 @@ Module AppState
         Public Volume As Double
         Public Lifetime As Integer
         Public Priority As Integer
-        Public Count As Integer
+        Public CorrectCount As Integer
         Public Weight As Double
         Public Tier As Integer
         Public Friction As Double
@@ -232,7 +232,7 @@ Module AppState
         Public Multiplier As Double
         Public Penalty As Integer
         Public Threshold As Integer
-        Public Quota As Integer
+        Public QuestionCount As Integer
         Public Slot As Integer
         Public Chance As Double
         Public Stock As Integer
@@ -255,11 +255,12 @@ Module AppState
         Public GameName As String
         Public Aborted As Boolean
         Public IsTestMode As Boolean
-        Public RoundFinished As Boolean
+        Public IsAnimating As Boolean
         Public FinalLevelCompleted As Boolean
         Public NewlyCompleted As Boolean
         Public CurrentActivity As String
         Public Tooltip As String
+        Public NewRecord As Boolean
     End Structure
     ''' <summary>
     ''' A field of a module-level structure can be set in place, as in CurrentPosition.X = 5. A copy
@@ -495,7 +496,7 @@ Module AppState
     ''' <summary>
     ''' A record of the given structure type whose array fields each hold the levels 0 to 5.
     ''' </summary>
-    Public Function NewRecord(ByVal recordType As Type) As Object
+    Public Function NewSizedRecord(ByVal recordType As Type) As Object
         Dim record As ValueType = CType(Activator.CreateInstance(recordType), ValueType)
         For Each field As System.Reflection.FieldInfo In recordType.GetFields()
             If field.FieldType.IsArray Then field.SetValue(record, Array.CreateInstance(field.FieldType.GetElementType(), 6))
@@ -508,7 +509,7 @@ Module AppState
     ''' </summary>
     Public Sub SizeGrids()
         For Each field As System.Reflection.FieldInfo In GetType(AppState).GetFields()
-            If field.FieldType Is GetType(TextGrid) Then field.SetValue(Nothing, NewRecord(GetType(TextGrid)))
+            If field.FieldType Is GetType(TextGrid) Then field.SetValue(Nothing, NewSizedRecord(GetType(TextGrid)))
         Next
     End Sub
 End Module

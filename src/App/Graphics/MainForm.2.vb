@@ -266,9 +266,9 @@ Partial Public Class frmBrainSchool
 		ClearGameDisplay()
 		AppState.LayoutInfo.GameName = StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA=")
 
-		AppState.LayoutInfo.WorldLevel = aouIvaouNq
+		AppState.LayoutInfo.Level = aouIvaouNq
 		' _progress.Level is set before BeginGame runs, so the game starts with the chosen level.
-		_progress.Level = AppState.LayoutInfo.WorldLevel	'added to be able to add in spaces
+		_progress.Level = AppState.LayoutInfo.Level	'added to be able to add in spaces
 		BeginGame()
 
 	End Sub
@@ -284,12 +284,12 @@ Partial Public Class frmBrainSchool
 		ClearGameDisplay()
 		AppState.LayoutInfo.GameName = StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA")
 
-		AppState.LayoutInfo.BlocksLevel = aouIvaouNq
+		AppState.LayoutInfo.Level = aouIvaouNq
 		AppState.LayoutInfo.BlocksScore = 0
 		' The level is used as an index into Targets, so aouIvaouNq must be in range for that
 		' grid; the score is reset before the target is read.
-		AppState.LayoutInfo.BlocksTarget = AppState.SeventhGrid.MaxNumber(AppState.LayoutInfo.BlocksLevel)
-		_progress.Level = AppState.LayoutInfo.BlocksLevel	'added to be able to add in spaces
+		AppState.LayoutInfo.BlocksTarget = AppState.SeventhGrid.MaxNumber(AppState.LayoutInfo.Level)
+		_progress.Level = AppState.LayoutInfo.Level	'added to be able to add in spaces
 		BeginGame()
 
 	End Sub
@@ -306,11 +306,11 @@ Partial Public Class frmBrainSchool
 		ClearGameDisplay()
 		AppState.LayoutInfo.GameName = StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA=")
 
-		AppState.LayoutInfo.TrackLevel = aouIvaouNq
+		AppState.LayoutInfo.Level = aouIvaouNq
 		AppState.LayoutInfo.TrackScore = 0
 		' As in the blocks game, the level must be a valid index into SeventeenthGrid.Targets.
-		AppState.LayoutInfo.TrackTarget = AppState.SeventeenthGrid.MaxNumber(AppState.LayoutInfo.TrackLevel)
-		_progress.Level = AppState.LayoutInfo.TrackLevel	'added to be able to add in spaces
+		AppState.LayoutInfo.TrackTarget = AppState.SeventeenthGrid.MaxNumber(AppState.LayoutInfo.Level)
+		_progress.Level = AppState.LayoutInfo.Level	'added to be able to add in spaces
 		BeginGame()
 
 	End Sub

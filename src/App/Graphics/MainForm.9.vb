@@ -52,7 +52,7 @@ Partial Public Class frmBrainSchool
                 _levelIndex = 7
         End Select
 
-        showProgressMark(_levelIndex, StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), Imaging.AppState.LayoutInfo.MemoryLevel)
+        showProgressMark(_levelIndex, StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), Imaging.AppState.LayoutInfo.Level)
 
         _answeredLabel.Visible = True
         _secondaryLabel.Visible = True
@@ -72,8 +72,8 @@ Partial Public Class frmBrainSchool
         _state.ShowingResults = True
         timCRaster()
 
-        If Imaging.AppState.LayoutInfo.RoundFinished = True Then
-            If Imaging.AppState.LayoutInfo.IsTestMode = False AndAlso Imaging.AppState.CurrentRecord.SoundSetting = StringDecoder.TextCodec.Decode("MQA=") Then Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
+        If Imaging.AppState.LayoutInfo.NewRecord = True Then
+            If Imaging.AppState.LayoutInfo.IsTestMode = False AndAlso Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
             finishRound()
         End If
 
@@ -87,23 +87,23 @@ Partial Public Class frmBrainSchool
         'Set the column headings.
         _answeredLabel.Text = StringDecoder.TextCodec.Decode("WQBvAHUAIABzAG8AbAB2AGUAZAAgAHQAaABlAA==")
         _secondaryLabel.Text = StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8AIABpAG4A")
-        _correctLabel.Text = CType(FormatNumber(Imaging.AppState.LayoutInfo.SolveSeconds, 2, TriState.True, TriState.False, TriState.False), String) & StringDecoder.TextCodec.Decode("IABzAGUAYwBvAG4AZABzAC4A")
+        _correctLabel.Text = CType(FormatNumber(Imaging.AppState.LayoutInfo.SecondsTaken, 2, TriState.True, TriState.False, TriState.False), String) & StringDecoder.TextCodec.Decode("IABzAGUAYwBvAG4AZABzAC4A")
 
         'Set the percent of the target time.
         Dim dblPercent As Double
-        Select Case Imaging.AppState.LayoutInfo.PuzzleLevel
+        Select Case Imaging.AppState.LayoutInfo.Level
             Case 1
                 ' Solve time as a percent of the level's target, so lower is better: 30 s against
                 ' a 24 s target gives 125, mark 1.
-                dblPercent = Imaging.AppState.LayoutInfo.SolveSeconds / Imaging.AppState.EighthGrid.TargetTimes(1) * 100
+                dblPercent = Imaging.AppState.LayoutInfo.SecondsTaken / Imaging.AppState.EighthGrid.QuizLength(1) * 100
             Case 2
-                dblPercent = Imaging.AppState.LayoutInfo.SolveSeconds / Imaging.AppState.EighthGrid.TargetTimes(2) * 100
+                dblPercent = Imaging.AppState.LayoutInfo.SecondsTaken / Imaging.AppState.EighthGrid.QuizLength(2) * 100
             Case 3
-                dblPercent = Imaging.AppState.LayoutInfo.SolveSeconds / Imaging.AppState.EighthGrid.TargetTimes(3) * 100
+                dblPercent = Imaging.AppState.LayoutInfo.SecondsTaken / Imaging.AppState.EighthGrid.QuizLength(3) * 100
             Case 4
-                dblPercent = Imaging.AppState.LayoutInfo.SolveSeconds / Imaging.AppState.EighthGrid.TargetTimes(4) * 100
+                dblPercent = Imaging.AppState.LayoutInfo.SecondsTaken / Imaging.AppState.EighthGrid.QuizLength(4) * 100
             Case 5
-                dblPercent = Imaging.AppState.LayoutInfo.SolveSeconds / Imaging.AppState.EighthGrid.TargetTimes(5) * 100
+                dblPercent = Imaging.AppState.LayoutInfo.SecondsTaken / Imaging.AppState.EighthGrid.QuizLength(5) * 100
         End Select
         dblPercent = Int(dblPercent)
 
@@ -134,7 +134,7 @@ Partial Public Class frmBrainSchool
         End Select
 
         ' Unlike the memory summary, this passes the puzzle level.
-        showProgressMark(_levelIndex, StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), Imaging.AppState.LayoutInfo.PuzzleLevel)
+        showProgressMark(_levelIndex, StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), Imaging.AppState.LayoutInfo.Level)
 
         _answeredLabel.Visible = True
         _secondaryLabel.Visible = True
@@ -153,8 +153,8 @@ Partial Public Class frmBrainSchool
         timCRaster()
 
         ' The sound plays only outside test mode, and before finishRound runs.
-        If Imaging.AppState.LayoutInfo.RoundFinished = True Then
-            If Imaging.AppState.LayoutInfo.IsTestMode = False AndAlso Imaging.AppState.CurrentRecord.SoundSetting = StringDecoder.TextCodec.Decode("MQA=") Then Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
+        If Imaging.AppState.LayoutInfo.NewRecord = True Then
+            If Imaging.AppState.LayoutInfo.IsTestMode = False AndAlso Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
             finishRound()
         End If
 

@@ -1,0 +1,141 @@
+Namespace BrainSchool
+Partial Public Class frmBrainSchool
+    Inherits System.Windows.Forms.Form
+
+#Region "A game's result"
+    ''' <summary>
+    ''' Makes the six lines of the results screen; the older results code reaches the same lines under
+    ''' its own names.
+    ''' </summary>
+    Private Sub CreateResultLines()
+        _answeredLabel = New ResultLabel : _secondaryLabel = New ResultLabel : _correctLabel = New ResultLabel
+        _percentLabel = New ResultLabel : _timeLabel = New ResultLabel : _secondsLabel = New ResultLabel
+        bXPos = _answeredLabel : bYpos = _secondaryLabel : bXPosTarget = _correctLabel
+        bYPosTarget = _percentLabel : bc = _timeLabel : bd = _secondsLabel
+        For Each line As ResultLabel In ResultLines()
+            line.SetBounds(20, 0, 300, 22)
+            line.BackColor = Color.White
+            line.Visible = False
+            Controls.Add(line)
+            line.BringToFront()
+        Next
+    End Sub
+
+    Private Function ResultLines() As ResultLabel()
+        Return New ResultLabel() {_answeredLabel, _secondaryLabel, _correctLabel, _percentLabel, _timeLabel, _secondsLabel}
+    End Function
+
+    ''' <summary>
+    ''' When a game's form has closed, shows its result: a completed round is scored, unlocks and best
+    ''' scores are kept and the records saved; an aborted one goes back to the menu page.
+    ''' </summary>
+    Private Function ShowRoundResult() As Boolean
+        If Imaging.AppState.LayoutInfo.IsTestMode Or Imaging.AppState.LayoutInfo.GameName = "" Then Return False
+        If Not (Imaging.AppState.LayoutInfo.Completed Or Imaging.AppState.LayoutInfo.Aborted) Then Return False
+        Dim completed As Boolean = Imaging.AppState.LayoutInfo.Completed
+        Imaging.AppState.LayoutInfo.Completed = False
+        Imaging.AppState.LayoutInfo.Aborted = False
+        If Not completed Then
+            Imaging.AppState.LayoutInfo.GameName = ""
+            Return False
+        End If
+        If Imaging.AppState.LayoutInfo.GameName = gszVideo Or Imaging.AppState.LayoutInfo.GameName = gszPaperScissors Then
+            ShowDetailedResults()
+        Else
+            ShowScoreSummary()
+        End If
+        Imaging.AppState.LayoutInfo.GameName = ""
+        SaveRecords()
+        Return True
+    End Function
+
+    Private Sub PrepareResults()
+        Imaging.AppState.LayoutInfo.NewRecord = False
+    End Sub
+
+    ''' <summary>
+    ''' Draws the mark of the round (0 is the best of eight) and its level behind the result lines.
+    ''' </summary>
+    Private Sub showProgressMark(ByVal mark As Integer, ByVal gameName As String, ByVal level As Integer)
+        _graphics.Clear(Color.White)
+        _graphics.DrawString("Level " & level & ": mark " & (8 - mark) & " of 8", Imaging.AppState.BoldText12Font, _textBrush, 20, 20)
+    End Sub
+
+    ''' <summary>
+    ''' Draws what the main window shows now: the results, a progress or expert message, or the menu page.
+    ''' </summary>
+    Private Sub timCRaster()
+        For Each line As ResultLabel In ResultLines()
+            If Not _state.ShowingResults Then line.Visible = False
+        Next
+        If _state.ShowingResults Then
+            picGameDisplay.Image = _backBuffer
+            picGameDisplay.Refresh()
+        ElseIf thisExercise.ClassifiedAsExpert Or thisExercise.CashSetPointsReached Then
+            _graphics.Clear(Color.White)
+            Dim message As String = If(thisExercise.CashSetPointsReached, "All five levels done!", "Well done! The next level is open.")
+            _graphics.DrawString(message, Imaging.AppState.BoldText12Font, _textBrush, 20, 60)
+            picGameDisplay.Image = _backBuffer
+            picGameDisplay.Refresh()
+        Else
+            DrawMenuPage()
+        End If
+    End Sub
+
+    Private Sub RefreshScreen()
+        timCRaster()
+    End Sub
+
+    Private Sub RefreshMenu()
+        DrawMenuPage()
+    End Sub
+
+    Private Sub displayMainChoices2()
+        UpdateYearMenuChecks()
+    End Sub
+
+    Private Sub playButtonSound()
+        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
+    End Sub
+
+    ''' <summary>
+    ''' A new best has been kept: the record is cleared for the next round and the records saved.
+    ''' </summary>
+    Private Sub finishRound()
+        Imaging.AppState.LayoutInfo.NewRecord = False
+        SaveRecords()
+    End Sub
+
+    ''' <summary>
+    ''' Full marks in an exam's game: the exam is finished with that score.
+    ''' </summary>
+    Private Sub lookAtTheScore()
+        GameState.Exam.Score = Imaging.AppState.LayoutInfo.CorrectCount
+        GameState.Exam.Finished = True
+    End Sub
+
+    Private Function PassedExam() As Boolean
+        Return GameState.Exam.Finished
+    End Function
+
+    Private Function PassedLearn() As Boolean
+        Return Imaging.AppState.LayoutInfo.NewlyCompleted
+    End Function
+
+    Private Sub timHideProgressMessage_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timHideProgressMessage.Tick
+        timHideProgressMessage.Enabled = False
+        thisExercise.ClassifiedAsExpert = False
+        timCRaster()
+        mnuMain.Enabled = True
+    End Sub
+
+    Private Sub timHideExpertMessage_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timHideExpertMessage.Tick
+        timHideExpertMessage.Enabled = False
+        thisExercise.CashSetPointsReached = False
+        timCRaster()
+        mnuMain.Enabled = True
+    End Sub
+#End Region
+
+End Class
+End Namespace
