@@ -42,7 +42,6 @@ Partial Public Class frmBrainSchool
     Private _markerImages(3) As Bitmap
     Private _bonusImages(6) As Bitmap
     Private _finalImage As Bitmap
-    Private _examYear As Integer
 
     Private Const DataFileName As String = "BrainSchool.dat"
 
@@ -51,11 +50,14 @@ Partial Public Class frmBrainSchool
         _resourceAssembly = objAssembly
         _textBrush = Imaging.AppState.BlackBrush
         _shadowBrush = brushGrey
+        _shadowBrush2 = brushGrey
+        _highlightBrush = brushYellow
         _images = New IconSet
         CreateResultLines()
         SetLayoutFlags()
         OnSplashLoaded(sender, e)
         LoadImages()
+        _images.NameSprites()
         DrawMenuPage()
     End Sub
 
@@ -67,6 +69,7 @@ Partial Public Class frmBrainSchool
         picSplash.Left = (Me.Width - picSplash.Width) / 2
         picSplash.Top = (Me.Height - picSplash.Height) / 4
         LoadImages()
+        _images.NameSprites()
         DrawMenuPage()
     End Sub
 
@@ -90,6 +93,8 @@ Partial Public Class frmBrainSchool
     ''' Draws the current menu page (_selectedIndex 0 to 3) into the back buffer and shows it.
     ''' </summary>
     Private Sub DrawMenuPage()
+        _state.ShowScore = False
+        If _graph IsNot Nothing Then _graph.Visible = False
         _graphics.Clear(Color.White)
         Select Case _selectedIndex
             Case 0
@@ -159,10 +164,10 @@ Partial Public Class frmBrainSchool
     End Sub
 
     Private Sub UpdateYearMenuChecks()
-        mnuYear1Exam.Checked = _examYear = 1
-        mnuYear2Exam.Checked = _examYear = 2
-        mnuYear3Exam.Checked = _examYear = 3
-        mnuYear4Exam.Checked = _examYear = 4
+        mnuYear1Exam.Checked = GameState.Exam.Kind = 1
+        mnuYear2Exam.Checked = GameState.Exam.Kind = 2
+        mnuYear3Exam.Checked = GameState.Exam.Kind = 3
+        mnuYear4Exam.Checked = GameState.Exam.Kind = 4
     End Sub
 
     Private Sub PrepareTargets()
@@ -334,23 +339,24 @@ Partial Public Class frmBrainSchool
         Public Sprite09, Sprite10, Sprite11, Sprite12, Sprite13, Sprite14, Sprite15, Sprite16 As Image
         Public Sprite17, Sprite18, Sprite19, Sprite20, Sprite21, Sprite22, Sprite23, Sprite24 As Image
 
-        Public ReadOnly Property FilledImage() As Image
-            Get
-                Return Sprite01
-            End Get
-        End Property
+        Public FilledImage, CurrentImage, EmptyImage As Image
+        Public Row1Icon, Row2Icon, Row3Icon, Row4Icon, Row5Icon, Row6Icon As Image
+        Public Row1SmallIcon, Row2SmallIcon, Row3SmallIcon, Row4SmallIcon, Row5SmallIcon, Row6SmallIcon As Image
+        Public Icon1, Icon2, Icon3, Icon4, Icon5, Icon6 As Image
 
-        Public ReadOnly Property CurrentImage() As Image
-            Get
-                Return Sprite02
-            End Get
-        End Property
-
-        Public ReadOnly Property EmptyImage() As Image
-            Get
-                Return Sprite03
-            End Get
-        End Property
+        ''' <summary>
+        ''' Gives the sprites their names: the gauge's three steps, then the reports' grade icons, large
+        ''' and small; the level view draws the large ones.
+        ''' </summary>
+        Public Sub NameSprites()
+            FilledImage = Sprite01 : CurrentImage = Sprite02 : EmptyImage = Sprite03
+            Row1Icon = Sprite04 : Row2Icon = Sprite05 : Row3Icon = Sprite06
+            Row4Icon = Sprite07 : Row5Icon = Sprite08 : Row6Icon = Sprite09
+            Row1SmallIcon = Sprite10 : Row2SmallIcon = Sprite11 : Row3SmallIcon = Sprite12
+            Row4SmallIcon = Sprite13 : Row5SmallIcon = Sprite14 : Row6SmallIcon = Sprite15
+            Icon1 = Row1Icon : Icon2 = Row2Icon : Icon3 = Row3Icon
+            Icon4 = Row4Icon : Icon5 = Row5Icon : Icon6 = Row6Icon
+        End Sub
     End Class
 
 End Class

@@ -27,6 +27,10 @@ Partial Public Class frmBrainSchool
 
     Private Sub picGameDisplay_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles picGameDisplay.MouseDown
         If Not mnuMain.Enabled Then Exit Sub
+        If _state.ShowScore Then
+            DrawMenuPage()
+            Exit Sub
+        End If
         DoHelp2(e.X, e.Y, _selectedIndex + 1)
     End Sub
 
@@ -162,6 +166,8 @@ Partial Public Class frmBrainSchool
     Private Sub ShowProgress()
         Dim pupil As String = Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Caption
         If mProgressVars.ShowLevel2 Then
+            DrawMenuPage()
+            _state.ShowScore = True
             _graphics.Clear(Color.White)
             _graphics.DrawString(pupil & ": overall progress", Imaging.AppState.BoldText12Font, _textBrush, 10, 10)
             For year As Integer = 1 To 4
@@ -174,6 +180,7 @@ Partial Public Class frmBrainSchool
             If mProgressVars.ShowKS3 Then year = 4
             _selectedIndex = year - 1
             DrawMenuPage()
+            _state.ShowScore = True
             _graphics.DrawString(pupil & ", year " & year & ": " & LevelsCompleted(year) & " of 25 levels", Imaging.AppState.BoldText10Font, _textBrush, 4, Me.ClientSize.Height - 24)
         End If
         picGameDisplay.Image = _backBuffer

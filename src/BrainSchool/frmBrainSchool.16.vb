@@ -30,11 +30,16 @@ Partial Public Class frmBrainSchool
     ''' scores are kept and the records saved; an aborted one goes back to the menu page.
     ''' </summary>
     Private Function ShowRoundResult() As Boolean
-        If Imaging.AppState.LayoutInfo.IsTestMode Or Imaging.AppState.LayoutInfo.GameName = "" Then Return False
+        If Imaging.AppState.LayoutInfo.GameName = "" Then Return False
         If Not (Imaging.AppState.LayoutInfo.Completed Or Imaging.AppState.LayoutInfo.Aborted) Then Return False
         Dim completed As Boolean = Imaging.AppState.LayoutInfo.Completed
         Imaging.AppState.LayoutInfo.Completed = False
         Imaging.AppState.LayoutInfo.Aborted = False
+        If Imaging.AppState.LayoutInfo.IsTestMode Then
+            EndExam(False)
+            Return True
+        End If
+        If Imaging.AppState.LayoutInfo.GameName = StringDecoder.TextCodec.Decode("RQB4AGEAbQA=") Then Return True
         If Not completed Then
             Imaging.AppState.LayoutInfo.GameName = ""
             Return False
@@ -49,6 +54,18 @@ Partial Public Class frmBrainSchool
         Return True
     End Function
 
+    ''' <summary>
+    ''' Keeps the pupil's best grade (0 the best, 4 the lowest) for the game at the level; the reports
+    ''' count these grades.
+    ''' </summary>
+    Friend Sub RecordGrade(ByVal gameName As String, ByVal level As Integer, ByVal grade As Integer)
+        Dim game As Integer = Array.IndexOf(New String() {gszMagicHat, gszMagicHat2, gszSpipleSums, gszPlasticPupple, gszCarAadrasPause, gszTables, gszTables2, gszClassResister, gszTwins, gszTwins2, gszSchoolTrip, gszSchoolTrip2, gszSchoolBus, gszNumberPatterns, gszNumberPatterns2, gszRomanHistory, gszRomanHistory2, gszVideo, gszPaperScissors, gszPaperScissors2}, gameName) + 1
+        If game = 0 Or level < 1 Or level > 5 Then Exit Sub
+        Dim record As ValueType = Imaging.AppState.LanguageTables(Imaging.AppState.RowCount)
+        Dim grades() As String = CType(record.GetType().GetField("Exercise" & game.ToString("00") & "Score3").GetValue(record), String())
+        If Not IsNumeric(grades(level)) OrElse CInt(grades(level)) > grade Then grades(level) = CStr(grade)
+    End Sub
+
     Private Sub PrepareResults()
         Imaging.AppState.LayoutInfo.NewRecord = False
     End Sub
@@ -57,6 +74,7 @@ Partial Public Class frmBrainSchool
     ''' Draws the mark of the round (0 is the best of eight) and its level behind the result lines.
     ''' </summary>
     Private Sub showProgressMark(ByVal mark As Integer, ByVal gameName As String, ByVal level As Integer)
+        RecordGrade(gameName, level, Math.Min(mark, 4))
         _graphics.Clear(Color.White)
         _graphics.DrawString("Level " & level & ": mark " & (8 - mark) & " of 8", Imaging.AppState.BoldText12Font, _textBrush, 20, 20)
     End Sub

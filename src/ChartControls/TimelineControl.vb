@@ -283,7 +283,7 @@ Partial Public Class TimelineControl
                 newDate = newDate.AddMonths(-1)
 
             Case TimeScale.Quarter
-                newDate = newDate.AddMonths(-4)
+                newDate = newDate.AddMonths(-3)
         End Select
 
         SetSelectedDate(newDate)
@@ -400,7 +400,7 @@ Partial Public Class TimelineControl
             Case ButtonAction.Previous
                 ' Each action plays the jump sound first, only when the current record's
                 ' SoundEnabled setting matches this value.
-                If Imaging.AppState.CurrentRecord.SoundEnabled = StringDecoder.TextCodec.DecodeBase64("MQA=") Then
+                If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.DecodeBase64("MQA=") Then
                     Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.JumpSound)
                 End If
                 ' After the scale changes, ClampSelectedDate drops a selection that no longer fits
@@ -409,21 +409,21 @@ Partial Public Class TimelineControl
                 ClampSelectedDate()
 
             Case ButtonAction.Next
-                If Imaging.AppState.CurrentRecord.SoundEnabled = StringDecoder.TextCodec.DecodeBase64("MQA=") Then
+                If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.DecodeBase64("MQA=") Then
                     Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.JumpSound)
                 End If
                 NextScale()
                 ClampSelectedDate()
 
             Case ButtonAction.Scale
-                If Imaging.AppState.CurrentRecord.SoundEnabled = StringDecoder.TextCodec.DecodeBase64("MQA=") Then
+                If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.DecodeBase64("MQA=") Then
                     Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.JumpSound)
                 End If
                 ' Button index 2 moves the selected date back one step of the current scale.
                 ShiftSelectedBack()
 
             Case ButtonAction.Reset
-                If Imaging.AppState.CurrentRecord.SoundEnabled = StringDecoder.TextCodec.DecodeBase64("MQA=") Then
+                If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.DecodeBase64("MQA=") Then
                     Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.JumpSound)
                 End If
                 SelectAnchorDate()

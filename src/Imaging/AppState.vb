@@ -110,6 +110,40 @@ Module AppState
         Public ExpertTime As Double
         Public MasterTime As Double
         Public GrandMasterTime As Double
+
+        ''' <summary>
+        ''' The time bonus reads the six point values under these names.
+        ''' </summary>
+        Public ReadOnly Property udy1EJU4k8() As Double
+            Get
+                Return BeginnerTime
+            End Get
+        End Property
+        Public ReadOnly Property vJL1VkUmG6() As Double
+            Get
+                Return IntermediateTime
+            End Get
+        End Property
+        Public ReadOnly Property NNW1hFcsDb() As Double
+            Get
+                Return AdvancedTime
+            End Get
+        End Property
+        Public ReadOnly Property cfq140Do5s() As Double
+            Get
+                Return ExpertTime
+            End Get
+        End Property
+        Public ReadOnly Property YoQ1kcNvdM() As Double
+            Get
+                Return MasterTime
+            End Get
+        End Property
+        Public ReadOnly Property YyZ1Pb8Psy() As Double
+            Get
+                Return GrandMasterTime
+            End Get
+        End Property
     End Structure
     Public IsSoundOn As Boolean
     Public AudioChannel As hssNET.Channel
@@ -154,6 +188,15 @@ Module AppState
         Public QuizString() As String
         Public Answer() As String
         Public CustomQuestion() As Boolean
+
+        ''' <summary>
+        ''' The time bonus reads the quiz length under this name.
+        ''' </summary>
+        Public ReadOnly Property io() As Integer()
+            Get
+                Return QuizLength
+            End Get
+        End Property
     End Structure
     Public FirstGrid As TextGrid
     Public SecondGrid As TextGrid
@@ -469,6 +512,46 @@ Module AppState
         Public Bonus2Earned As Boolean
         Public Bonus3Earned As Boolean
         Public Bonus4Earned As Boolean
+        ''' <summary>
+        ''' For the time bonus: each of twelve games' levels completed at the top mark, the mark of the
+        ''' others, and the time taken.
+        ''' </summary>
+        Public ambwwfhJf3() As Boolean
+        Public euVwI0g3vB() As Integer
+        Public lUTwpsiCq6() As Double
+        Public DMX3icif26() As Boolean
+        Public hu() As Integer
+        Public b7A3dVts3u() As Double
+        Public ftNKyDPL04() As Boolean
+        Public X0lKhZ8IHi() As Integer
+        Public FclKEsMXOK() As Double
+        Public nZ53MR9ToG() As Boolean
+        Public vGkw0BH5tr() As Integer
+        Public ESAwe313ui() As Double
+        Public RLOwnZKN5f() As Boolean
+        Public OaFwkvYQMM() As Integer
+        Public hw() As Double
+        Public eKow8BSl9B() As Boolean
+        Public SUPw6A9vLH() As Integer
+        Public s5rwS1K4pH() As Double
+        Public ia() As Boolean
+        Public XBiw27175H() As Integer
+        Public Af3wDwH7wl() As Double
+        Public Ap4wL0aQhy() As Boolean
+        Public mkYwoJh7Wv() As Integer
+        Public k4JwYHx0ft() As Double
+        Public pj3wCciHLM() As Boolean
+        Public uB7wv8Br8P() As Integer
+        Public QwvwOakcbC() As Double
+        Public TU4wFQVL3P() As Boolean
+        Public jupKe3FcQQ() As Integer
+        Public KmawzosRRR() As Double
+        Public mGAKcKlox7() As Boolean
+        Public rYvKS6jDIE() As Integer
+        Public ie() As Double
+        Public FZnKqAaBxd() As Boolean
+        Public CdlKOtvjAL() As Integer
+        Public GfJKUxqapo() As Double
     End Structure
     Public Structure FlagSet
         Public ShowHeader As Boolean

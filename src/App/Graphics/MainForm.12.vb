@@ -14,26 +14,26 @@ Partial Public Class frmBrainSchool
         ' calls. The checks are independent of each other, so their order does not change the
         ' result. Any new slot needs its own line here and in the two sibling functions, or the
         ' counts will disagree.
-        If Imaging.AppState.LanguageTables(index).Slot1(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot2(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot4(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot5(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot6(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot7(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot8(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot9(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot10(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot11(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot12(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot13(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot14(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot15(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot16(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot17(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot18(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot19(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot20(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise01Score3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise02Score3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise03Score3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise04Score3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise05Score3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise06Score3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise07Score3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise08Score3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise09Score3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise10Score3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise11Score3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise12Score3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise13Score3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise14Score3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise15Score3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise16Score3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise17Score3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise18Score3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise19Score3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise20Score3(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
         ' Assigning to the function name sets the return value. This count of 0 to 20 is what
         ' callers receive.
         CountMatchingSlotsAt2 = count
@@ -45,26 +45,26 @@ Partial Public Class frmBrainSchool
     ''' </summary>
     Private Function CountMatchingSlotsAt3(ByVal index As Object) As Integer
         Dim count As Integer
-        If Imaging.AppState.LanguageTables(index).Slot1(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot2(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot4(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot5(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot6(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot7(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot8(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot9(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot10(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot11(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot12(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot13(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot14(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot15(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot16(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot17(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot18(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot19(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot20(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise01Score3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise02Score3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise03Score3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise04Score3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise05Score3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise06Score3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise07Score3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise08Score3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise09Score3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise10Score3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise11Score3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise12Score3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise13Score3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise14Score3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise15Score3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise16Score3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise17Score3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise18Score3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise19Score3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise20Score3(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
         CountMatchingSlotsAt3 = count
     End Function
 
@@ -76,26 +76,26 @@ Partial Public Class frmBrainSchool
         Dim count As Integer
         ' Every slot here is read at element 4. A line that reads a different element would still
         ' compile but would make this count differ from the other two.
-        If Imaging.AppState.LanguageTables(index).Slot1(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot2(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot4(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot5(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot6(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot7(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot8(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot9(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot10(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot11(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot12(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot13(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot14(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot15(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot16(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot17(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot18(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot19(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Slot20(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise01Score3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise02Score3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise03Score3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise04Score3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise05Score3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise06Score3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise07Score3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise08Score3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise09Score3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise10Score3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise11Score3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise12Score3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise13Score3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise14Score3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise15Score3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise16Score3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise17Score3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise18Score3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise19Score3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.LanguageTables(index).Exercise20Score3(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
         CountMatchingSlotsAt4 = count
     End Function
 

@@ -19,26 +19,26 @@ Partial Public Class frmBrainSchool
         Dim count As Integer
         ' Each line compares position 3 of one list with the decoded marker text. With VB string
         ' equality, an entry that is Nothing compares as an empty string rather than throwing.
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry01(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry02(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry03(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry04(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry05(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry06(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry07(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry08(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry09(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry10(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry11(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry12(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry13(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry14(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry15(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry16(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry17(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry18(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry19(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry20(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise01Score3(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise02Score3(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise03Score3(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise04Score3(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise05Score3(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise06Score3(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise07Score3(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise08Score3(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise09Score3(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise10Score3(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise11Score3(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise12Score3(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise13Score3(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise14Score3(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise15Score3(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise16Score3(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise17Score3(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise18Score3(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise19Score3(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise20Score3(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
         ' Adding a twenty-first list means adding a line here and in both sibling functions, or
         ' the three slot counts stop covering the same lists.
         Return count
@@ -52,26 +52,26 @@ Partial Public Class frmBrainSchool
         Dim count As Integer
         ' Position 4 must stay the same on all twenty lines, or the count mixes categories from
         ' different slots.
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry01(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry02(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry03(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry04(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry05(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry06(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry07(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry08(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry09(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry10(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry11(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry12(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry13(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry14(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry15(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry16(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry17(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry18(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry19(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry20(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise01Score3(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise02Score3(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise03Score3(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise04Score3(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise05Score3(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise06Score3(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise07Score3(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise08Score3(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise09Score3(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise10Score3(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise11Score3(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise12Score3(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise13Score3(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise14Score3(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise15Score3(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise16Score3(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise17Score3(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise18Score3(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise19Score3(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise20Score3(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
         ' The result ranges from 0 to 20, for example 7 when seven of the twenty lists carry the
         ' marker at position 4.
         Return count
@@ -85,26 +85,26 @@ Partial Public Class frmBrainSchool
         Dim count As Integer
         ' Position 5 must stay the same on all twenty lines, for the same reason as in the other
         ' two slots.
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry01(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry02(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry03(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry04(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry05(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry06(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry07(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry08(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry09(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry10(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry11(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry12(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry13(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry14(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry15(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry16(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry17(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry18(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry19(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Entry20(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise01Score3(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise02Score3(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise03Score3(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise04Score3(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise05Score3(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise06Score3(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise07Score3(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise08Score3(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise09Score3(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise10Score3(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise11Score3(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise12Score3(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise13Score3(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise14Score3(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise15Score3(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise16Score3(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise17Score3(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise18Score3(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise19Score3(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise20Score3(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
         Return count
     End Function
 

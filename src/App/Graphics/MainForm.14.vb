@@ -15,64 +15,64 @@ Partial Public Class frmBrainSchool
         ' CInt runs on every comparison, so a tableIndex that cannot convert to Integer throws
         ' InvalidCastException here, before anything is counted. A fractional value is rounded to
         ' the nearest even integer, so 2.5 reads table 2 and 3.5 reads table 4.
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry01(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise01Score3(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry02(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise02Score3(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry03(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise03Score3(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry04(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise04Score3(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry05(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise05Score3(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry06(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise06Score3(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry07(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise07Score3(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry08(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise08Score3(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry09(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise09Score3(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry10(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise10Score3(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry11(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise11Score3(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry12(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise12Score3(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry13(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise13Score3(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry14(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise14Score3(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry15(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise15Score3(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry16(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise16Score3(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry17(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise17Score3(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry18(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise18Score3(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry19(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise19Score3(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry20(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise20Score3(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
         ' The result depends only on index 2, so a match at index 3 or 4 of the same entry is not
@@ -88,64 +88,64 @@ Partial Public Class frmBrainSchool
         ' The marker is decoded again for each comparison, so all sixty checks across the three
         ' functions compare against the same decoded value only as long as the Decode call returns
         ' the same result for the same input.
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry01(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise01Score3(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry02(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise02Score3(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry03(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise03Score3(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry04(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise04Score3(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry05(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise05Score3(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry06(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise06Score3(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry07(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise07Score3(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry08(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise08Score3(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry09(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise09Score3(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry10(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise10Score3(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry11(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise11Score3(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry12(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise12Score3(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry13(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise13Score3(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry14(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise14Score3(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry15(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise15Score3(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry16(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise16Score3(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry17(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise17Score3(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry18(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise18Score3(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry19(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise19Score3(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry20(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise20Score3(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
         Return count
@@ -159,64 +159,64 @@ Partial Public Class frmBrainSchool
         Dim count As Integer
         ' Changing the index here changes only this function's count. Keep it in step with the
         ' position the screen's results expect for this count.
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry01(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise01Score3(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry02(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise02Score3(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry03(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise03Score3(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry04(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise04Score3(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry05(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise05Score3(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry06(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise06Score3(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry07(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise07Score3(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry08(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise08Score3(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry09(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise09Score3(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry10(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise10Score3(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry11(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise11Score3(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry12(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise12Score3(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry13(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise13Score3(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry14(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise14Score3(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry15(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise15Score3(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry16(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise16Score3(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry17(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise17Score3(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry18(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise18Score3(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry19(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise19Score3(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Entry20(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise20Score3(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
         ' Returns the number of entries with the marker at index 4, in the range 0 to 20.

@@ -16,64 +16,64 @@ Partial Public Class frmBrainSchool
         ' time. A value of the wrong type, or an index the table list does not hold, shows up only
         ' when this runs. The literal is decoded again in each of the twenty checks, and the table
         ' is looked up again for each row.
-        If (Imaging.AppState.LanguageTables(tableIndex).Row01(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise01Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row02(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise02Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row03(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise03Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row04(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise04Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row05(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise05Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row06(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise06Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row07(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise07Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row08(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise08Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row09(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise09Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row10(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise10Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row11(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise11Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row12(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise12Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row13(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise13Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row14(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise14Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row15(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise15Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row16(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise16Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row17(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise17Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row18(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise18Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row19(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise19Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row20(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise20Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
         ' If rows are ever added or removed, all three counting functions need the same change, or
@@ -88,64 +88,64 @@ Partial Public Class frmBrainSchool
         Dim count As Integer
         ' This literal is the same one used by CountMatchesInSlot2. If one changes, check whether
         ' the other should change with it.
-        If (Imaging.AppState.LanguageTables(tableIndex).Row01(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise01Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row02(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise02Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row03(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise03Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row04(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise04Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row05(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise05Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row06(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise06Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row07(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise07Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row08(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise08Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row09(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise09Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row10(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise10Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row11(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise11Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row12(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise12Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row13(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise13Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row14(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise14Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row15(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise15Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row16(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise16Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row17(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise17Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row18(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise18Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row19(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise19Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row20(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise20Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
         Return count
@@ -156,64 +156,64 @@ Partial Public Class frmBrainSchool
     ''' </summary>
     Private Function CountMatchesInSlot2(ByVal tableIndex As Object) As Integer
         Dim count As Integer
-        If (Imaging.AppState.LanguageTables(tableIndex).Row01(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise01Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row02(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise02Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row03(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise03Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row04(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise04Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row05(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise05Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row06(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise06Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row07(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise07Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row08(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise08Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row09(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise09Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row10(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise10Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row11(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise11Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row12(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise12Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row13(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise13Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row14(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise14Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row15(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise15Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row16(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise16Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row17(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise17Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row18(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise18Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row19(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise19Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Row20(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise20Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
         ' Slot 1 and slot 2 are counted separately and never added together here. Any combined

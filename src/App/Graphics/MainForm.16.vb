@@ -14,64 +14,64 @@ Partial Public Class frmBrainSchool
         ' CInt on an Object argument: Nothing becomes 0, a numeric string is parsed, and a
         ' fractional value is rounded to the nearest even integer (2.5 gives 2, 3.5 gives 4). Text
         ' that is not a number throws InvalidCastException before any slot is read.
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot01(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise01Score3(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot02(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise02Score3(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot03(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise03Score3(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot04(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise04Score3(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot05(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise05Score3(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot06(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise06Score3(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot07(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise07Score3(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot08(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise08Score3(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot09(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise09Score3(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot10(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise10Score3(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot11(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise11Score3(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot12(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise12Score3(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot13(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise13Score3(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot14(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise14Score3(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot15(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise15Score3(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot16(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise16Score3(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot17(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise17Score3(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot18(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise18Score3(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot19(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise19Score3(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot20(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise20Score3(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
         ' Each check is a separate If, not an ElseIf, so every slot is tested even after a match.
@@ -85,64 +85,64 @@ Partial Public Class frmBrainSchool
     ''' </summary>
     Private Function CountSlotsAt4(ByVal ABC As Object) As Integer
         Dim ret As Integer
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot01(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise01Score3(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot02(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise02Score3(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot03(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise03Score3(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot04(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise04Score3(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot05(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise05Score3(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot06(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise06Score3(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot07(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise07Score3(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot08(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise08Score3(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot09(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise09Score3(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot10(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise10Score3(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot11(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise11Score3(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot12(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise12Score3(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot13(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise13Score3(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot14(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise14Score3(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot15(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise15Score3(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot16(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise16Score3(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot17(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise17Score3(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot18(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise18Score3(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot19(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise19Score3(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot20(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise20Score3(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
         Return ret
@@ -152,64 +152,64 @@ Partial Public Class frmBrainSchool
     ''' </summary>
     Private Function CountSlotsAt5(ByVal ABC As Object) As Integer
         Dim ret As Integer
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot01(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise01Score3(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot02(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise02Score3(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot03(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise03Score3(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot04(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise04Score3(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot05(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise05Score3(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot06(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise06Score3(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot07(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise07Score3(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot08(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise08Score3(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot09(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise09Score3(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot10(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise10Score3(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot11(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise11Score3(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot12(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise12Score3(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot13(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise13Score3(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot14(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise14Score3(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot15(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise15Score3(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot16(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise16Score3(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot17(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise17Score3(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot18(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise18Score3(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot19(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise19Score3(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Slot20(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise20Score3(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
         ' The checks run from Slot01 to Slot20, but their order does not change the count.

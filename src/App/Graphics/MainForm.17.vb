@@ -17,64 +17,64 @@ Partial Public Class frmBrainSchool
 
         ' Only an exact "-" counts; a blank, a space or any other value here leaves the count
         ' unchanged. For example, dashes in Column03 and Column17 only give 2.
-        If AppState.LanguageTables(tableIndex).Column01(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise01Score3(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column02(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise02Score3(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column03(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise03Score3(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column04(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise04Score3(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column05(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise05Score3(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column06(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise06Score3(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column07(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise07Score3(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column08(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise08Score3(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column09(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise09Score3(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column10(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise10Score3(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column11(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise11Score3(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column12(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise12Score3(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column13(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise13Score3(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column14(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise14Score3(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column15(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise15Score3(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column16(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise16Score3(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column17(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise17Score3(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column18(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise18Score3(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column19(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise19Score3(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column20(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise20Score3(1) = "-" Then
             count = count + 1
         End If
 
@@ -90,64 +90,64 @@ Partial Public Class frmBrainSchool
         Dim count As Integer
 
 
-        If AppState.LanguageTables(tableIndex).Column01(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise01Score3(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column02(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise02Score3(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column03(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise03Score3(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column04(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise04Score3(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column05(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise05Score3(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column06(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise06Score3(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column07(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise07Score3(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column08(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise08Score3(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column09(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise09Score3(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column10(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise10Score3(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column11(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise11Score3(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column12(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise12Score3(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column13(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise13Score3(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column14(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise14Score3(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column15(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise15Score3(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column16(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise16Score3(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column17(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise17Score3(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column18(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise18Score3(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column19(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise19Score3(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column20(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise20Score3(2) = "-" Then
             count = count + 1
         End If
 
@@ -161,64 +161,64 @@ Partial Public Class frmBrainSchool
         Dim count As Integer
 
 
-        If AppState.LanguageTables(tableIndex).Column01(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise01Score3(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column02(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise02Score3(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column03(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise03Score3(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column04(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise04Score3(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column05(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise05Score3(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column06(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise06Score3(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column07(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise07Score3(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column08(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise08Score3(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column09(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise09Score3(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column10(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise10Score3(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column11(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise11Score3(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column12(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise12Score3(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column13(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise13Score3(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column14(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise14Score3(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column15(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise15Score3(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column16(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise16Score3(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column17(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise17Score3(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column18(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise18Score3(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column19(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise19Score3(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Column20(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise20Score3(3) = "-" Then
             count = count + 1
         End If
 

@@ -82,7 +82,7 @@ Partial Public Class frmBrainSchool
 
             ' A row's score is its match count times that row's point value. For example, 3
             ' matches × 50 points gives 150.
-            rowScore = CDbl(rowCount) * AppState.CellBounds.Row1Points
+            rowScore = CDbl(rowCount) * AppState.CellBounds.BeginnerTime
             ' totalScore starts at 0, the default for a Double local, and collects the six row
             ' scores and then the time bonus.
             totalScore += rowScore
@@ -126,7 +126,7 @@ Partial Public Class frmBrainSchool
             rowCount += CountMarksInSlot2(AppState.RowCount)
             rowCount += CountMarksInSlot1(AppState.RowCount)
 
-            rowScore = CDbl(rowCount) * AppState.CellBounds.Row2Points
+            rowScore = CDbl(rowCount) * AppState.CellBounds.IntermediateTime
 
             totalScore += rowScore
 
@@ -158,7 +158,7 @@ Partial Public Class frmBrainSchool
             rowCount += CountMatchesInPosition2(AppState.RowCount)
             rowCount += CountMatchesInPosition1(AppState.RowCount)
 
-            rowScore = CDbl(rowCount) * AppState.CellBounds.Row3Points
+            rowScore = CDbl(rowCount) * AppState.CellBounds.AdvancedTime
 
             totalScore += rowScore
 
@@ -190,7 +190,7 @@ Partial Public Class frmBrainSchool
             rowCount += CountSlotTwoMatches(AppState.RowCount)
             rowCount += CountMatchesAtIndex1(AppState.RowCount)
 
-            rowScore = CDbl(rowCount) * AppState.CellBounds.Row4Points
+            rowScore = CDbl(rowCount) * AppState.CellBounds.ExpertTime
 
             totalScore += rowScore
 
@@ -222,7 +222,7 @@ Partial Public Class frmBrainSchool
             rowCount += CountMatchesInSlot2(AppState.RowCount)
             rowCount += CountMatchesInSlot1(AppState.RowCount)
 
-            rowScore = CDbl(rowCount) * AppState.CellBounds.Row5Points
+            rowScore = CDbl(rowCount) * AppState.CellBounds.MasterTime
 
             totalScore += rowScore
 
@@ -254,7 +254,7 @@ Partial Public Class frmBrainSchool
             rowCount += CountMatchesAtIndex2(AppState.RowCount)
             rowCount += CountMatchesAtIndex12(AppState.RowCount)
 
-            rowScore = CDbl(rowCount) * AppState.CellBounds.Row6Points
+            rowScore = CDbl(rowCount) * AppState.CellBounds.GrandMasterTime
 
             totalScore += rowScore
 

@@ -97,9 +97,9 @@ Partial Public Class frmBrainSchool
             ' so reordering any one of these breaks the pairing. For example, a count1 of 3 with
             ' Weight1 of 10 and a count2 of 1 with Weight2 of 5 (all other counts zero) gives a
             ' level score of 35.
-            levelScore = count1 * AppState.CellBounds.Weight1 + count2 * AppState.CellBounds.Weight2 + count3 * _
-                         AppState.CellBounds.Weight3 + count4 * AppState.CellBounds.Weight4 + count5 * AppState.CellBounds.Weight5 + count6 * _
-                         AppState.CellBounds.Weight6
+            levelScore = count1 * AppState.CellBounds.BeginnerTime + count2 * AppState.CellBounds.IntermediateTime + count3 * _
+                         AppState.CellBounds.AdvancedTime + count4 * AppState.CellBounds.ExpertTime + count5 * AppState.CellBounds.MasterTime + count6 * _
+                         AppState.CellBounds.GrandMasterTime
             ' totalScore starts at the Double default of 0 and collects all five level scores
             ' before the time bonus is added.
             totalScore = totalScore + levelScore ' Score Total
@@ -167,9 +167,9 @@ Partial Public Class frmBrainSchool
             count4 = CountSlotTwoMatches(AppState.RowCount)
             count5 = CountMatchesInSlot2(AppState.RowCount)
             count6 = CountMatchesAtIndex2(AppState.RowCount)
-            levelScore = count1 * AppState.CellBounds.Weight1 + count2 * AppState.CellBounds.Weight2 + count3 * _
-                         AppState.CellBounds.Weight3 + count4 * AppState.CellBounds.Weight4 + count5 * AppState.CellBounds.Weight5 + count6 * _
-                         AppState.CellBounds.Weight6
+            levelScore = count1 * AppState.CellBounds.BeginnerTime + count2 * AppState.CellBounds.IntermediateTime + count3 * _
+                         AppState.CellBounds.AdvancedTime + count4 * AppState.CellBounds.ExpertTime + count5 * AppState.CellBounds.MasterTime + count6 * _
+                         AppState.CellBounds.GrandMasterTime
             totalScore = totalScore + levelScore ' Score Total
 
             valueText = CStr(count1)
@@ -227,9 +227,9 @@ Partial Public Class frmBrainSchool
             count4 = CountSlotThreeMatches(AppState.RowCount)
             count5 = CountSlotsAt3(AppState.RowCount)
             count6 = CountMatchesAtIndex3(AppState.RowCount)
-            levelScore = count1 * AppState.CellBounds.Weight1 + count2 * AppState.CellBounds.Weight2 + count3 * _
-                         AppState.CellBounds.Weight3 + count4 * AppState.CellBounds.Weight4 + count5 * AppState.CellBounds.Weight5 + count6 * _
-                         AppState.CellBounds.Weight6
+            levelScore = count1 * AppState.CellBounds.BeginnerTime + count2 * AppState.CellBounds.IntermediateTime + count3 * _
+                         AppState.CellBounds.AdvancedTime + count4 * AppState.CellBounds.ExpertTime + count5 * AppState.CellBounds.MasterTime + count6 * _
+                         AppState.CellBounds.GrandMasterTime
             totalScore = totalScore + levelScore ' Score Total
 
             valueText = CStr(count1)
@@ -281,10 +281,10 @@ Partial Public Class frmBrainSchool
             count3 = CountMatchesAtIndex4(AppState.RowCount)
             count4 = CountSlotFourMatches(AppState.RowCount)
             count5 = CountSlotsAt4(AppState.RowCount)
-            count6 = CountLastSlotMatchesAt4(AppState.RowCount)
-            levelScore = count1 * AppState.CellBounds.Weight1 + count2 * AppState.CellBounds.Weight2 + count3 * _
-                         AppState.CellBounds.Weight3 + count4 * AppState.CellBounds.Weight4 + count5 * AppState.CellBounds.Weight5 + count6 * _
-                         AppState.CellBounds.Weight6
+            count6 = CountSixthRowSlot4(AppState.RowCount)
+            levelScore = count1 * AppState.CellBounds.BeginnerTime + count2 * AppState.CellBounds.IntermediateTime + count3 * _
+                         AppState.CellBounds.AdvancedTime + count4 * AppState.CellBounds.ExpertTime + count5 * AppState.CellBounds.MasterTime + count6 * _
+                         AppState.CellBounds.GrandMasterTime
             totalScore = totalScore + levelScore ' Score Total
 
             valueText = CStr(count1)
@@ -336,10 +336,10 @@ Partial Public Class frmBrainSchool
             count3 = CountMatchesInPosition5(AppState.RowCount)
             count4 = CountMatchesInSlot5(AppState.RowCount)
             count5 = CountSlotsAt5(AppState.RowCount)
-            count6 = CountLastSlotMatchesAt5(AppState.RowCount)
-            levelScore = count1 * AppState.CellBounds.Weight1 + count2 * AppState.CellBounds.Weight2 + count3 * _
-                         AppState.CellBounds.Weight3 + count4 * AppState.CellBounds.Weight4 + count5 * AppState.CellBounds.Weight5 + count6 * _
-                         AppState.CellBounds.Weight6
+            count6 = CountSixthRowSlot5(AppState.RowCount)
+            levelScore = count1 * AppState.CellBounds.BeginnerTime + count2 * AppState.CellBounds.IntermediateTime + count3 * _
+                         AppState.CellBounds.AdvancedTime + count4 * AppState.CellBounds.ExpertTime + count5 * AppState.CellBounds.MasterTime + count6 * _
+                         AppState.CellBounds.GrandMasterTime
             totalScore = totalScore + levelScore ' Score Total
 
             valueText = CStr(count1)

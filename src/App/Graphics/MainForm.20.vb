@@ -320,19 +320,19 @@ Partial Public Class frmBrainSchool
 		' Sixth section: flag eKow8BSl9B, level SUPw6A9vLH, measured s5rwS1K4pH, reference
 		' AppState.FifthGrid.io.
 		For i = 1 To 5
-			If AppState.LanguageTables(index).eKow8BSl9B(1) = True Then
+			If AppState.LanguageTables(index).eKow8BSl9B(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(1) / AppState.FifthGrid.io(1)
+					ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.io(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
 				points = Int(Int(ratio * AppState.CellBounds.udy1EJU4k8))
 				total = total + points
 			Else
-				Select Case AppState.LanguageTables(index).SUPw6A9vLH(1)
+				Select Case AppState.LanguageTables(index).SUPw6A9vLH(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(1) / AppState.FifthGrid.io(1)
+							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.io(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -340,7 +340,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(1) / AppState.FifthGrid.io(1)
+							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.io(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -348,7 +348,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(1) / AppState.FifthGrid.io(1)
+							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.io(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -356,7 +356,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(1) / AppState.FifthGrid.io(1)
+							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.io(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -364,7 +364,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(1) / AppState.FifthGrid.io(1)
+							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.io(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try

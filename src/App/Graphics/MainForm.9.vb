@@ -52,7 +52,7 @@ Partial Public Class frmBrainSchool
                 _levelIndex = 7
         End Select
 
-        showProgressMark(_levelIndex, StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), Imaging.AppState.LayoutInfo.Level)
+        showProgressMark(_levelIndex, Imaging.AppState.LayoutInfo.GameName, Imaging.AppState.LayoutInfo.Level)
 
         _answeredLabel.Visible = True
         _secondaryLabel.Visible = True
@@ -134,7 +134,7 @@ Partial Public Class frmBrainSchool
         End Select
 
         ' Unlike the memory summary, this passes the puzzle level.
-        showProgressMark(_levelIndex, StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), Imaging.AppState.LayoutInfo.Level)
+        showProgressMark(_levelIndex, Imaging.AppState.LayoutInfo.GameName, Imaging.AppState.LayoutInfo.Level)
 
         _answeredLabel.Visible = True
         _secondaryLabel.Visible = True
