@@ -127,19 +127,14 @@ Partial Public Class frmBrainSchool
         picGameDisplay.Refresh()
     End Sub
 
-    Private Sub mnuByGrade_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuByGrade.Click
+    ''' <summary>
+    ''' The current pupil's report, its rows by grade or by level.
+    ''' </summary>
+    Private Sub mnuReportView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuByGrade.Click, mnuByLevel.Click
         DrawMenuPage()
         _state.ShowScore = True
         _graphics.Clear(Color.White)
-        DrawReport()
-        picGameDisplay.Refresh()
-    End Sub
-
-    Private Sub mnuByLevel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuByLevel.Click
-        DrawMenuPage()
-        _state.ShowScore = True
-        _graphics.Clear(Color.White)
-        DrawScores()
+        If sender Is mnuByGrade Then DrawReport() Else DrawScores()
         picGameDisplay.Refresh()
     End Sub
 #End Region
