@@ -69,14 +69,7 @@ Public Class GameTests
         AppState.LayoutInfo.SecondsTaken = 42
         AppState.LayoutInfo.Completed = True
         frmHeaviest.DefInstance.Close()
-        form.timDisplayResultsForAMoment.Interval = 60000
-        form.Activate()
-        Dim score As Func(Of Boolean) = Function() form.Controls.OfType(Of Label)().Any(Function(line) line.Visible And line.Text.EndsWith(correct.ToString()))
-        Dim limit As Date = Now.AddSeconds(5)
-        Do Until score() Or Now > limit
-            Application.DoEvents()
-        Loop
-        Assert.True(score())
+        Assert.True(MainWindow.ShowsResult(form, correct.ToString()))
         Assert.True(MainWindow.WaitFor(form, Function() form.mnuMain.Enabled))
     End Sub
 

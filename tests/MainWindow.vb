@@ -64,6 +64,28 @@ Public Module MainWindow
     End Sub
 
     ''' <summary>
+    ''' Starts a game at a level through its launcher, as the gate does once it lets the game pass,
+    ''' and waits for its form.
+    ''' </summary>
+    Public Function Launch(ByVal form As frmBrainSchool, ByVal launcher As String, ByVal level As Integer, ByVal game As Type) As Boolean
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        GetType(frmBrainSchool).GetField("aouIvaouNq", flags).SetValue(form, level)
+        GetType(frmBrainSchool).GetMethod(launcher, flags).Invoke(form, Nothing)
+        Return WaitFor(form, Function() IsOpen(game))
+    End Function
+
+    ''' <summary>
+    ''' Presses a key of a digit keypad ("12345C" over "67890E") as the mouse does.
+    ''' </summary>
+    Public Sub PressKey(ByVal keypad As Control, ByVal key As Char)
+        Dim index As Integer = "12345C67890E".IndexOf(key)
+        Dim args As New MouseEventArgs(MouseButtons.Left, 1, (index Mod 6) * (keypad.Width \ 6) + 5, (index \ 6) * (keypad.Height \ 2) + 5, 0)
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        GetType(Control).GetMethod("OnMouseDown", flags).Invoke(keypad, {args})
+        GetType(Control).GetMethod("OnMouseUp", flags).Invoke(keypad, {args})
+    End Sub
+
+    ''' <summary>
     ''' Lets the window's timers run quickly until the condition holds or a few seconds pass.
     ''' </summary>
     Public Function WaitFor(ByVal form As frmBrainSchool, ByVal condition As Func(Of Boolean)) As Boolean
@@ -76,6 +98,20 @@ Public Module MainWindow
             Threading.Thread.Sleep(5)
         Loop
         Return condition()
+    End Function
+
+    ''' <summary>
+    ''' Brings the main window back once a game has closed and waits until a line of the results
+    ''' screen ends with the text.
+    ''' </summary>
+    Public Function ShowsResult(ByVal form As frmBrainSchool, ByVal text As String) As Boolean
+        form.timDisplayResultsForAMoment.Interval = 60000
+        form.Activate()
+        Dim limit As Date = Now.AddSeconds(5)
+        Do Until form.Controls.OfType(Of Label)().Any(Function(line) line.Visible And line.Text.EndsWith(text)) Or Now > limit
+            Application.DoEvents()
+        Loop
+        Return Now <= limit
     End Function
 
     Public Function IsOpen(ByVal formType As Type) As Boolean

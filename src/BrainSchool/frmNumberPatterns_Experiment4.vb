@@ -6,8 +6,8 @@ Partial Public Class frmNumberPatterns
     ''' A value type: assignment copies both fields, and unset strings are Nothing.
     ''' </summary>
     Private Structure TextPair
-        Dim FirstText As String
-        Dim SecondText As String
+        Dim patternquestion As String
+        Dim patternanswer As String
     End Structure
 End Class
 End Namespace

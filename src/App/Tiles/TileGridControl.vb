@@ -1,6 +1,11 @@
 Imports System.Drawing.Imaging
 
 Namespace App.Tiles
+''' <summary>
+''' A pressed tile's key: a digit, "C" or "E".
+''' </summary>
+Friend Delegate Sub TileClickHandler(ByVal key As String)
+
 Partial Public Class TileGridControl : Inherits Control
 
     Private Const ColumnCount As Integer = 6
@@ -66,7 +71,7 @@ Partial Public Class TileGridControl : Inherits Control
     
     
     Public Function ComputeTileWidth(ByVal first As Integer , ByVal second As Integer) As Integer
-        Return (If(Global.Imaging.AppState.ActiveFlags.im, 152 , 76))
+        Return (If(Global.Imaging.AppState.ActiveFlags.LargeScreen, 152 , 76))
     End Function
     
     
@@ -151,11 +156,11 @@ Partial Public Class TileGridControl : Inherits Control
         Dim cellHeight As Integer
         Dim cellWidth As Integer
         
-        If Global.Imaging.AppState.ActiveFlags.cDH3rN6iSq Then
+        If Global.Imaging.AppState.ActiveFlags.SmallScreen Then
             cellWidth = 40
             cellHeight = 37
         End If
-        If Global.Imaging.AppState.ActiveFlags.im Then
+        If Global.Imaging.AppState.ActiveFlags.LargeScreen Then
             cellWidth = 80
             cellHeight = 74
         End If
