@@ -47,7 +47,7 @@ Public Class BlocksPanel
         If GlobalData.Display.IsVga Then
             iArea = 2
         End If
-        KeypadControl.SetKeypadImages(ImageHelper.GetResizedImage(keypadImage, iArea), _
+        KeypadControl.SetTileBitmaps(ImageHelper.GetResizedImage(keypadImage, iArea), _
                                ImageHelper.GetResizedImage(keypadSelectedImage, iArea))
 
     End Sub
@@ -55,7 +55,7 @@ Public Class BlocksPanel
     ' Raised when an answer has been checked
     Friend Event AnswerChecked(ByVal success As Boolean, ByVal impResult As Integer)
     ' Keypad control
-    Private WithEvents KeypadControl As New DigitKeypad
+    Private WithEvents KeypadControl As New App.Tiles.TileGridControl
     Private WithEvents ResultTimer As New System.Windows.Forms.Timer
 
 #Region " Declarations "
@@ -87,7 +87,7 @@ Public Class BlocksPanel
                          ByVal imgKeypadEnter As Image)
         mImageOK = imgResultOK
         mImageError = imgResultError
-        KeypadControl.SetEnterImage(imgKeypadEnter)
+        KeypadControl.SetOverlayImage(imgKeypadEnter)
     End Sub
 
 
@@ -482,7 +482,7 @@ Public Class BlocksPanel
 
 #Region " Keypad Button pressed: Set the answer "
 
-    Private Sub KeypadButtonPressed(ByVal strInput As String) Handles KeypadControl.ButtonPressed
+    Private Sub KeypadButtonPressed(ByVal strInput As String) Handles KeypadControl.TileClicked
         ' Only the first character of the key text is examined.
         Dim c As Char = strInput.Chars(0)
 
@@ -549,7 +549,7 @@ Public Class BlocksPanel
         If solid AndAlso mRand.Next(10) Mod 10 = 0 Then
             solid = False
         End If
-        If minBlocks >= 64 Or maxBlocks >= 64 Then
+        If minBlocks >= 64 Or maxBlocks >= 64 Or target > 49 Then
             solid = True
         End If
 

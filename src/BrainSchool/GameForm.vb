@@ -26,17 +26,13 @@ Namespace BrainSchool
 
     ' The games of which the tree holds no code: each is its plain form.
     Public Class frmSimpleSums : Inherits GameForm(Of frmSimpleSums) : End Class
-    Public Class frmShapeMaths : Inherits GameForm(Of frmShapeMaths) : End Class
     Public Class frmTTables : Inherits GameForm(Of frmTTables) : End Class
     Public Class frmMaze : Inherits GameForm(Of frmMaze) : End Class
     Public Class frmMagicHats : Inherits GameForm(Of frmMagicHats) : End Class
     Public Class frmTwins : Inherits GameForm(Of frmTwins) : End Class
     Public Class frmPlasticPuzzle : Inherits GameForm(Of frmPlasticPuzzle) : End Class
     Public Class frmWordsworth : Inherits GameForm(Of frmWordsworth) : End Class
-    Public Class frmBlocks : Inherits GameForm(Of frmBlocks) : End Class
     Public Class frmHeaviest : Inherits GameForm(Of frmHeaviest) : End Class
-    Public Class frmPaperPuzzle : Inherits GameForm(Of frmPaperPuzzle) : End Class
-    Public Class frmClassRegister : Inherits GameForm(Of frmClassRegister) : End Class
     Public Class frmSchoolTrip : Inherits GameForm(Of frmSchoolTrip) : End Class
     Public Class frmMusicLessons : Inherits GameForm(Of frmMusicLessons) : End Class
     Public Class frmSyllables : Inherits GameForm(Of frmSyllables) : End Class

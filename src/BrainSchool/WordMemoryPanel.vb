@@ -18,7 +18,7 @@ Public Class WordMemoryPanel
     Friend Event NextRound(ByVal nCorrectCount As Integer, ByVal nTotalCount As Integer)
 
 
-    Private WithEvents keypad As New QwertyKeypad
+    Private WithEvents keypad As New LetterGrid.LetterGridControl
     Private WithEvents ResultTimer As New Timer
     Private WithEvents CountdownTimer As New Timer
 
@@ -84,7 +84,7 @@ Public Class WordMemoryPanel
     Public Sub New()
         ' Magenta pixels in the result images are drawn as transparent.
         m_attrGraySymbol.SetColorKey(Color.Magenta, Color.Magenta)
-        keypad.SetBackgroundColor(m_clrSetBackground)
+        keypad.SetFillColor(m_clrSetBackground)
         keypad.Visible = True
         Controls.Add(keypad)
     End Sub
@@ -92,7 +92,7 @@ Public Class WordMemoryPanel
     Public Sub SetImages(ByVal imgResultOK As Image, ByVal imgResultError As Image, ByVal imgKeypadEnter As Image, ByVal imgKeypadCancel As Image)
         m_imgResultOK = imgResultOK
         m_imgResultError = imgResultError
-        keypad.SetButtonImages(imgKeypadEnter, imgKeypadCancel)
+        keypad.SetImages(imgKeypadEnter, imgKeypadCancel)
 
         m_bReload = True
         Invalidate()
@@ -283,7 +283,7 @@ Public Class WordMemoryPanel
 
     Private Sub WordMemoryPanel_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' The keypad spans the full width along the bottom edge at its preferred height.
-        Dim nKeyPadHeight As Integer = keypad.GetPrefferedHeight(Me.Width, Me.Height)
+        Dim nKeyPadHeight As Integer = keypad.ScaleToRows(Me.Width, Me.Height)
         keypad.Bounds = New Rectangle(0, Me.Height - nKeyPadHeight, Me.Width, nKeyPadHeight)
     End Sub
 
@@ -291,7 +291,7 @@ Public Class WordMemoryPanel
     ''' Letters are appended up to MAX_WORD_LEN; any further letter is ignored without a redraw. One
     ''' special key clears the entry and the other submits it.
     ''' </summary>
-    Private Sub keypad_Clicked(ByVal strKey As String) Handles keypad.Clicked
+    Private Sub keypad_Clicked(ByVal strKey As String) Handles keypad.LetterSelected
         Dim nKey As Char = strKey.Chars(0)
         If (Char.IsLetter(nKey)) Then
             If (strInputWord.Length < MAX_WORD_LEN) Then

@@ -566,6 +566,10 @@ Module AppState
         Public LargeScreen As Boolean
         Public SmallScreen As Boolean
         Public SmallScreenDetailed As Boolean
+        ''' <summary>
+        ''' The letter keypad's labels at a quarter of the key instead of half; nothing sets it.
+        ''' </summary>
+        Public SmallLetters As Boolean
     End Structure
     Public RowCount As Integer
     Public AngleDegrees As Double
