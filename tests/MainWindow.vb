@@ -6,13 +6,31 @@ Imports Imaging
 ''' as a user would.
 ''' </summary>
 Public Module MainWindow
+    Private _last As frmBrainSchool
+
     Public Function Open() As frmBrainSchool
         AppState.AppFolder = System.IO.Path.GetDirectoryName(GetType(frmBrainSchool).Assembly.Location)
         System.IO.File.Delete(frmBrainSchool.DataFilePath())
-        Dim form As New frmBrainSchool()
-        form.Show()
+        Return Show()
+    End Function
+
+    ''' <summary>
+    ''' Opens a main window after stopping the last one's timers, which outlive its disposal, and
+    ''' closing any game it left open.
+    ''' </summary>
+    Private Function Show() As frmBrainSchool
+        If _last IsNot Nothing Then
+            For Each field As Reflection.FieldInfo In GetType(frmBrainSchool).GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                If field.FieldType Is GetType(Timer) Then CType(field.GetValue(_last), Timer).Stop()
+            Next
+        End If
+        For Each open As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            open.Close()
+        Next
+        _last = New frmBrainSchool()
+        _last.Show()
         Application.DoEvents()
-        Return form
+        Return _last
     End Function
 
     ''' <summary>
@@ -21,10 +39,7 @@ Public Module MainWindow
     Public Function Restart(ByVal form As frmBrainSchool) As frmBrainSchool
         form.Dispose()
         AppState.RowCount = 0
-        Dim again As New frmBrainSchool()
-        again.Show()
-        Application.DoEvents()
-        Return again
+        Return Show()
     End Function
 
     Public Function MessageCaption(ByVal item As MenuItem) As String
