@@ -1,8 +1,9 @@
 Namespace BrainSchool
     ''' <summary>
-    ''' The keypad and game flags of the Sudoku and Kakuro forms.
+    ''' The keypad and game flags of the Sudoku and Kakuro forms; one object that each form's parts
+    ''' share under their own names.
     ''' </summary>
-    Public Structure ProgramFlags
+    Public Class ProgramFlags
         Public KeypadIsSticky As Boolean
         Public KeypadIsDraggable As Boolean
         Public AutohideKeypad As Boolean
@@ -13,15 +14,16 @@ Namespace BrainSchool
         Public GameFinishedSuDokuComplete As Boolean
         Public GameFinishedKakuroComplete As Boolean
         Public LevelSelected As Integer
-    End Structure
+    End Class
 
     ''' <summary>
-    ''' The layout of a puzzle form: QVGA for the small screen (240 pixels), Square for 240 by 240.
+    ''' The layout of a puzzle form: QVGA for the small screen (240 pixels), Square for 240 by 240;
+    ''' one object that the form's parts share.
     ''' </summary>
-    Public Structure Orient
+    Public Class Orient
         Public QVGA As Boolean
         Public Square As Boolean
-    End Structure
+    End Class
 
     ''' <summary>
     ''' One undo step of the Sudoku board.

@@ -296,7 +296,7 @@ Partial Public Class frmSuDoku
         End If
 
         ' Stores the selected cell, with row as the horizontal index and col as the vertical one.
-        GGB7eGGBUw = row : o7J7fo7Jqy = col
+        GGB7eGGBUw = row : o7J7fo7Jqy = col : gnSuDokuCol = row : gnSuDokuRow = col : LastX = row : LastY = col
 
         ' col picks the band of boxes and row picks the box within it, numbering boxes 1 to 9
         ' across and then down. For example, row 5, col 8 gives box 8.
@@ -673,9 +673,9 @@ Partial Public Class frmSuDoku
 
         If IsSolved() Then
             'check if any problems remain
-            If IsDigmaBlockOk(False) Then IsRandomError = True
-            If IsColumnOk(False) Then IsRandomError = True
-            If IsRowOk(False) Then IsRandomError = True
+            If Not IsDigmaBlockOk(False) Then IsRandomError = True
+            If Not IsColumnOk(False) Then IsRandomError = True
+            If Not IsRowOk(False) Then IsRandomError = True
 
             If IsRandomError Then Exit Sub
 

@@ -4,7 +4,7 @@ Partial Public Class frmSuDoku
 
 #Region "Orientations"
 
-    Dim ElementAttributes As Imaging.ImageAttributes
+    Dim ElementAttributes As System.Drawing.Imaging.ImageAttributes
     Dim OthersBrush As SolidBrush
     Dim buttonimg As Image
     Dim dgfx As Graphics

@@ -240,7 +240,7 @@ Partial Public Class frmSuDoku
     ''' </summary>
     Public Shared Property DefInstance() As frmSuDoku
         Get
-            If m_vb6FormDefInstance Is Nothing Then
+            If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 ' Stays True only while the constructor runs from here. If New throws, the flag is
                 ' left True and the field is still Nothing, so the next Get tries again.
                 m_InitializingDefInstance = True

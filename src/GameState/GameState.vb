@@ -61,5 +61,102 @@ Namespace LYMDvtoCLYMDvtYahaX
         ''' The registration flag that the game gate tests.
         ''' </summary>
         Public tk As Boolean
+
+        ''' <summary>
+        ''' The sound switch of the current record.
+        ''' </summary>
+        Public Class xUCqTxUCWx
+            Public Shared ReadOnly Property Yvrq3Yvryh() As String
+                Get
+                    Return Imaging.AppState.CurrentRecord.SoundsEnabled
+                End Get
+            End Property
+        End Class
+
+        ''' <summary>
+        ''' The text the program keeps while a message box is up.
+        ''' </summary>
+        Public Class LNcqYLNc33
+            Public Shared Property ut() As String
+                Get
+                    Return Imaging.AppState.CurrentItem.Status
+                End Get
+                Set(ByVal value As String)
+                    Imaging.AppState.CurrentItem.Status = value
+                End Set
+            End Property
+        End Class
+
+        Public ReadOnly Property DXHpGDXHCJ() As hssNET.Speaker
+            Get
+                Return Imaging.AppState.LeftSpeaker
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' The key click, also played for an undo step.
+        ''' </summary>
+        Public ReadOnly Property o5epSo5eSV() As hssNET.Sound
+            Get
+                Return Imaging.AppState.ClickSound
+            End Get
+        End Property
+
+        Public ReadOnly Property T0spZT0sOy() As hssNET.Sound
+            Get
+                Return Imaging.AppState.ClickSound
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' The sound of a finished puzzle.
+        ''' </summary>
+        Public ReadOnly Property tb() As hssNET.Sound
+            Get
+                Return Imaging.AppState.WinSound
+            End Get
+        End Property
+    End Module
+End Namespace
+
+''' <summary>
+''' The same state as the Sudoku keypad reads it.
+''' </summary>
+Namespace SharedCode
+    Module Globals
+        Public Class Settings
+            Public Shared ReadOnly Property Sound() As String
+                Get
+                    Return Imaging.AppState.CurrentRecord.SoundsEnabled
+                End Get
+            End Property
+        End Class
+
+        Public ReadOnly Property SoundPlayer() As hssNET.Speaker
+            Get
+                Return Imaging.AppState.LeftSpeaker
+            End Get
+        End Property
+
+        Public ReadOnly Property ClickSound() As hssNET.Sound
+            Get
+                Return Imaging.AppState.ClickSound
+            End Get
+        End Property
+    End Module
+End Namespace
+
+Namespace AppGlobals
+    Module Session
+        Public Class Current
+            Public Shared Property Context() As String
+                Get
+                    Return Imaging.AppState.CurrentItem.Status
+                End Get
+                Set(ByVal value As String)
+                    Imaging.AppState.CurrentItem.Status = value
+                End Set
+            End Property
+        End Class
     End Module
 End Namespace
