@@ -27,6 +27,9 @@ Public Module MainWindow
         For Each open As Form In Application.OpenForms.Cast(Of Form)().ToArray()
             open.Close()
         Next
+        AppState.LayoutInfo.GameName = ""
+        AppState.LayoutInfo.Completed = False
+        AppState.LayoutInfo.Aborted = False
         _last = New frmBrainSchool()
         _last.Show()
         Application.DoEvents()
@@ -127,6 +130,17 @@ Public Module MainWindow
             Application.DoEvents()
         Loop
         Return Now <= limit
+    End Function
+
+    ''' <summary>
+    ''' The same for a game scored by its time: a line of the results screen starts with the seconds
+    ''' taken.
+    ''' </summary>
+    Public Function ShowsTime(ByVal form As frmBrainSchool) As Boolean
+        form.timDisplayResultsForAMoment.Interval = 60000
+        form.Activate()
+        Dim shown As String = FormatNumber(AppState.LayoutInfo.SecondsTaken, 2, TriState.True, TriState.False, TriState.False)
+        Return WaitFor(form, Function() form.Controls.OfType(Of Label)().Any(Function(line) line.Visible And line.Text.StartsWith(shown)))
     End Function
 
     Public Function IsOpen(ByVal formType As Type) As Boolean

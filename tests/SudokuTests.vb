@@ -94,10 +94,7 @@ Public Class SudokuTests
         Assert.Contains(AppState.WinSound, AppState.LeftSpeaker.Played)
         game.timCompletedGame.Interval = 1
         Assert.True(MainWindow.WaitFor(form, Function() game.IsDisposed))
-        form.timDisplayResultsForAMoment.Interval = 60000
-        form.Activate()
-        Dim shown As String = FormatNumber(AppState.LayoutInfo.SecondsTaken, 2, TriState.True, TriState.False, TriState.False)
-        Assert.True(MainWindow.WaitFor(form, Function() form.Controls.OfType(Of Label)().Any(Function(line) line.Visible And line.Text.StartsWith(shown))))
+        Assert.True(MainWindow.ShowsTime(form))
         form.Dispose()
     End Sub
 

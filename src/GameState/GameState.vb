@@ -109,6 +109,12 @@ Namespace LYMDvtoCLYMDvtYahaX
         End Property
 
         ''' <summary>
+        ''' The frame of the chosen colour on a puzzle's keypad, and the fill behind a puzzle's board.
+        ''' </summary>
+        Public ReadOnly lA9qOlA9oa As New Pen(Color.Red)
+        Public ReadOnly rubqNrubHo As New SolidBrush(Color.White)
+
+        ''' <summary>
         ''' The sound of a finished puzzle.
         ''' </summary>
         Public ReadOnly Property tb() As hssNET.Sound
