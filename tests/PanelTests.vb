@@ -56,7 +56,10 @@ Public Class PanelTests
     <Fact>
     Public Sub ShapeMathsTakesTheTileThatCompletesTheSum()
         Dim form As frmBrainSchool = MainWindow.Open()
+        ' A Blocks game played before leaves its target; Shape Maths has none.
+        AppState.LayoutInfo.BlocksTarget = 15
         Assert.True(MainWindow.Launch(form, "NNFEWNNFYp", 1, GetType(frmShapeMaths)))
+        Assert.Equal(0, AppState.LayoutInfo.BlocksTarget + AppState.LayoutInfo.TrackTarget)
         Dim game As frmShapeMaths = frmShapeMaths.DefInstance
         Dim board As MathShapesPanel = game.Controls.OfType(Of MathShapesPanel)().Single()
         PlayRound(form, game, Sub(right)

@@ -115,7 +115,11 @@ Partial Public Class frmBrainSchool
         _graphics.DrawImage(Imaging.AppState.IconImage, New Rectangle(Me.ClientSize.Width - size - 8, y, size, size))
     End Sub
 
+    ''' <summary>
+    ''' Clears the display for the next game, whose launcher sets its own target if it has one.
+    ''' </summary>
     Private Sub ClearGameDisplay()
+        PrepareTargets()
         _graphics.Clear(Color.White)
         picGameDisplay.Image = _backBuffer
         picGameDisplay.Refresh()
@@ -127,7 +131,7 @@ Partial Public Class frmBrainSchool
     Private Sub DisplayTargetInfo()
         _graphics.Clear(Color.White)
         _graphics.DrawString("Level " & _progress.Level, Imaging.AppState.BoldText16Font, _textBrush, 20, 40)
-        If _state.TargetInfoShown Then _graphics.DrawString("Target: " & (Imaging.AppState.LayoutInfo.BlocksTarget + Imaging.AppState.LayoutInfo.TrackTarget), Imaging.AppState.BoldText12Font, _textBrush, 20, 80)
+        If _state.TargetInfoShown And Imaging.AppState.LayoutInfo.BlocksTarget + Imaging.AppState.LayoutInfo.TrackTarget > 0 Then _graphics.DrawString("Target: " & (Imaging.AppState.LayoutInfo.BlocksTarget + Imaging.AppState.LayoutInfo.TrackTarget), Imaging.AppState.BoldText12Font, _textBrush, 20, 80)
         picGameDisplay.Image = _backBuffer
         picGameDisplay.Refresh()
     End Sub

@@ -21,6 +21,7 @@ Partial Public Class frmBrainSchool
         timHighlightSelectedYear.Enabled = False
         Imaging.AppState.LayoutInfo.GameName = StringDecoder.TextCodec.Decode("RQB4AGEAbQA=")
         Imaging.AppState.LayoutInfo.Level = 3
+        PrepareTargets()
         Imaging.AppState.LayoutInfo.Completed = False
         Imaging.AppState.LayoutInfo.Aborted = False
         Imaging.AppState.LayoutInfo.CorrectCount = 0
