@@ -14,19 +14,13 @@ Public Class KakuroTests
         Return GetType(frmKakuro).GetMethod(name, Flags).Invoke(game, arguments)
     End Function
 
-    Private Shared Sub Click(ByVal target As Control, ByVal x As Integer, ByVal y As Integer)
-        Dim args As New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
-        GetType(Control).GetMethod("OnMouseDown", Flags).Invoke(target, {args})
-        GetType(Control).GetMethod("OnMouseUp", Flags).Invoke(target, {args})
-    End Sub
-
     ''' <summary>
     ''' Taps the cell (column, row) of the large board, then the digit on the keypad.
     ''' </summary>
     Private Shared Sub Enter(ByVal game As frmKakuro, ByVal col As Integer, ByVal row As Integer, ByVal digit As Integer)
-        Click(game.picSuDokuGrid, (col - 1) * 53 + 26, (row - 1) * 53 + 26)
+        MainWindow.Click(game.picSuDokuGrid, (col - 1) * 53 + 26, (row - 1) * 53 + 26)
         Assert.True(game.picNewKeypad.Visible)
-        Click(game.picNewKeypad, 40 * ((digit - 1) Mod 3) + 20, 40 * ((digit - 1) \ 3) + 20)
+        MainWindow.Click(game.picNewKeypad, 40 * ((digit - 1) Mod 3) + 20, 40 * ((digit - 1) \ 3) + 20)
     End Sub
 
     Private Shared Function WhiteCells(ByVal game As frmKakuro) As List(Of Point)
@@ -86,10 +80,10 @@ Public Class KakuroTests
                 Assert.Equal(down.Sum(), totals(line, 3).Down)
             Next
         Next
-        Click(game.picSuDokuGrid, 2 * 53 + 40, 5 * 53 + 10)
+        MainWindow.Click(game.picSuDokuGrid, 2 * 53 + 40, 5 * 53 + 10)
         Assert.StartsWith(Field(Of frmKakuro.Tot(,))(game, "voROUvoRYH")(3, 6).Across & " in 6 cells", game.Text)
         Field(Of ProgramFlags)(game, "RN3QxRN36n").GameFinishedKakuroComplete = True
-        Assert.Equal(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), MainWindow.MessageCaption(Sub() Click(game.picSuDokuGrid, 6 * 53 + 26, 6 * 53 + 26)))
+        Assert.Equal(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), MainWindow.MessageCaption(Sub() MainWindow.Click(game.picSuDokuGrid, 6 * 53 + 26, 6 * 53 + 26)))
         game.Close()
         form.Dispose()
     End Sub

@@ -97,10 +97,17 @@ Public Module MainWindow
     ''' </summary>
     Public Sub PressKey(ByVal keypad As Control, ByVal key As Char)
         Dim index As Integer = "12345C67890E".IndexOf(key)
-        Dim args As New MouseEventArgs(MouseButtons.Left, 1, (index Mod 6) * (keypad.Width \ 6) + 5, (index \ 6) * (keypad.Height \ 2) + 5, 0)
+        Click(keypad, (index Mod 6) * (keypad.Width \ 6) + 5, (index \ 6) * (keypad.Height \ 2) + 5)
+    End Sub
+
+    ''' <summary>
+    ''' Presses and releases the left button at (x, y) on the control, as the mouse does.
+    ''' </summary>
+    Public Sub Click(ByVal target As Control, ByVal x As Integer, ByVal y As Integer)
+        Dim args As New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
         Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        GetType(Control).GetMethod("OnMouseDown", flags).Invoke(keypad, {args})
-        GetType(Control).GetMethod("OnMouseUp", flags).Invoke(keypad, {args})
+        GetType(Control).GetMethod("OnMouseDown", flags).Invoke(target, {args})
+        GetType(Control).GetMethod("OnMouseUp", flags).Invoke(target, {args})
     End Sub
 
     ''' <summary>

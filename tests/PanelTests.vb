@@ -14,12 +14,6 @@ Public Class PanelTests
         Return game.Controls.OfType(Of Label)().First().Text
     End Function
 
-    Private Shared Sub Click(ByVal panel As Control, ByVal point As Point)
-        Dim args As New MouseEventArgs(MouseButtons.Left, 1, point.X, point.Y, 0)
-        GetType(Control).GetMethod("OnMouseDown", Flags).Invoke(panel, {args})
-        GetType(Control).GetMethod("OnMouseUp", Flags).Invoke(panel, {args})
-    End Sub
-
     ''' <summary>
     ''' Answers each stage, the second one wrong, as the given action does, checking each mark,
     ''' until the game closes; then the main window shows the score.
@@ -70,7 +64,7 @@ Public Class PanelTests
                                   Dim column As Integer = If(right, question.nValidButtonX, (question.nValidButtonX + 1) Mod columns)
                                   Dim left As Integer = CInt((board.Width - columns * size - (columns - 1) * 2) / 2)
                                   Dim top As Integer = CInt((board.Height - size - rows * size - (rows - 1) * 2) / 3) * 2 + size
-                                  Click(board, New Point(left + column * (size + 2) + size \ 2, top + question.nValidButtonY * (size + 2) + size \ 2))
+                                  MainWindow.Click(board, left + column * (size + 2) + size \ 2, top + question.nValidButtonY * (size + 2) + size \ 2)
                               End Sub)
         form.Dispose()
     End Sub
@@ -86,7 +80,7 @@ Public Class PanelTests
                                   Dim solution As PaperPuzzlePanel.Solution = CType(Field(puzzle, "m_SolCounter"), PaperPuzzlePanel.Solution)
                                   Dim net As Integer = If(right, solution.nValidFigure, (solution.nValidFigure + 1) Mod solution.count)
                                   Dim button As Rectangle = CType(CType(Field(puzzle, "m_ButtonRects"), ArrayList)(net), Rectangle)
-                                  Click(puzzle, New Point(button.X + button.Width \ 2, button.Y + button.Height \ 2))
+                                  MainWindow.Click(puzzle, button.X + button.Width \ 2, button.Y + button.Height \ 2)
                               End Sub)
         form.Dispose()
     End Sub
@@ -111,7 +105,7 @@ Public Class PanelTests
                            Dim index As Integer = "QWERTYUIOPASDFGHJKLZXCVBNM<*".IndexOf(letter)
                            Dim row As Integer = If(index < 10, 0, If(index < 19, 1, 2))
                            Dim column As Integer = index - If(row = 0, 0, If(row = 1, 10, 19))
-                           Click(keypad, New Point(column * width + If(row = 0, 0, width \ 2) + width \ 2, row * (keypad.Height \ 3) + 5))
+                           MainWindow.Click(keypad, column * width + If(row = 0, 0, width \ 2) + width \ 2, row * (keypad.Height \ 3) + 5)
                        Next
                    End Sub
         type(CStr(words(0)))

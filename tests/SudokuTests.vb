@@ -18,18 +18,12 @@ Public Class SudokuTests
         Return GetType(frmSuDoku).GetMethod(name, Flags).Invoke(game, arguments)
     End Function
 
-    Private Shared Sub Click(ByVal target As Control, ByVal x As Integer, ByVal y As Integer)
-        Dim args As New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
-        GetType(Control).GetMethod("OnMouseDown", Flags).Invoke(target, {args})
-        GetType(Control).GetMethod("OnMouseUp", Flags).Invoke(target, {args})
-    End Sub
-
     ''' <summary>
     ''' Chooses the cell (x across, y down, 1 to 9) as a tap on the large grid does.
     ''' </summary>
     Private Shared Sub ChooseCell(ByVal game As frmSuDoku, ByVal x As Integer, ByVal y As Integer)
         Dim gap = Function(i As Integer) ((i - 1) \ 3) * 2
-        Click(game.picSuDokuGrid, (x - 1) * 52 + gap(x) + 26, (y - 1) * 52 + gap(y) + 26)
+        MainWindow.Click(game.picSuDokuGrid, (x - 1) * 52 + gap(x) + 26, (y - 1) * 52 + gap(y) + 26)
     End Sub
 
     ''' <summary>
@@ -39,15 +33,15 @@ Public Class SudokuTests
     Private Shared Sub Press(ByVal game As frmSuDoku, ByVal key As String)
         If IsNumeric(key) Then
             Dim n As Integer = CInt(key)
-            Click(game.picNewKeypad, 40 * ((n - 1) Mod 3) + 20, 40 * ((n - 1) \ 3) + 20)
+            MainWindow.Click(game.picNewKeypad, 40 * ((n - 1) Mod 3) + 20, 40 * ((n - 1) \ 3) + 20)
         ElseIf key = "erase" Then
-            Click(game.picNewKeypad, 20, 140)
+            MainWindow.Click(game.picNewKeypad, 20, 140)
         ElseIf key = "ok" Then
-            Click(game.picNewKeypad, 80, 140)
+            MainWindow.Click(game.picNewKeypad, 80, 140)
         ElseIf key = "mode" Then
-            Click(game.picNewKeypad, 140, 140)
+            MainWindow.Click(game.picNewKeypad, 140, 140)
         Else
-            Click(game.picNewKeypad, 140, 20 * CInt(key.Substring(6)) - 10)
+            MainWindow.Click(game.picNewKeypad, 140, 20 * CInt(key.Substring(6)) - 10)
         End If
     End Sub
 

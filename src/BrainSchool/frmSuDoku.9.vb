@@ -96,10 +96,11 @@ Partial Public Class frmSuDoku
 
         ' The sprite sheet is missing art: until it is cut, blank pictures of each size stand in.
         Dim digit As Integer = If(T3r9kT3rtq.Square, 17, If(T3r9kT3rtq.QVGA, 25, 51))
+        Dim key As Integer = If(T3r9kT3rtq.QVGA, 17, 51)
         For number As Integer = 1 To 9
             For shade As Integer = 0 To 6
                 P0P7aP0PFv(number, shade) = New Bitmap(digit, digit)
-                lw(number, shade) = New Bitmap(If(T3r9kT3rtq.QVGA And Not T3r9kT3rtq.Square, 17, digit), If(T3r9kT3rtq.QVGA And Not T3r9kT3rtq.Square, 17, digit))
+                lw(number, shade) = New Bitmap(key, key)
             Next
         Next
         Dim strip As Size = If(T3r9kT3rtq.Square, New Size(53, 5), If(T3r9kT3rtq.QVGA, New Size(71, 7), New Size(116, 12)))
