@@ -17,7 +17,9 @@ Public Class ExamTests
         Assert.True(StartYearOneExam(form))
         Assert.Equal(120, GameState.Exam.ExamTimeLeft)
         Assert.True(form.timExamMode.Enabled)
-        AppState.LayoutInfo.CorrectCount = 7
+        For question As Integer = 1 To 7
+            MainWindow.AnswerSum(frmSimpleSums.DefInstance, True)
+        Next
         GameState.Exam.ExamTimeLeft = 1
         form.timDisplayTimeOut.Interval = 1
         form.timDisplayTimeOutForAMomentLonger.Interval = 1
@@ -31,18 +33,31 @@ Public Class ExamTests
         form.Dispose()
     End Sub
 
-    <Fact>
-    Public Sub AnExamWhoseGameClosesInTimeEndsThereAndKeepsOnlyABetterBest()
-        Dim form As frmBrainSchool = MainWindow.Open()
-        AppState.LanguageTables(1).Counter1Value = "9"
+    ''' <summary>
+    ''' Answers a Year 1 exam's ten sums, the given ones wrong, and sees the exam end before its time.
+    ''' </summary>
+    Private Shared Sub AnswerYearOneExam(ByVal form As frmBrainSchool, ByVal wrong As Func(Of Integer, Boolean))
         Assert.True(StartYearOneExam(form))
-        AppState.LayoutInfo.CorrectCount = 5
-        AppState.LayoutInfo.Completed = True
-        frmSimpleSums.DefInstance.Close()
+        Dim game As frmSimpleSums = frmSimpleSums.DefInstance
+        Assert.Equal(3, AppState.LayoutInfo.Level)
+        For question As Integer = 1 To 10
+            MainWindow.AnswerSum(game, Not wrong(question))
+        Next
+        Assert.True(game.IsDisposed)
         form.Activate()
         Assert.True(MainWindow.WaitFor(form, Function() form.mnuMain.Enabled And Not form.timExamMode.Enabled))
+        Assert.InRange(GameState.Exam.ExamTimeLeft, 1, 120)
+    End Sub
+
+    <Fact>
+    Public Sub AYearOneExamAnsweredToItsEndEndsThereAndKeepsOnlyABetterBest()
+        Dim form As frmBrainSchool = MainWindow.Open()
+        AnswerYearOneExam(form, Function(question) question = 4)
         Assert.Equal("9", AppState.LanguageTables(1).Counter1Value)
-        Assert.EndsWith(",5,", AppState.LanguageTables(1).Counter1Text)
+        Assert.EndsWith(",9,", AppState.LanguageTables(1).Counter1Text)
+        AnswerYearOneExam(form, Function(question) True)
+        Assert.Equal("9", AppState.LanguageTables(1).Counter1Value)
+        Assert.EndsWith(",0,", AppState.LanguageTables(1).Counter1Text)
         form.Dispose()
     End Sub
 

@@ -4,18 +4,22 @@ Imports Imaging
 <Collection("Main window")>
 Public Class GameTests
 
+    ''' <summary>
+    ''' For a new pupil, level 1 of each page-one game opens its form where the main window is.
+    ''' </summary>
     <Fact>
     Public Sub LevelOneOfEachPageOneGameShowsItsLevelThenOpensItsForm()
         Dim form As frmBrainSchool = MainWindow.Open()
         Dim games() As Type = {GetType(frmMagicHats), GetType(frmHeaviest), GetType(frmSimpleSums), GetType(frmPlasticPuzzle), GetType(frmShapeMaths)}
         For row As Integer = 0 To 4
-            CType(AppState.LanguageTables(1).GetType().GetField("Exercise0" & (row + 1) & "Unlocked").GetValue(AppState.LanguageTables(1)), Boolean())(1) = True
             Dim game As Type = games(row)
             MainWindow.ClickGame(form, row, 1)
             Assert.False(form.mnuMain.Enabled)
             Assert.True(MainWindow.WaitFor(form, Function() MainWindow.IsOpen(game)))
             Assert.Equal(1, AppState.LayoutInfo.Level)
-            Application.OpenForms.Cast(Of Form)().First(Function(open) open.GetType() Is game).Close()
+            Dim shown As Form = Application.OpenForms.Cast(Of Form)().First(Function(open) open.GetType() Is game)
+            Assert.Equal(form.Location, shown.Location)
+            shown.Close()
             form.Activate()
             Assert.True(MainWindow.WaitFor(form, Function() form.mnuMain.Enabled))
         Next
@@ -27,15 +31,32 @@ Public Class GameTests
         Dim form As frmBrainSchool = MainWindow.Open()
         ' Heaviest (page one, row two) starts with level 1 open; level 2 is locked.
         Assert.Equal("Locked", MainWindow.MessageCaption(Sub() MainWindow.ClickGame(form, 1, 2)))
-        ' Above level 1 a page-one game needs a registered copy.
-        AppState.LanguageTables(1).Exercise02Unlocked(2) = True
+        ' Above level 1 a page-one game needs a registered copy, once full marks have opened it.
+        MainWindow.PlayHeaviest(form, 10)
         Assert.Equal("Unregistered", MainWindow.MessageCaption(Sub() MainWindow.ClickGame(form, 1, 2)))
-        ' The games on the other pages need it at every level.
+        ' The games on the other pages need it at every level, level 1 included.
         form.mnuVarious.PerformClick()
-        AppState.LanguageTables(1).Exercise06Unlocked(1) = True
-        Assert.Equal("Unregistered", MainWindow.MessageCaption(Sub() MainWindow.ClickGame(form, 0, 1)))
-        Assert.False(MainWindow.WaitFor(form, Function() MainWindow.IsOpen(GetType(frmTTables))))
+        Assert.Equal("Unregistered", MainWindow.MessageCaption(Sub() MainWindow.ClickGame(form, 1, 1)))
+        Assert.False(MainWindow.WaitFor(form, Function() MainWindow.IsOpen(GetType(frmBlocks))))
         Assert.True(form.mnuMain.Enabled)
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub SimpleSumsMarksAWrongAnswerUncountedAndHandsItsScoreToTheMainWindow()
+        Dim form As frmBrainSchool = MainWindow.Open()
+        MainWindow.ClickGame(form, 2, 1)
+        Assert.True(MainWindow.WaitFor(form, Function() MainWindow.IsOpen(GetType(frmSimpleSums))))
+        Dim game As frmSimpleSums = frmSimpleSums.DefInstance
+        Dim total As Integer = MainWindow.AnswerSum(game, False)
+        Assert.Contains(game.Controls.OfType(Of Label)(), Function(line) line.Text = "Wrong: it was " & total)
+        Assert.Equal(0, AppState.LayoutInfo.CorrectCount)
+        Assert.Equal(1, AppState.LayoutInfo.QuestionCount)
+        For question As Integer = 2 To 10
+            Assert.InRange(MainWindow.AnswerSum(game, True), 2, 20)
+        Next
+        Assert.True(game.IsDisposed)
+        Assert.True(MainWindow.ShowsResult(form, "9"))
         form.Dispose()
     End Sub
 
@@ -57,26 +78,10 @@ Public Class GameTests
         form.Dispose()
     End Sub
 
-    ''' <summary>
-    ''' Starts Heaviest at level 1, lets it report the score out of 10 and close, and brings the main
-    ''' window back to the front.
-    ''' </summary>
-    Private Shared Sub PlayHeaviest(ByVal form As frmBrainSchool, ByVal correct As Integer)
-        MainWindow.ClickGame(form, 1, 1)
-        Assert.True(MainWindow.WaitFor(form, Function() MainWindow.IsOpen(GetType(frmHeaviest))))
-        AppState.LayoutInfo.CorrectCount = correct
-        AppState.LayoutInfo.QuestionCount = 10
-        AppState.LayoutInfo.SecondsTaken = 42
-        AppState.LayoutInfo.Completed = True
-        frmHeaviest.DefInstance.Close()
-        Assert.True(MainWindow.ShowsResult(form, correct.ToString()))
-        Assert.True(MainWindow.WaitFor(form, Function() form.mnuMain.Enabled))
-    End Sub
-
     <Fact>
     Public Sub AFullScoreShowsTheScoreUnlocksTheNextLevelAndIsKept()
         Dim form As frmBrainSchool = MainWindow.Open()
-        PlayHeaviest(form, 10)
+        MainWindow.PlayHeaviest(form, 10)
         Assert.True(AppState.LanguageTables(1).Exercise02Completed(1))
         Assert.True(AppState.LanguageTables(1).Exercise02Unlocked(2))
         form = MainWindow.Restart(form)
@@ -88,7 +93,7 @@ Public Class GameTests
     <Fact>
     Public Sub APartScoreUnlocksNothing()
         Dim form As frmBrainSchool = MainWindow.Open()
-        PlayHeaviest(form, 7)
+        MainWindow.PlayHeaviest(form, 7)
         Assert.False(AppState.LanguageTables(1).Exercise02Completed(1))
         Assert.False(AppState.LanguageTables(1).Exercise02Unlocked(2))
         form.Dispose()

@@ -15,12 +15,18 @@ Public Class KakuroTests
     End Function
 
     ''' <summary>
-    ''' Taps the cell (column, row) of the large board, then the digit on the keypad.
+    ''' Taps the cell (column, row) of the large board, then moves the mouse to the digit on the
+    ''' keypad, which stays where it is, and taps it.
     ''' </summary>
     Private Shared Sub Enter(ByVal game As frmKakuro, ByVal col As Integer, ByVal row As Integer, ByVal digit As Integer)
         MainWindow.Click(game.picSuDokuGrid, (col - 1) * 53 + 26, (row - 1) * 53 + 26)
         Assert.True(game.picNewKeypad.Visible)
-        MainWindow.Click(game.picNewKeypad, 40 * ((digit - 1) Mod 3) + 20, 40 * ((digit - 1) \ 3) + 20)
+        Dim keypad As Point = game.picNewKeypad.Location
+        Dim x As Integer = 40 * ((digit - 1) Mod 3) + 20
+        Dim y As Integer = 40 * ((digit - 1) \ 3) + 20
+        GetType(Control).GetMethod("OnMouseMove", Flags).Invoke(game.picNewKeypad, {New MouseEventArgs(MouseButtons.None, 0, x, y, 0)})
+        Assert.Equal(keypad, game.picNewKeypad.Location)
+        MainWindow.Click(game.picNewKeypad, x, y)
     End Sub
 
     Private Shared Function WhiteCells(ByVal game As frmKakuro) As List(Of Point)

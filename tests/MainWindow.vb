@@ -101,6 +101,26 @@ Public Module MainWindow
     End Sub
 
     ''' <summary>
+    ''' Types an answer on a game's digit keypad and presses Enter.
+    ''' </summary>
+    Public Sub Answer(ByVal game As Form, ByVal typed As String)
+        For Each key As Char In typed & "E"
+            PressKey(game.Controls.OfType(Of App.Tiles.TileGridControl)().Single(), key)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Reads the sum Simple Sums shows ("a + b = ?") and types its total, or one more when wrong;
+    ''' returns the total.
+    ''' </summary>
+    Public Function AnswerSum(ByVal game As Form, ByVal right As Boolean) As Integer
+        Dim terms() As String = game.Controls.OfType(Of Label)().Single(Function(line) line.Text.EndsWith("= ?")).Text.Split(" "c)
+        Dim total As Integer = CInt(terms(0)) + CInt(terms(2))
+        Answer(game, CStr(If(right, total, total + 1)))
+        Return total
+    End Function
+
+    ''' <summary>
     ''' Presses and releases the left button at (x, y) on the control, as the mouse does.
     ''' </summary>
     Public Sub Click(ByVal target As Control, ByVal x As Integer, ByVal y As Integer)
@@ -149,6 +169,22 @@ Public Module MainWindow
         Dim shown As String = FormatNumber(AppState.LayoutInfo.SecondsTaken, 2, TriState.True, TriState.False, TriState.False)
         Return WaitFor(form, Function() form.Controls.OfType(Of Label)().Any(Function(line) line.Visible And line.Text.StartsWith(shown)))
     End Function
+
+    ''' <summary>
+    ''' Starts Heaviest at level 1, lets it report the score out of 10 and close, and brings the main
+    ''' window back to the front.
+    ''' </summary>
+    Public Sub PlayHeaviest(ByVal form As frmBrainSchool, ByVal correct As Integer)
+        ClickGame(form, 1, 1)
+        Assert.True(WaitFor(form, Function() IsOpen(GetType(frmHeaviest))))
+        AppState.LayoutInfo.CorrectCount = correct
+        AppState.LayoutInfo.QuestionCount = 10
+        AppState.LayoutInfo.SecondsTaken = 42
+        AppState.LayoutInfo.Completed = True
+        frmHeaviest.DefInstance.Close()
+        Assert.True(ShowsResult(form, correct.ToString()))
+        Assert.True(WaitFor(form, Function() form.mnuMain.Enabled))
+    End Sub
 
     Public Function IsOpen(ByVal formType As Type) As Boolean
         Return Application.OpenForms.Cast(Of Form)().Any(Function(open) open.GetType() Is formType)

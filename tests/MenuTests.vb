@@ -17,15 +17,19 @@ Public Class MenuTests
         form.Dispose()
     End Sub
 
+    Private Shared Sub Rename(ByVal form As frmBrainSchool, ByVal name As String)
+        form.mnuEditPlayerName.PerformClick()
+        Assert.True(form.fraEditPupilsName.Visible)
+        form.txtPupilName.Text = name
+        GetType(frmBrainSchool).GetMethod("txtPupilName_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {form.txtPupilName, New KeyEventArgs(Keys.Enter)})
+        Assert.False(form.fraEditPupilsName.Visible)
+    End Sub
+
     <Fact>
     Public Sub ARenamedPupilKeepsTheNameAfterARestart()
         Dim form As frmBrainSchool = MainWindow.Open()
         form.mnuPlayer03.PerformClick()
-        form.mnuEditPlayerName.PerformClick()
-        Assert.True(form.fraEditPupilsName.Visible)
-        form.txtPupilName.Text = "Ann"
-        GetType(frmBrainSchool).GetMethod("txtPupilName_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {form.txtPupilName, New KeyEventArgs(Keys.Enter)})
-        Assert.False(form.fraEditPupilsName.Visible)
+        Rename(form, "Ann")
         Assert.Equal("Ann", form.Text)
         form = MainWindow.Restart(form)
         Assert.Equal("Ann", form.mnuPlayer03.Text)
@@ -34,16 +38,20 @@ Public Class MenuTests
     End Sub
 
     <Fact>
-    Public Sub ResettingClearsOnlyTheCurrentPupilUnlessAllAreAsked()
+    Public Sub ResettingClearsOnlyTheCurrentPupilUnlessAllAreAskedAndKeepsTheNames()
         Dim form As frmBrainSchool = MainWindow.Open()
+        form.mnuPlayer04.PerformClick()
+        MainWindow.PlayHeaviest(form, 10)
         form.mnuPlayer03.PerformClick()
-        AppState.LanguageTables(3).Exercise01Completed(2) = True
-        AppState.LanguageTables(4).Exercise01Completed(2) = True
+        Rename(form, "Ann")
+        MainWindow.PlayHeaviest(form, 10)
         form.mnuResetCurrentPupilResults.PerformClick()
-        Assert.False(AppState.LanguageTables(3).Exercise01Completed(2))
-        Assert.True(AppState.LanguageTables(4).Exercise01Completed(2))
+        Assert.False(AppState.LanguageTables(3).Exercise02Completed(1))
+        Assert.True(AppState.LanguageTables(4).Exercise02Completed(1))
         form.mnuResetAllPupilsResults.PerformClick()
-        Assert.False(AppState.LanguageTables(4).Exercise01Completed(2))
+        Assert.False(AppState.LanguageTables(4).Exercise02Completed(1))
+        form = MainWindow.Restart(form)
+        Assert.Equal("Ann", form.mnuPlayer03.Text)
         form.Dispose()
     End Sub
 

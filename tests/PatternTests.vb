@@ -19,12 +19,6 @@ Public Class PatternTests
         Return game.Controls.OfType(Of Label)().Select(Function(line) line.Text).ToArray()
     End Function
 
-    Private Shared Sub Answer(ByVal game As frmNumberPatterns, ByVal typed As String)
-        For Each key As Char In typed & "E"
-            MainWindow.PressKey(Keypad(game), key)
-        Next
-    End Sub
-
     <Fact>
     Public Sub ARoundMarksEachAnswerAndHandsItsScoreToTheMainWindow()
         Dim form As frmBrainSchool = MainWindow.Open()
@@ -32,15 +26,15 @@ Public Class PatternTests
         Dim game As frmNumberPatterns = frmNumberPatterns.DefInstance
         Assert.Contains(Pattern(game, 0, "patternquestion") & "?", Shown(game))
         Assert.Equal(5, Pattern(game, 0, "patternquestion").Split(","c).Length)
-        Answer(game, Pattern(game, 0, "patternanswer"))
+        MainWindow.Answer(game, Pattern(game, 0, "patternanswer"))
         Assert.Contains("Right!", Shown(game))
         Assert.Contains(Pattern(game, 1, "patternquestion") & "?", Shown(game))
         MainWindow.PressKey(Keypad(game), "9"c)
         MainWindow.PressKey(Keypad(game), "C"c)
-        Answer(game, Pattern(game, 1, "patternanswer") & "0")
+        MainWindow.Answer(game, Pattern(game, 1, "patternanswer") & "0")
         Assert.Contains("Wrong: it was " & Pattern(game, 1, "patternanswer"), Shown(game))
         For pos As Integer = 2 To 9
-            Answer(game, Pattern(game, pos, "patternanswer"))
+            MainWindow.Answer(game, Pattern(game, pos, "patternanswer"))
         Next
         Assert.True(game.IsDisposed)
         Assert.Equal(10, AppState.LayoutInfo.QuestionCount)
@@ -58,7 +52,7 @@ Public Class PatternTests
         Assert.Equal(180, GameState.Exam.ExamTimeLeft)
         Dim game As frmNumberPatterns = frmNumberPatterns.DefInstance
         Assert.Equal(5, Pattern(game, 0, "patternquestion").Split(","c).Length)
-        Answer(game, Pattern(game, 0, "patternanswer"))
+        MainWindow.Answer(game, Pattern(game, 0, "patternanswer"))
         GameState.Exam.ExamTimeLeft = 1
         form.timDisplayTimeOut.Interval = 1
         form.timDisplayTimeOutForAMomentLonger.Interval = 1
@@ -66,6 +60,28 @@ Public Class PatternTests
         Assert.True(MainWindow.WaitFor(form, Function() form.mnuMain.Enabled))
         Assert.True(game.IsDisposed)
         Assert.Equal("1", AppState.LanguageTables(1).Counter3Value)
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub AFirstFullScoreAtLevelFiveShowsTheFinalLevelMessage()
+        Dim form As frmBrainSchool = MainWindow.Open()
+        Assert.True(MainWindow.Launch(form, "vacDbvacxo", 5, GetType(frmNumberPatterns)))
+        Dim game As frmNumberPatterns = frmNumberPatterns.DefInstance
+        For pos As Integer = 0 To 9
+            MainWindow.Answer(game, Pattern(game, pos, "patternanswer"))
+        Next
+        form.timDisplayResultsForAMoment.Interval = 1
+        form.timHideExpertMessage.Interval = 60000
+        form.timHideProgressMessage.Interval = 60000
+        form.Activate()
+        Dim limit As Date = Now.AddSeconds(5)
+        Do Until form.timHideExpertMessage.Enabled Or form.timHideProgressMessage.Enabled Or Now > limit
+            Application.DoEvents()
+        Loop
+        Assert.True(form.timHideExpertMessage.Enabled)
+        Assert.False(form.timHideProgressMessage.Enabled)
+        Assert.True(AppState.LanguageTables(1).Exercise14Completed(5))
         form.Dispose()
     End Sub
 

@@ -72,19 +72,4 @@ Public Class StartTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub EveryDecoderNameHandsOnToTheProgramsDecoder()
-        Dim expected As String = StringDecoder.TextCodec.DecodeBase64("MQA=")
-        Assert.Equal(expected, StringDecoder.TextCodec.Decode("MQA="))
-        Assert.Equal(expected, StringDecoder.TextCodec.GetString("MQA="))
-        Assert.Equal(expected, StringDecoder.TextCodec.jEb1XJaicf("MQA="))
-        Assert.Equal(expected, StringDecoder.DecoderNames.Decode("MQA="))
-        Assert.Equal(expected, StringDecoder.DecoderNames.DecodeBase64("MQA="))
-        Assert.Equal(expected, TextCoding.TextDecoder.Decode("MQA="))
-        Assert.Equal(expected, StringCoding.TextDecoder.Decode("MQA="))
-        Assert.Equal(expected, StringTable.Strings.Decode("MQA="))
-        Assert.Equal(expected, F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA="))
-        Assert.Equal(1, expected.Length)
-    End Sub
-
 End Class

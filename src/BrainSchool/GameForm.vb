@@ -18,14 +18,28 @@ Namespace BrainSchool
             End Set
         End Property
 
+        Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+            OpenAtMainWindow(Me)
+            MyBase.OnLoad(e)
+        End Sub
+
         Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
             If Not Imaging.AppState.LayoutInfo.Completed Then Imaging.AppState.LayoutInfo.Aborted = True
             MyBase.OnFormClosed(e)
         End Sub
     End Class
 
+    Friend Module GameWindows
+        ''' <summary>
+        ''' A game's form opens where the main window is, so the whole of it is on the screen.
+        ''' </summary>
+        Friend Sub OpenAtMainWindow(ByVal game As Form)
+            game.StartPosition = FormStartPosition.Manual
+            game.Location = Application.OpenForms.OfType(Of frmBrainSchool)().First().Location
+        End Sub
+    End Module
+
     ' The games of which the tree holds no code: each is its plain form.
-    Public Class frmSimpleSums : Inherits GameForm(Of frmSimpleSums) : End Class
     Public Class frmTTables : Inherits GameForm(Of frmTTables) : End Class
     Public Class frmMaze : Inherits GameForm(Of frmMaze) : End Class
     Public Class frmMagicHats : Inherits GameForm(Of frmMagicHats) : End Class

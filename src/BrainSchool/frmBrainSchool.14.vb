@@ -34,15 +34,24 @@ Partial Public Class frmBrainSchool
     End Sub
 
     Private Sub mnuResetCurrentPupilResults_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuResetCurrentPupilResults.Click
-        InitializeLevel(Imaging.AppState.RowCount)
+        ResetResults(Imaging.AppState.RowCount)
         ShowPupil()
     End Sub
 
     Private Sub mnuResetAllPupilsResults_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuResetAllPupilsResults.Click
         For pupil As Integer = 1 To 10
-            InitializeLevel(pupil)
+            ResetResults(pupil)
         Next
         ShowPupil()
+    End Sub
+
+    ''' <summary>
+    ''' A pupil's results start again as InitializeLevel starts them; the pupil keeps the name.
+    ''' </summary>
+    Private Sub ResetResults(ByVal pupil As Integer)
+        Dim name As String = Imaging.AppState.LanguageTables(pupil).Caption
+        InitializeLevel(pupil)
+        Imaging.AppState.LanguageTables(pupil).Caption = name
     End Sub
 #End Region
 

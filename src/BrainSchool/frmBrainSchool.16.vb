@@ -62,7 +62,7 @@ Partial Public Class frmBrainSchool
         Dim game As Integer = Array.IndexOf(New String() {gszMagicHat, gszMagicHat2, gszSpipleSums, gszPlasticPupple, gszCarAadrasPause, gszTables, gszTables2, gszClassResister, gszTwins, gszTwins2, gszSchoolTrip, gszSchoolTrip2, gszSchoolBus, gszNumberPatterns, gszNumberPatterns2, gszRomanHistory, gszRomanHistory2, gszVideo, gszPaperScissors, gszPaperScissors2}, gameName) + 1
         If game = 0 Or level < 1 Or level > 5 Then Exit Sub
         Dim record As ValueType = Imaging.AppState.LanguageTables(Imaging.AppState.RowCount)
-        Dim grades() As String = CType(record.GetType().GetField("Exercise" & game.ToString("00") & "Score3").GetValue(record), String())
+        Dim grades() As String = CType(record.GetType().GetField("Exercise" & game.ToString("00") & "Grade").GetValue(record), String())
         If Not IsNumeric(grades(level)) OrElse CInt(grades(level)) > grade Then grades(level) = CStr(grade)
     End Sub
 
@@ -91,7 +91,7 @@ Partial Public Class frmBrainSchool
             picGameDisplay.Refresh()
         ElseIf thisExercise.ClassifiedAsExpert Or thisExercise.CashSetPointsReached Then
             _graphics.Clear(Color.White)
-            Dim message As String = If(thisExercise.CashSetPointsReached, "All five levels done!", "Well done! The next level is open.")
+            Dim message As String = If(thisExercise.CashSetPointsReached, "All five levels done!", If(Imaging.AppState.LayoutInfo.GameName = StringDecoder.TextCodec.Decode("RQB4AGEAbQA="), "Well done! The exam is finished.", "Well done! The next level is open."))
             _graphics.DrawString(message, Imaging.AppState.BoldText12Font, _textBrush, 20, 60)
             picGameDisplay.Image = _backBuffer
             picGameDisplay.Refresh()
@@ -136,8 +136,11 @@ Partial Public Class frmBrainSchool
         Return GameState.Exam.Finished
     End Function
 
+    ''' <summary>
+    ''' A level below the last was completed for the first time; the last level has its own message.
+    ''' </summary>
     Private Function PassedLearn() As Boolean
-        Return Imaging.AppState.LayoutInfo.NewlyCompleted
+        Return Imaging.AppState.LayoutInfo.NewlyCompleted And Not Imaging.AppState.LayoutInfo.FinalLevelCompleted
     End Function
 
     Private Sub timHideProgressMessage_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timHideProgressMessage.Tick
@@ -145,6 +148,15 @@ Partial Public Class frmBrainSchool
         thisExercise.ClassifiedAsExpert = False
         timCRaster()
         mnuMain.Enabled = True
+    End Sub
+
+    ''' <summary>
+    ''' Home time ends the school day: the pupils' records are saved and the main window closes.
+    ''' </summary>
+    Private Sub timHometime_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timHometime.Tick
+        timHometime.Enabled = False
+        SaveRecords()
+        Close()
     End Sub
 
     Private Sub timHideExpertMessage_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timHideExpertMessage.Tick

@@ -56,7 +56,7 @@ Partial Public Class frmBrainSchool
     Private Function CountGrades(ByVal index As Object, ByVal position As Integer, ByVal grade As String) As Integer
         Dim record As ValueType = Imaging.AppState.LanguageTables(CInt(index))
         For game As Integer = 1 To 20
-            Dim grades() As String = CType(record.GetType().GetField("Exercise" & game.ToString("00") & "Score3").GetValue(record), String())
+            Dim grades() As String = CType(record.GetType().GetField("Exercise" & game.ToString("00") & "Grade").GetValue(record), String())
             If grades(position) = grade Then CountGrades += 1
         Next
     End Function

@@ -140,7 +140,7 @@ Partial Public Class frmKakuro
     End Sub
 
     Private Sub picNewKeypad_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picNewKeypad.MouseMove
-        If RN3QxRN36n.KeypadIsDraggable Then
+        If RN3QxRN36n.KeypadIsDraggable And e.Button = MouseButtons.Left Then
             ' Moves of 3 pixels or less on both axes are treated as tap jitter, so a tap is not
             ' mistaken for a drag. e.X and e.Y are relative to the keypad, which moves with each
             ' step. Keeping iSiO1iSimQ and gZBO8gZB2o unchanged therefore keeps the original grab

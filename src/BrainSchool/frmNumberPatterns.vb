@@ -1,6 +1,6 @@
 Namespace BrainSchool
 Partial Public Class frmNumberPatterns
-    Inherits GameForm(Of frmNumberPatterns)
+    Inherits KeypadRoundForm(Of frmNumberPatterns)
 
     ''' <summary>
     ''' Fills MyPattern(pos) with a random pattern for the current user's level: shown terms go to

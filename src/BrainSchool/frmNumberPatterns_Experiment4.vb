@@ -1,6 +1,6 @@
 Namespace BrainSchool
 Partial Public Class frmNumberPatterns
-    Inherits GameForm(Of frmNumberPatterns)
+    Inherits KeypadRoundForm(Of frmNumberPatterns)
 
     ''' <summary>
     ''' A value type: assignment copies both fields, and unset strings are Nothing.

@@ -50,6 +50,7 @@ Partial Public Class frmSuDoku
         InitComboBoxes()
 
         ClientSize = New Size(480, 640)
+        OpenAtMainWindow(Me)
         blnFormLoaded = True
         SetLayout()
         timTime.Interval = 1000

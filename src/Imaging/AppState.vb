@@ -386,120 +386,140 @@ Module AppState
         Public Exercise01Score2() As String
         Public Exercise01Score3() As String
         Public Exercise01Goal() As String
+        Public Exercise01Grade() As String
         Public Exercise02Unlocked() As Boolean
         Public Exercise02Completed() As Boolean
         Public Exercise02Score1() As String
         Public Exercise02Score2() As String
         Public Exercise02Score3() As String
         Public Exercise02Goal() As String
+        Public Exercise02Grade() As String
         Public Exercise03Unlocked() As Boolean
         Public Exercise03Completed() As Boolean
         Public Exercise03Score1() As String
         Public Exercise03Score2() As String
         Public Exercise03Score3() As String
         Public Exercise03Goal() As String
+        Public Exercise03Grade() As String
         Public Exercise04Unlocked() As Boolean
         Public Exercise04Completed() As Boolean
         Public Exercise04Score1() As String
         Public Exercise04Score2() As String
         Public Exercise04Score3() As String
         Public Exercise04Goal() As String
+        Public Exercise04Grade() As String
         Public Exercise05Unlocked() As Boolean
         Public Exercise05Completed() As Boolean
         Public Exercise05Score1() As String
         Public Exercise05Score2() As String
         Public Exercise05Score3() As String
         Public Exercise05Goal() As String
+        Public Exercise05Grade() As String
         Public Exercise06Unlocked() As Boolean
         Public Exercise06Completed() As Boolean
         Public Exercise06Score1() As String
         Public Exercise06Score2() As String
         Public Exercise06Score3() As String
         Public Exercise06Goal() As String
+        Public Exercise06Grade() As String
         Public Exercise07Unlocked() As Boolean
         Public Exercise07Completed() As Boolean
         Public Exercise07Score1() As String
         Public Exercise07Score2() As String
         Public Exercise07Score3() As String
         Public Exercise07Goal() As String
+        Public Exercise07Grade() As String
         Public Exercise08Unlocked() As Boolean
         Public Exercise08Completed() As Boolean
         Public Exercise08Score1() As String
         Public Exercise08Score2() As String
         Public Exercise08Score3() As String
         Public Exercise08Goal() As String
+        Public Exercise08Grade() As String
         Public Exercise09Unlocked() As Boolean
         Public Exercise09Completed() As Boolean
         Public Exercise09Score1() As String
         Public Exercise09Score2() As String
         Public Exercise09Score3() As String
         Public Exercise09Goal() As String
+        Public Exercise09Grade() As String
         Public Exercise10Unlocked() As Boolean
         Public Exercise10Completed() As Boolean
         Public Exercise10Score1() As String
         Public Exercise10Score2() As String
         Public Exercise10Score3() As String
         Public Exercise10Goal() As String
+        Public Exercise10Grade() As String
         Public Exercise11Unlocked() As Boolean
         Public Exercise11Completed() As Boolean
         Public Exercise11Score1() As String
         Public Exercise11Score2() As String
         Public Exercise11Score3() As String
         Public Exercise11Goal() As String
+        Public Exercise11Grade() As String
         Public Exercise12Unlocked() As Boolean
         Public Exercise12Completed() As Boolean
         Public Exercise12Score1() As String
         Public Exercise12Score2() As String
         Public Exercise12Score3() As String
         Public Exercise12Goal() As String
+        Public Exercise12Grade() As String
         Public Exercise13Unlocked() As Boolean
         Public Exercise13Completed() As Boolean
         Public Exercise13Score1() As String
         Public Exercise13Score2() As String
         Public Exercise13Score3() As String
         Public Exercise13Goal() As String
+        Public Exercise13Grade() As String
         Public Exercise14Unlocked() As Boolean
         Public Exercise14Completed() As Boolean
         Public Exercise14Score1() As String
         Public Exercise14Score2() As String
         Public Exercise14Score3() As String
         Public Exercise14Goal() As String
+        Public Exercise14Grade() As String
         Public Exercise15Unlocked() As Boolean
         Public Exercise15Completed() As Boolean
         Public Exercise15Score1() As String
         Public Exercise15Score2() As String
         Public Exercise15Score3() As String
         Public Exercise15Goal() As String
+        Public Exercise15Grade() As String
         Public Exercise16Unlocked() As Boolean
         Public Exercise16Completed() As Boolean
         Public Exercise16Score1() As String
         Public Exercise16Score2() As String
         Public Exercise16Score3() As String
         Public Exercise16Goal() As String
+        Public Exercise16Grade() As String
         Public Exercise17Unlocked() As Boolean
         Public Exercise17Completed() As Boolean
         Public Exercise17Score1() As String
         Public Exercise17Score2() As String
         Public Exercise17Score3() As String
         Public Exercise17Goal() As String
+        Public Exercise17Grade() As String
         Public Exercise18Unlocked() As Boolean
         Public Exercise18Completed() As Boolean
         Public Exercise18Score1() As String
         Public Exercise18Score2() As String
         Public Exercise18Score3() As String
         Public Exercise18Goal() As String
+        Public Exercise18Grade() As String
         Public Exercise19Unlocked() As Boolean
         Public Exercise19Completed() As Boolean
         Public Exercise19Score1() As String
         Public Exercise19Score2() As String
         Public Exercise19Score3() As String
         Public Exercise19Goal() As String
+        Public Exercise19Grade() As String
         Public Exercise20Unlocked() As Boolean
         Public Exercise20Completed() As Boolean
         Public Exercise20Score1() As String
         Public Exercise20Score2() As String
         Public Exercise20Score3() As String
         Public Exercise20Goal() As String
+        Public Exercise20Grade() As String
         Public Counter1Value As String
         Public Counter1Text As String
         Public Counter2Value As String

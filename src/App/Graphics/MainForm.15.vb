@@ -16,64 +16,64 @@ Partial Public Class frmBrainSchool
         ' time. A value of the wrong type, or an index the table list does not hold, shows up only
         ' when this runs. The literal is decoded again in each of the twenty checks, and the table
         ' is looked up again for each row.
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise01Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise01Grade(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise02Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise02Grade(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise03Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise03Grade(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise04Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise04Grade(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise05Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise05Grade(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise06Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise06Grade(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise07Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise07Grade(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise08Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise08Grade(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise09Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise09Grade(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise10Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise10Grade(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise11Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise11Grade(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise12Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise12Grade(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise13Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise13Grade(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise14Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise14Grade(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise15Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise15Grade(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise16Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise16Grade(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise17Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise17Grade(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise18Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise18Grade(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise19Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise19Grade(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise20Score3(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise20Grade(5) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count += 1
         End If
         ' If rows are ever added or removed, all three counting functions need the same change, or
@@ -88,64 +88,64 @@ Partial Public Class frmBrainSchool
         Dim count As Integer
         ' This literal is the same one used by CountMatchesInSlot2. If one changes, check whether
         ' the other should change with it.
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise01Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise01Grade(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise02Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise02Grade(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise03Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise03Grade(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise04Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise04Grade(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise05Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise05Grade(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise06Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise06Grade(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise07Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise07Grade(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise08Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise08Grade(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise09Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise09Grade(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise10Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise10Grade(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise11Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise11Grade(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise12Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise12Grade(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise13Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise13Grade(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise14Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise14Grade(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise15Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise15Grade(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise16Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise16Grade(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise17Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise17Grade(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise18Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise18Grade(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise19Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise19Grade(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise20Score3(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise20Grade(1) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
         Return count
@@ -156,64 +156,64 @@ Partial Public Class frmBrainSchool
     ''' </summary>
     Private Function CountMatchesInSlot2(ByVal tableIndex As Object) As Integer
         Dim count As Integer
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise01Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise01Grade(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise02Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise02Grade(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise03Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise03Grade(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise04Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise04Grade(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise05Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise05Grade(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise06Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise06Grade(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise07Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise07Grade(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise08Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise08Grade(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise09Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise09Grade(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise10Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise10Grade(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise11Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise11Grade(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise12Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise12Grade(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise13Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise13Grade(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise14Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise14Grade(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise15Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise15Grade(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise16Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise16Grade(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise17Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise17Grade(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise18Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise18Grade(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise19Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise19Grade(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
-        If (Imaging.AppState.LanguageTables(tableIndex).Exercise20Score3(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
+        If (Imaging.AppState.LanguageTables(tableIndex).Exercise20Grade(2) = StringDecoder.TextCodec.Decode("NAA=")) Then
             count += 1
         End If
         ' Slot 1 and slot 2 are counted separately and never added together here. Any combined

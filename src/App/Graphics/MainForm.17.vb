@@ -17,64 +17,64 @@ Partial Public Class frmBrainSchool
 
         ' Only an exact "-" counts; a blank, a space or any other value here leaves the count
         ' unchanged. For example, dashes in Column03 and Column17 only give 2.
-        If AppState.LanguageTables(tableIndex).Exercise01Score3(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise01Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise02Score3(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise02Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise03Score3(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise03Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise04Score3(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise04Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise05Score3(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise05Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise06Score3(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise06Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise07Score3(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise07Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise08Score3(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise08Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise09Score3(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise09Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise10Score3(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise10Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise11Score3(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise11Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise12Score3(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise12Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise13Score3(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise13Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise14Score3(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise14Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise15Score3(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise15Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise16Score3(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise16Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise17Score3(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise17Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise18Score3(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise18Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise19Score3(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise19Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise20Score3(1) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise20Grade(1) = "-" Then
             count = count + 1
         End If
 
@@ -90,64 +90,64 @@ Partial Public Class frmBrainSchool
         Dim count As Integer
 
 
-        If AppState.LanguageTables(tableIndex).Exercise01Score3(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise01Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise02Score3(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise02Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise03Score3(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise03Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise04Score3(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise04Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise05Score3(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise05Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise06Score3(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise06Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise07Score3(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise07Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise08Score3(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise08Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise09Score3(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise09Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise10Score3(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise10Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise11Score3(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise11Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise12Score3(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise12Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise13Score3(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise13Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise14Score3(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise14Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise15Score3(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise15Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise16Score3(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise16Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise17Score3(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise17Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise18Score3(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise18Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise19Score3(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise19Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise20Score3(2) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise20Grade(2) = "-" Then
             count = count + 1
         End If
 
@@ -161,64 +161,64 @@ Partial Public Class frmBrainSchool
         Dim count As Integer
 
 
-        If AppState.LanguageTables(tableIndex).Exercise01Score3(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise01Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise02Score3(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise02Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise03Score3(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise03Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise04Score3(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise04Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise05Score3(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise05Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise06Score3(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise06Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise07Score3(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise07Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise08Score3(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise08Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise09Score3(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise09Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise10Score3(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise10Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise11Score3(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise11Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise12Score3(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise12Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise13Score3(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise13Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise14Score3(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise14Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise15Score3(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise15Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise16Score3(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise16Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise17Score3(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise17Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise18Score3(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise18Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise19Score3(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise19Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise20Score3(3) = "-" Then
+        If AppState.LanguageTables(tableIndex).Exercise20Grade(3) = "-" Then
             count = count + 1
         End If
 

@@ -65,7 +65,7 @@ Partial Public Class frmBrainSchool
 
         ' Only indexes 1 through 5 of each per-target array are written. Any other element keeps
         ' its value. Twenty exercises times five indexes gives 100 Unlocked flags, 100 Completed
-        ' flags and 400 decoded strings per call.
+        ' flags and 500 decoded strings per call.
         For TargetIdx As Integer = 1 To 5
 
             ' Every exercise starts locked and not completed. The unlocks at the end of this
@@ -82,9 +82,11 @@ Partial Public Class frmBrainSchool
             ' The goal is stored as text too. It starts with a different decoded value from the
             ' score slots, and that value is the same for every exercise and index.
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise01Goal(TargetIdx) = StringDecoder.TextCodec.Decode("MQAwADAA")
+            ' The grade the reports count starts unplayed, as the score slots do.
+            Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise01Grade(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
 
-            ' Exercises 02 through 20 repeat the same six assignments as exercise 01. A new
-            ' exercise needs all six, or part of it keeps values from the previous record.
+            ' Exercises 02 through 20 repeat the same seven assignments as exercise 01. A new
+            ' exercise needs all seven, or part of it keeps values from the previous record.
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise02Unlocked(TargetIdx) = False
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise02Completed(TargetIdx) = False
 
@@ -92,6 +94,7 @@ Partial Public Class frmBrainSchool
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise02Score2(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise02Score3(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise02Goal(TargetIdx) = StringDecoder.TextCodec.Decode("MQAwADAA")
+            Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise02Grade(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
 
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise03Unlocked(TargetIdx) = False
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise03Completed(TargetIdx) = False
@@ -100,6 +103,7 @@ Partial Public Class frmBrainSchool
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise03Score2(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise03Score3(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise03Goal(TargetIdx) = StringDecoder.TextCodec.Decode("MQAwADAA")
+            Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise03Grade(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
 
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise04Unlocked(TargetIdx) = False
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise04Completed(TargetIdx) = False
@@ -108,6 +112,7 @@ Partial Public Class frmBrainSchool
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise04Score2(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise04Score3(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise04Goal(TargetIdx) = StringDecoder.TextCodec.Decode("MQAwADAA")
+            Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise04Grade(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
 
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise05Unlocked(TargetIdx) = False
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise05Completed(TargetIdx) = False
@@ -116,6 +121,7 @@ Partial Public Class frmBrainSchool
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise05Score2(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise05Score3(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise05Goal(TargetIdx) = StringDecoder.TextCodec.Decode("MQAwADAA")
+            Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise05Grade(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
 
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise06Unlocked(TargetIdx) = False
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise06Completed(TargetIdx) = False
@@ -124,6 +130,7 @@ Partial Public Class frmBrainSchool
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise06Score2(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise06Score3(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise06Goal(TargetIdx) = StringDecoder.TextCodec.Decode("MQAwADAA")
+            Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise06Grade(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
 
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise07Unlocked(TargetIdx) = False
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise07Completed(TargetIdx) = False
@@ -132,6 +139,7 @@ Partial Public Class frmBrainSchool
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise07Score2(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise07Score3(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise07Goal(TargetIdx) = StringDecoder.TextCodec.Decode("MQAwADAA")
+            Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise07Grade(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
 
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise08Unlocked(TargetIdx) = False
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise08Completed(TargetIdx) = False
@@ -140,6 +148,7 @@ Partial Public Class frmBrainSchool
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise08Score2(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise08Score3(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise08Goal(TargetIdx) = StringDecoder.TextCodec.Decode("MQAwADAA")
+            Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise08Grade(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
 
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise09Unlocked(TargetIdx) = False
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise09Completed(TargetIdx) = False
@@ -148,6 +157,7 @@ Partial Public Class frmBrainSchool
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise09Score2(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise09Score3(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise09Goal(TargetIdx) = StringDecoder.TextCodec.Decode("MQAwADAA")
+            Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise09Grade(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
 
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise10Unlocked(TargetIdx) = False
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise10Completed(TargetIdx) = False
@@ -156,6 +166,7 @@ Partial Public Class frmBrainSchool
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise10Score2(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise10Score3(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise10Goal(TargetIdx) = StringDecoder.TextCodec.Decode("MQAwADAA")
+            Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise10Grade(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
 
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise11Unlocked(TargetIdx) = False
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise11Completed(TargetIdx) = False
@@ -164,6 +175,7 @@ Partial Public Class frmBrainSchool
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise11Score2(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise11Score3(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise11Goal(TargetIdx) = StringDecoder.TextCodec.Decode("MQAwADAA")
+            Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise11Grade(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
 
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise12Unlocked(TargetIdx) = False
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise12Completed(TargetIdx) = False
@@ -172,6 +184,7 @@ Partial Public Class frmBrainSchool
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise12Score2(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise12Score3(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise12Goal(TargetIdx) = StringDecoder.TextCodec.Decode("MQAwADAA")
+            Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise12Grade(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
 
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise13Unlocked(TargetIdx) = False
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise13Completed(TargetIdx) = False
@@ -180,6 +193,7 @@ Partial Public Class frmBrainSchool
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise13Score2(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise13Score3(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise13Goal(TargetIdx) = StringDecoder.TextCodec.Decode("MQAwADAA")
+            Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise13Grade(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
 
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise14Unlocked(TargetIdx) = False
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise14Completed(TargetIdx) = False
@@ -188,6 +202,7 @@ Partial Public Class frmBrainSchool
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise14Score2(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise14Score3(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise14Goal(TargetIdx) = StringDecoder.TextCodec.Decode("MQAwADAA")
+            Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise14Grade(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
 
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise15Unlocked(TargetIdx) = False
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise15Completed(TargetIdx) = False
@@ -196,6 +211,7 @@ Partial Public Class frmBrainSchool
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise15Score2(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise15Score3(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise15Goal(TargetIdx) = StringDecoder.TextCodec.Decode("MQAwADAA")
+            Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise15Grade(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
 
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise16Unlocked(TargetIdx) = False
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise16Completed(TargetIdx) = False
@@ -204,6 +220,7 @@ Partial Public Class frmBrainSchool
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise16Score2(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise16Score3(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise16Goal(TargetIdx) = StringDecoder.TextCodec.Decode("MQAwADAA")
+            Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise16Grade(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
 
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise17Unlocked(TargetIdx) = False
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise17Completed(TargetIdx) = False
@@ -212,6 +229,7 @@ Partial Public Class frmBrainSchool
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise17Score2(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise17Score3(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise17Goal(TargetIdx) = StringDecoder.TextCodec.Decode("MQAwADAA")
+            Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise17Grade(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
 
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise18Unlocked(TargetIdx) = False
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise18Completed(TargetIdx) = False
@@ -220,6 +238,7 @@ Partial Public Class frmBrainSchool
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise18Score2(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise18Score3(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise18Goal(TargetIdx) = StringDecoder.TextCodec.Decode("MQAwADAA")
+            Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise18Grade(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
 
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise19Unlocked(TargetIdx) = False
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise19Completed(TargetIdx) = False
@@ -228,6 +247,7 @@ Partial Public Class frmBrainSchool
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise19Score2(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise19Score3(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise19Goal(TargetIdx) = StringDecoder.TextCodec.Decode("MQAwADAA")
+            Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise19Grade(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
 
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise20Unlocked(TargetIdx) = False
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise20Completed(TargetIdx) = False
@@ -236,6 +256,7 @@ Partial Public Class frmBrainSchool
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise20Score2(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise20Score3(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
             Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise20Goal(TargetIdx) = StringDecoder.TextCodec.Decode("MQAwADAA")
+            Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise20Grade(TargetIdx) = StringDecoder.TextCodec.Decode("LQA=")
         Next TargetIdx
 
         ' Each counter holds a decoded value and a separate text field. The value gets a fixed
@@ -258,13 +279,28 @@ Partial Public Class frmBrainSchool
         Imaging.AppState.LanguageTables(uTargetMoveIdx).Bonus4Earned = False
 
 
-        ' Only exercises 14, 04, 02, 12 and 13, and only at index 1, start unlocked. These lines
-        ' run after the loop that locks everything. Moved above it, they would be cleared again.
+        ' Every exercise starts unlocked at index 1 only. These lines run after the loop that
+        ' locks everything. Moved above it, they would be cleared again.
         Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise14Unlocked(1) = True
         Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise04Unlocked(1) = True
         Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise02Unlocked(1) = True
         Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise12Unlocked(1) = True
         Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise13Unlocked(1) = True
+        Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise01Unlocked(1) = True
+        Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise03Unlocked(1) = True
+        Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise05Unlocked(1) = True
+        Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise06Unlocked(1) = True
+        Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise07Unlocked(1) = True
+        Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise08Unlocked(1) = True
+        Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise09Unlocked(1) = True
+        Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise10Unlocked(1) = True
+        Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise11Unlocked(1) = True
+        Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise15Unlocked(1) = True
+        Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise16Unlocked(1) = True
+        Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise17Unlocked(1) = True
+        Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise18Unlocked(1) = True
+        Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise19Unlocked(1) = True
+        Imaging.AppState.LanguageTables(uTargetMoveIdx).Exercise20Unlocked(1) = True
 
     End Sub
 
