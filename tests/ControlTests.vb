@@ -28,6 +28,23 @@ Public Class ControlTests
             control.ApplyPattern(0)
             RaiseMouse(control, "OnMouseUp", 0, 0)
             Assert.Equal(0, reported)
+            ' The layout mirrored as a whole measures its angles as 0 and still matches the first.
+            control.SetPattern(40, New Bitmap(8, 8), "100 0 0 1 1", "100 0 0 -1 -1")
+            control.ApplyPattern(1)
+            RaiseMouse(control, "OnMouseUp", 0, 0)
+            Assert.Equal(0, reported)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LinkageControlKeepsAPointLevelWithThePivotOnItsSide()
+        Using control As New LinkageControl()
+            control.Size = New Size(400, 300)
+            ' A diamond whose side corners lie level with its pivot.
+            control.BuildChain({1, 20, 20, 4, 20, 0, 40, 20, 20, 40, 0, 20})
+            Dim unit As Object = CType(GetType(LinkageControl).GetField("_joints", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(control), Array).GetValue(0)
+            Dim points() As Point = CType(unit.GetType().GetField("_points").GetValue(unit), Point())
+            Assert.InRange(points.Max(Function(p) p.X) - points.Min(Function(p) p.X), 145, 155)
         End Using
     End Sub
 
@@ -44,6 +61,27 @@ Public Class ControlTests
             AddHandler strip.SelectionChanged, Sub(index) pressed = index
             RaiseMouse(strip, "OnMouseDown", 250, 30)
             Assert.Equal(2, pressed)
+            ' The two pixels right of the last of three 100-pixel buttons hold no button.
+            strip.Width = 302
+            RaiseMouse(strip, "OnMouseDown", 301, 30)
+            Assert.Equal(2, pressed)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub KeypadsDrawMagentaClearAndTakeAnySize()
+        Using strip As New ImageStripControl(), letters As New LetterGrid.LetterGridControl()
+            strip.Size = New Size(100, 60)
+            Dim picture As New Bitmap(16, 16)
+            Using g As Graphics = Graphics.FromImage(picture)
+                g.Clear(Color.Magenta)
+            End Using
+            strip.AddSlot(picture, 1)
+            Dim shot As New Bitmap(100, 60)
+            strip.DrawToBitmap(shot, New Rectangle(0, 0, 100, 60))
+            Assert.NotEqual(Color.Magenta.ToArgb(), shot.GetPixel(50, 30).ToArgb())
+            strip.Height = 0
+            letters.Size = New Size(5, 2)
         End Using
     End Sub
 

@@ -85,6 +85,11 @@ Public Class ExamTests
         Assert.Equal(New Date(2026, 3, 8), graph.GetSelectedDate())
         press(2)
         Assert.Equal(New Date(2026, 3, 1), graph.GetSelectedDate())
+        ' A quarter back is three months.
+        graph.SetScale(ChartControls.TimelineControl.TimeScale.Quarter)
+        graph.SetSelectedDate(New Date(2026, 3, 20))
+        press(2)
+        Assert.Equal(New Date(2025, 12, 20), graph.GetSelectedDate())
         form.mnuVarious.PerformClick()
         Assert.False(graph.Visible)
         form.Dispose()

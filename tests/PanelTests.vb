@@ -85,6 +85,28 @@ Public Class PanelTests
         form.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' On a 3400-pixel panel every cube net's cell size lies between 256 and 511 pixels.
+    ''' </summary>
+    <Fact>
+    Public Sub PaperPuzzleDrawsItsNetsAtTheSizeOfALargeButton()
+        Using puzzle As New PaperPuzzlePanel()
+            puzzle.Size = New Size(3400, 3400)
+            puzzle.SetSolution(puzzle.Generate(PaperPuzzlePanel.FIGURE_CUBE, 2, True))
+            Dim shot As New Bitmap(3400, 3400)
+            puzzle.DrawToBitmap(shot, New Rectangle(0, 0, 3400, 3400))
+            Dim button As Rectangle = CType(CType(Field(puzzle, "m_ButtonRects"), ArrayList)(0), Rectangle)
+            Dim net As Integer = 0, all As Integer = 0
+            For x As Integer = button.Left + 1 To button.Right - 2 Step 8
+                For y As Integer = button.Top + 1 To button.Bottom - 2 Step 8
+                    all += 1
+                    If shot.GetPixel(x, y).ToArgb() <> Color.FromArgb(88, 231, 88).ToArgb() Then net += 1
+                Next
+            Next
+            Assert.InRange(net / all, 0.1, 1)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ClassRegisterShowsTheWordsThenMarksTheTypedOnes()
         Dim form As frmBrainSchool = MainWindow.Open()
@@ -135,6 +157,18 @@ Public Class PanelTests
                                               Next
                                           End Sub)
             Assert.True(search.Wait(20000))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClassRegisterRefusesAGridItsWordsCannotFill()
+        Using register As New WordMemoryPanel()
+            register.SetWordCount(4, 4)
+            For Each word As String In {"CAT", "DOG", "SUN", "HAT"}
+                register.AddWord(word)
+            Next
+            Dim start As Task = Task.Run(Sub() register.StartGame(1))
+            Assert.Throws(Of AggregateException)(Function() start.Wait(20000))
         End Using
     End Sub
 

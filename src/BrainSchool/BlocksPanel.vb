@@ -358,7 +358,9 @@ Public Class BlocksPanel
         ' mBlockWidth starts at -1, so the first draw always builds them.
         If mBlockWidth <> IntWidth Then
             mBlockWidth = IntWidth
-            ' Create the images if required
+            ' Create the images if required, releasing the ones of the old size
+            If mImageBlockSides IsNot Nothing Then mImageBlockSides.Dispose()
+            If mImageBlockTop IsNot Nothing Then mImageBlockTop.Dispose()
             mImageBlockSides = CType(CreateTwoSidedBlock(IntWidth, True), Bitmap)
             mImageBlockTop = CreateTwoSidedBlock(IntWidth, False)
             ' The background colour at pixel (1,1) of the block bitmap is keyed out, so only the

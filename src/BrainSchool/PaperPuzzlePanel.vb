@@ -1206,7 +1206,7 @@ SelectAgain:
 			End If
 		Next
 		' make the coefficient even
-		nMinmalCoefficient = nMinmalCoefficient And &HFE
+		nMinmalCoefficient = nMinmalCoefficient And Not 1
 
 		Dim nCurrentLine As Integer = 0
 		Dim nCurrentColumn As Integer = 0

@@ -139,7 +139,7 @@ Public Class WordMemoryPanel
         Try
             If (Not System.IO.File.Exists(strPathname)) Then Return
 
-            Dim fileWordSheet As IO.StreamReader = IO.File.OpenText(strPathname)
+            Using fileWordSheet As IO.StreamReader = IO.File.OpenText(strPathname)
             While (True)
                 Dim strWord As String = fileWordSheet.ReadLine
 
@@ -149,6 +149,7 @@ Public Class WordMemoryPanel
             End While
 
             fileWordSheet.Close()
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -235,7 +236,8 @@ Public Class WordMemoryPanel
             If (m_listWordsUsedInGame.Count >= nGameTotalWords) Then Exit While
 
             ' Not enough unused words, so the words of earlier rounds go back into the pool and
-            ' the selection is tried again.
+            ' the selection is tried again. With none to give back, the pool can't fill the grid.
+            If (m_hashtableWordsUsedInRound.Count = 0) Then Throw New Exception("too few words for level " & nLevel)
             ClearHistory()
         End While
 

@@ -338,15 +338,15 @@ Partial Public Class frmBrainSchool
 
         'Title
         Globals.GameData.szText = grYStats.MeasureString(GetStatsTitle(dTtlWords), Globals.GameData.fntTitle)
+        '    Shadow
+        grYStats.DrawString(GetStatsTitle(dTtlWords), Globals.GameData.fntTitle, colShadowBrush, _
+            (Width - Globals.GameData.szText.Width) / 2 - 4, iColGaps - 4)
         '    Main
         grYStats.DrawString(GetStatsTitle(dTtlWords), Globals.GameData.fntTitle, colStatsTextBrush, _
             (Width - Globals.GameData.szText.Width) / 2, iColGaps)
         '    Foreground
         grYStats.DrawString(GetStatsTitle(dTtlWords), Globals.GameData.fntTitle, colOrngBrush, _
             (Width - Globals.GameData.szText.Width) / 2 - 2, iColGaps - 2)
-        '    Shadow
-        grYStats.DrawString(GetStatsTitle(dTtlWords), Globals.GameData.fntTitle, colShadowBrush, _
-            (Width - Globals.GameData.szText.Width) / 2 - 4, iColGaps - 4)
 
     End Sub
 

@@ -97,6 +97,8 @@ Partial Public Class frmKakuro
             g = Graphics.FromImage(cboOYcboiN)
             g.DrawImage(imgc, New Rectangle(0, 0, 53, 53), New Rectangle(602, 490, 53, 53), GraphicsUnit.Pixel)
         End If
+        imgc.Dispose()
+        If vPPOhvPPYG IsNot Nothing Then vPPOhvPPYG.Close()
 
         'pre-draw the main background to enable faster repainting during game
         If qoyNIqoym5() = False Then Exit Sub
@@ -334,6 +336,8 @@ Partial Public Class frmKakuro
             g.DrawImage(imgc, New Rectangle(0, 0, 116, 12), New Rectangle(377, 260, 116, 12), GraphicsUnit.Pixel)
 
         End If
+        imgc.Dispose()
+        If vPPOhvPPYG IsNot Nothing Then vPPOhvPPYG.Close()
 
     End Sub
 

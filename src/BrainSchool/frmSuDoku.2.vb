@@ -450,6 +450,7 @@ Partial Public Class frmSuDoku
     Private Sub DrawNew()
         ' The fill comes first so the image drawn at 0,0 lies over the background. Only a 480 by
         ' 480 area is filled.
+        If OH88mOH83N IsNot Nothing Then OH88mOH83N.Dispose()
         OH88mOH83N = Graphics.FromImage(bcJ8nbcJ3I)
 
         'Draw the background
@@ -550,6 +551,7 @@ Partial Public Class frmSuDoku
         ' GetManifestResourceStream returns Nothing when no resource has exactly that name.
         Dim s As System.IO.Stream = asm.GetManifestResourceStream(asm.GetName().Name & "" & resourceName & "")
         GetEmbeddedIcon = New Icon(s)
+        s.Close()
     End Function
 
     Private Function IsUnSolved() As Boolean

@@ -204,7 +204,7 @@ Partial Public Class frmSuDoku
 
         ' Slots 0 to 2000, so 2001 in all; the snapshot below fills slot 0 and leaves the index at
         ' 1.
-        ReDim lz(2000) ' up to 2000 plays
+        ReDim lz(2000) ' 2000 plays, then grown as needed
         fm08Bfm0U5 = 0 ' undo point
 
         wOp5LwOpTy("", F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("QQBMAEwA"))
@@ -265,6 +265,7 @@ Partial Public Class frmSuDoku
 		'--- writes the newpic:
 
 		'--- erase everything in the newpic:
+		If UeL74UeLIn IsNot Nothing Then UeL74UeLIn.Dispose()
 		UeL74UeLIn = Graphics.FromImage(ykC75ykC4u)
 		' Drawing the base image over the whole picture erases the previous overlay before header
 		' and moves are redrawn.
@@ -450,6 +451,7 @@ Partial Public Class frmSuDoku
         JZq7AJZqdw = True
 
         ' This clears the flag on the next free slot, which the next snapshot will use.
+        If fm08Bfm0U5 > lz.GetUpperBound(0) Then ReDim Preserve lz(fm08Bfm0U5 + 2000)
         lz(fm08Bfm0U5).BallOfStringFlagSet = False
 
         JZq7AJZqdw = False

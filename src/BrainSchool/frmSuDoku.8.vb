@@ -213,6 +213,8 @@ Inherits System.Windows.Forms.Form
                 New Rectangle(377, 260, 116, 12), _
               GraphicsUnit.Pixel)
         End If
+        sourceImage.Dispose()
+        If EXb7JEXboI IsNot Nothing Then EXb7JEXboI.Close()
     End Sub
 
     ' <summary>

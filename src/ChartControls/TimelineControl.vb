@@ -136,6 +136,8 @@ Partial Public Class TimelineControl
         End If
 
         altStack(stack).LineColor = color
+        altStack(stack).LinePen.Dispose()
+        altStack(stack).LineBrush.Dispose()
         altStack(stack).LinePen = New Pen(color)
         altStack(stack).LineBrush = New SolidBrush(color)
         altStack(stack).LineWidth = width
@@ -152,6 +154,7 @@ Partial Public Class TimelineControl
         End If
 
         altStack(stack).GridColor = color
+        altStack(stack).GridPen.Dispose()
         altStack(stack).GridPen = New Pen(color)
         altStack(stack).GridSpacing = spacing
 

@@ -89,6 +89,7 @@ Public Class ImageStripControl
 
   Protected Overrides Sub OnResize(ByVal e As EventArgs)
     ' Resize (refresh all buttons)
+    MyBase.OnResize(e)
     UpdateImages()
   End Sub
 
@@ -101,6 +102,10 @@ Public Class ImageStripControl
       Return
     End If
     Dim index As Integer = e.X \ buttonWidth
+    ' The leftover pixels right of the last button, or slots cleared since, hold no button.
+    If index >= slots.Count Then
+      Return
+    End If
     ' Pressing the already highlighted button neither restarts the timer nor raises the event
     ' again.
     If index = downIndex Then
@@ -151,8 +156,8 @@ Public Class ImageStripControl
       buttonWidth = (Width - (slots.Count + 1) * Spacing) \ slots.Count
       buttonHeight = Height - Spacing
 
-      upImage = New Bitmap(buttonWidth, buttonHeight)
-      downImage = New Bitmap(buttonWidth, buttonHeight)
+      upImage = New Bitmap(Math.Max(1, buttonWidth), Math.Max(1, buttonHeight))
+      downImage = New Bitmap(Math.Max(1, buttonWidth), Math.Max(1, buttonHeight))
 
       Dim cEx As Graphics = Graphics.FromImage(upImage)
       cEx.Clear(Color.LightGray)
@@ -214,7 +219,7 @@ Public Class ImageStripControl
         g.DrawImage(tiButton.Picture, New Rectangle( _
           CInt(x + (buttonWidth - cxI) / 2), CInt(y + (buttonHeight - cyI) / 2), _
           cxI, cyI), 0, 0, tiButton.Picture.Width, tiButton.Picture.Height, _
-          GraphicsUnit.Pixel, Imaging.AppState.DimAttributes)
+          GraphicsUnit.Pixel, keyAttributes)
       End If
     Next i
   End Sub

@@ -341,12 +341,7 @@ Module AppState
     Public ShadowOffset As System.Drawing.SizeF
     Public MarginSize As System.Drawing.SizeF
     Public PageSize As System.Drawing.SizeF
-    ''' <summary>
-    ''' Rounded from pi/180 (0.0174533...), so converted angles come out slightly small: 90 degrees
-    ''' gives 1.5705 instead of 1.5708 radians, and 360 gives 6.282 instead of 6.2832. The gap grows
-    ''' in step with the angle.
-    ''' </summary>
-    Public Const RadiansPerDegree As Double = 0.01745
+    Public Const RadiansPerDegree As Double = Math.PI / 180
     ''' <summary>
     ''' These brushes and the pen belong to this module for the life of the program. Callers draw
     ''' with them but must not dispose them or change their Color, because every screen would see

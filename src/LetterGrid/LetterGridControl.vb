@@ -42,6 +42,7 @@ Public Class LetterGridControl : Inherits Windows.Forms.Control
     ' set key background color
     Public Sub SetFillColor(ByVal fillColor As Drawing.Color)
         ' No repaint happens here, so the new color shows at the next paint.
+        cellBrush.Dispose()
         cellBrush = New SolidBrush(fillColor)
     End Sub
 
@@ -61,6 +62,7 @@ Public Class LetterGridControl : Inherits Windows.Forms.Control
     End Sub
 
     Protected Overrides Sub OnResize(ByVal e As EventArgs)
+        MyBase.OnResize(e)
         RecreateGraphics()
     End Sub
 
@@ -120,8 +122,8 @@ Public Class LetterGridControl : Inherits Windows.Forms.Control
         If offscreen_pressed IsNot Nothing Then offscreen_pressed.Dispose()
         If keyFont IsNot Nothing Then keyFont.Dispose()
         ' For a 400x120 control, keys are 40x40 and the font is 20, or 10 with SmallLetters.
-        m_keyWidth = Width \ c_keyColumnCount
-        m_keyHeight = Height \ c_keyRowCount
+        m_keyWidth = Math.Max(1, Width \ c_keyColumnCount)
+        m_keyHeight = Math.Max(1, Height \ c_keyRowCount)
         offscreen = New Bitmap(m_keyWidth, m_keyHeight)
         offscreen_pressed = New Bitmap(m_keyWidth, m_keyHeight)
 

@@ -172,6 +172,7 @@ Namespace Linkage
 
         Public Sub SetPattern(ByVal templateSize As Integer, ByVal picture As Bitmap, ByVal ParamArray patterns() As String)
             _templateSize = templateSize
+            If _icon IsNot Nothing Then _icon.Dispose()
             _icon = Nothing
             ' The top-left pixel is taken as the transparent colour. CreateIcon disposes picture,
             ' so the caller must not use it afterwards.
@@ -592,7 +593,7 @@ Namespace Linkage
                             checkEnd = 2 * Math.PI - checkEnd
                         End If
                         ' Each angle must lie within PI / 30, that is 6 degrees, of the target.
-                        If Math.Abs(checkStart - target._startAngles(k)) < Math.PI / 30 And Math.Abs(checkEnd - target._endAngles(k)) < Math.PI / 30 Then
+                        If Math.Abs(Math.IEEERemainder(checkStart - target._startAngles(k), 2 * Math.PI)) < Math.PI / 30 And Math.Abs(Math.IEEERemainder(checkEnd - target._endAngles(k), 2 * Math.PI)) < Math.PI / 30 Then
                             matched = True
                         End If
                     End If
@@ -808,7 +809,7 @@ Namespace Linkage
                 ' Angle:
                 If shape(pointIndex).Y = pivot.Y Then
                     ' Just to avoid dividing by zero
-                    offsets(i)._polarAngle = Math.PI / 2
+                    offsets(i)._polarAngle = If(shape(pointIndex).X > pivot.X, -Math.PI / 2, Math.PI / 2)
                 Else
                     offsets(i)._polarAngle = Math.Atan((shape(pointIndex).X - pivot.X) / (shape(pointIndex).Y - pivot.Y))
                 End If

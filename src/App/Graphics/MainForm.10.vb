@@ -132,11 +132,7 @@ Partial Public Class frmBrainSchool
             Case TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA")
                 If AppState.LanguageTables(AppState.RowCount).Exercise20Score2(AppState.LayoutInfo.Level) = TextCodec.Decode("LQA=") Then
                     AppState.LanguageTables(AppState.RowCount).Exercise20Score2(AppState.LayoutInfo.Level) = FormatNumber(AppState.LayoutInfo.SecondsTaken, 2, TriState.True, TriState.False, TriState.False)
-                ElseIf CInt(AppState.LayoutInfo.SecondsTaken) < CInt(AppState.LanguageTables(AppState.RowCount).Exercise20Score2(AppState.LayoutInfo.Level)) Then
-                    ' This branch is reached only when the whole seconds are lower. CInt rounds
-                    ' both times to whole numbers, with halves going to the even number. So 12.40
-                    ' against a stored 12.60 is 12 against 13 and wins, while 12.70 against 12.60
-                    ' is 13 against 13 and does not. The value written still keeps two decimals.
+                ElseIf AppState.LayoutInfo.SecondsTaken < CDbl(AppState.LanguageTables(AppState.RowCount).Exercise20Score2(AppState.LayoutInfo.Level)) Then
                     AppState.LanguageTables(AppState.RowCount).Exercise20Score2(AppState.LayoutInfo.Level) = FormatNumber(AppState.LayoutInfo.SecondsTaken, 2, TriState.True, TriState.False, TriState.False)
                     AppState.LayoutInfo.NewRecord = True
                 End If
@@ -202,21 +198,21 @@ Partial Public Class frmBrainSchool
                     AppState.LanguageTables(AppState.RowCount).Exercise04Score3(AppState.LayoutInfo.Level) = CStr(AppState.LayoutInfo.Level - 1)
                     AppState.LayoutInfo.NewRecord = True
                 End If
-            ' Time-only record compared in whole seconds, as in the time-only case above: strictly
-            ' lower wins, and the first fill is not flagged.
+            ' Time-only record, as in the time-only case above: strictly lower wins, and the first
+            ' fill is not flagged.
             Case TextCodec.Decode("SwBhAGsAdQByAG8A")
                 If AppState.LanguageTables(AppState.RowCount).Exercise18Score2(AppState.LayoutInfo.Level) = TextCodec.Decode("LQA=") Then
                     AppState.LanguageTables(AppState.RowCount).Exercise18Score2(AppState.LayoutInfo.Level) = FormatNumber(AppState.LayoutInfo.SecondsTaken, 2, TriState.True, TriState.False, TriState.False)
-                ElseIf CInt(AppState.LayoutInfo.SecondsTaken) < CInt(AppState.LanguageTables(AppState.RowCount).Exercise18Score2(AppState.LayoutInfo.Level)) Then
+                ElseIf AppState.LayoutInfo.SecondsTaken < CDbl(AppState.LanguageTables(AppState.RowCount).Exercise18Score2(AppState.LayoutInfo.Level)) Then
                     AppState.LanguageTables(AppState.RowCount).Exercise18Score2(AppState.LayoutInfo.Level) = FormatNumber(AppState.LayoutInfo.SecondsTaken, 2, TriState.True, TriState.False, TriState.False)
                     AppState.LayoutInfo.NewRecord = True
                 End If
-            ' Time-only record compared in whole seconds, as in the time-only case above: strictly
-            ' lower wins, and the first fill is not flagged.
+            ' Time-only record, as in the time-only case above: strictly lower wins, and the first
+            ' fill is not flagged.
             Case TextCodec.Decode("UwB1AEQAbwBrAHUA")
                 If AppState.LanguageTables(AppState.RowCount).Exercise19Score2(AppState.LayoutInfo.Level) = TextCodec.Decode("LQA=") Then
                     AppState.LanguageTables(AppState.RowCount).Exercise19Score2(AppState.LayoutInfo.Level) = FormatNumber(AppState.LayoutInfo.SecondsTaken, 2, TriState.True, TriState.False, TriState.False)
-                ElseIf CInt(AppState.LayoutInfo.SecondsTaken) < CInt(AppState.LanguageTables(AppState.RowCount).Exercise19Score2(AppState.LayoutInfo.Level)) Then
+                ElseIf AppState.LayoutInfo.SecondsTaken < CDbl(AppState.LanguageTables(AppState.RowCount).Exercise19Score2(AppState.LayoutInfo.Level)) Then
                     AppState.LanguageTables(AppState.RowCount).Exercise19Score2(AppState.LayoutInfo.Level) = FormatNumber(AppState.LayoutInfo.SecondsTaken, 2, TriState.True, TriState.False, TriState.False)
                     AppState.LayoutInfo.NewRecord = True
                 End If

@@ -198,7 +198,7 @@ Partial Public Class frmBrainSchool
             scoreText = StringDecoder.TextCodec.Decode("IAA9ACAA") & rowScore
 
             AppState.CardSize = _graphics.MeasureString(countText, textFont)
-            _graphics.DrawString(countText, textFont, _textBrush, iconLeft - AppState.CardSize.Width, rowTop + 4)
+            _graphics.DrawString(countText, textFont, _textBrush, iconLeft - AppState.CardSize.Width, rowTop + textOffset)
 
             If (AppState.ActiveFlags.LargeScreen) Then
                 _graphics.DrawImage(_images.Row4Icon, iconLeft, rowTop)
@@ -230,7 +230,7 @@ Partial Public Class frmBrainSchool
             scoreText = StringDecoder.TextCodec.Decode("IAA9ACAA") & rowScore
 
             AppState.CardSize = _graphics.MeasureString(countText, textFont)
-            _graphics.DrawString(countText, textFont, _textBrush, iconLeft - AppState.CardSize.Width, rowTop + 4)
+            _graphics.DrawString(countText, textFont, _textBrush, iconLeft - AppState.CardSize.Width, rowTop + textOffset)
 
             If (AppState.ActiveFlags.LargeScreen) Then
                 _graphics.DrawImage(_images.Row5Icon, iconLeft, rowTop)
@@ -262,7 +262,7 @@ Partial Public Class frmBrainSchool
             scoreText = StringDecoder.TextCodec.Decode("IAA9ACAA") & rowScore
 
             AppState.CardSize = _graphics.MeasureString(countText, textFont)
-            _graphics.DrawString(countText, textFont, _textBrush, iconLeft - AppState.CardSize.Width, rowTop + 4)
+            _graphics.DrawString(countText, textFont, _textBrush, iconLeft - AppState.CardSize.Width, rowTop + textOffset)
 
             If (AppState.ActiveFlags.LargeScreen) Then
                 _graphics.DrawImage(_images.Row6Icon, iconLeft, rowTop)

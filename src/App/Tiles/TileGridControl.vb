@@ -89,6 +89,7 @@ Partial Public Class TileGridControl : Inherits Control
     
     
     Protected Overrides Sub OnResize ( ByVal e As EventArgs )
+        MyBase.OnResize(e)
         RecalculateLayout()
     End Sub
     
@@ -174,9 +175,9 @@ Partial Public Class TileGridControl : Inherits Control
                     If column = selectedColumn And row = selectedRow Then
                         ' The source and destination rectangles match, so each bitmap holds the
                         ' whole grid and each tile is cut from its own position.
-                        g.DrawImage(pressedBitmap , new Rectangle(column * cellWidth , row * cellHeight , cellWidth , cellHeight) , new Rectangle(column * cellWidth , row * cellHeight , cellWidth , cellHeight) , GraphicsUnit.Pixel)
+                        g.DrawImage(pressedBitmap , new Rectangle(column * cellWidth , row * cellHeight , cellWidth , cellHeight) , column * cellWidth , row * cellHeight , cellWidth , cellHeight , GraphicsUnit.Pixel , transparencyAttributes)
                     Else
-                        g.DrawImage(normalBitmap , new Rectangle(column * cellWidth , row * cellHeight , cellWidth , cellHeight) , new Rectangle(column * cellWidth , row * cellHeight , cellWidth , cellHeight) , GraphicsUnit.Pixel)
+                        g.DrawImage(normalBitmap , new Rectangle(column * cellWidth , row * cellHeight , cellWidth , cellHeight) , column * cellWidth , row * cellHeight , cellWidth , cellHeight , GraphicsUnit.Pixel , transparencyAttributes)
                     End If
                 End If
             Next
