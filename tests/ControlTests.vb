@@ -69,7 +69,7 @@ Public Class ControlTests
     End Sub
 
     <Fact>
-    Public Sub KeypadsDrawMagentaClearAndTakeAnySize()
+    Public Sub ControlsDrawMagentaClearAndTakeAnySize()
         Using strip As New ImageStripControl(), letters As New LetterGrid.LetterGridControl()
             strip.Size = New Size(100, 60)
             Dim picture As New Bitmap(16, 16)
@@ -82,6 +82,10 @@ Public Class ControlTests
             Assert.NotEqual(Color.Magenta.ToArgb(), shot.GetPixel(50, 30).ToArgb())
             strip.Height = 0
             letters.Size = New Size(5, 2)
+            Using linkage As New LinkageControl()
+                linkage.Size = New Size(100, 100)
+                linkage.Height = 0
+            End Using
         End Using
     End Sub
 

@@ -381,6 +381,7 @@ Namespace Linkage
         End Sub
 
         Protected Overrides Sub OnResize(ByVal e As EventArgs)
+            MyBase.OnResize(e)
             If Not _bufferGraphics Is Nothing Then
                 _bufferGraphics.Dispose()
             End If
@@ -390,10 +391,9 @@ Namespace Linkage
             If Not _staticLayer Is Nothing Then
                 _staticLayer.Dispose()
             End If
-            ' The buffers follow the control size. A zero width or height makes the Bitmap
-            ' constructor throw.
-            _buffer = New Bitmap(Width, Height)
-            _staticLayer = New Bitmap(Width, Height)
+            ' The buffers follow the control size, at least one pixel each way.
+            _buffer = New Bitmap(Math.Max(1, Width), Math.Max(1, Height))
+            _staticLayer = New Bitmap(Math.Max(1, Width), Math.Max(1, Height))
             _bufferGraphics = Graphics.FromImage(_buffer)
             RedrawAll(False)
         End Sub
