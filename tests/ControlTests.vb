@@ -72,14 +72,8 @@ Public Class ControlTests
     Public Sub ControlsDrawMagentaClearAndTakeAnySize()
         Using strip As New ImageStripControl(), letters As New LetterGrid.LetterGridControl()
             strip.Size = New Size(100, 60)
-            Dim picture As New Bitmap(16, 16)
-            Using g As Graphics = Graphics.FromImage(picture)
-                g.Clear(Color.Magenta)
-            End Using
-            strip.AddSlot(picture, 1)
-            Dim shot As New Bitmap(100, 60)
-            strip.DrawToBitmap(shot, New Rectangle(0, 0, 100, 60))
-            Assert.NotEqual(Color.Magenta.ToArgb(), shot.GetPixel(50, 30).ToArgb())
+            strip.AddSlot(MainWindow.Magenta(New Size(16, 16)), 1)
+            Assert.NotEqual(Color.Magenta.ToArgb(), MainWindow.Shot(strip).GetPixel(50, 30).ToArgb())
             strip.Height = 0
             letters.Size = New Size(5, 2)
             Using linkage As New LinkageControl()

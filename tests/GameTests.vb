@@ -50,14 +50,9 @@ Public Class GameTests
         Dim game As frmSimpleSums = frmSimpleSums.DefInstance
         ' Keypad art keys out its magenta.
         Dim keypad As App.Tiles.TileGridControl = game.Controls.OfType(Of App.Tiles.TileGridControl)().Single()
-        Dim art As New Bitmap(keypad.Width, keypad.Height)
-        Using g As Graphics = Graphics.FromImage(art)
-            g.Clear(Color.Magenta)
-        End Using
+        Dim art As Bitmap = MainWindow.Magenta(keypad.Size)
         keypad.SetTileBitmaps(art, art)
-        Dim shot As New Bitmap(keypad.Width, keypad.Height)
-        keypad.DrawToBitmap(shot, New Rectangle(Point.Empty, keypad.Size))
-        Assert.NotEqual(Color.Magenta.ToArgb(), shot.GetPixel(5, 5).ToArgb())
+        Assert.NotEqual(Color.Magenta.ToArgb(), MainWindow.Shot(keypad).GetPixel(5, 5).ToArgb())
         Dim total As Integer = MainWindow.AnswerSum(game, False)
         Assert.Contains(game.Controls.OfType(Of Label)(), Function(line) line.Text = "Wrong: it was " & total)
         Assert.Equal(0, AppState.LayoutInfo.CorrectCount)

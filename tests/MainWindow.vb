@@ -131,6 +131,26 @@ Public Module MainWindow
     End Sub
 
     ''' <summary>
+    ''' A picture of the given size, all magenta, the colour the keypads key out.
+    ''' </summary>
+    Public Function Magenta(ByVal size As Size) As Bitmap
+        Dim picture As New Bitmap(size.Width, size.Height)
+        Using g As Graphics = Graphics.FromImage(picture)
+            g.Clear(Color.Magenta)
+        End Using
+        Return picture
+    End Function
+
+    ''' <summary>
+    ''' The control as it paints itself.
+    ''' </summary>
+    Public Function Shot(ByVal control As Control) As Bitmap
+        Dim picture As New Bitmap(control.Width, control.Height)
+        control.DrawToBitmap(picture, New Rectangle(Point.Empty, control.Size))
+        Return picture
+    End Function
+
+    ''' <summary>
     ''' Lets the window's timers run quickly until the condition holds or a few seconds pass.
     ''' </summary>
     Public Function WaitFor(ByVal form As frmBrainSchool, ByVal condition As Func(Of Boolean)) As Boolean

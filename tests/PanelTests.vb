@@ -93,8 +93,7 @@ Public Class PanelTests
         Using puzzle As New PaperPuzzlePanel()
             puzzle.Size = New Size(3400, 3400)
             puzzle.SetSolution(puzzle.Generate(PaperPuzzlePanel.FIGURE_CUBE, 2, True))
-            Dim shot As New Bitmap(3400, 3400)
-            puzzle.DrawToBitmap(shot, New Rectangle(0, 0, 3400, 3400))
+            Dim shot As Bitmap = MainWindow.Shot(puzzle)
             Dim button As Rectangle = CType(CType(Field(puzzle, "m_ButtonRects"), ArrayList)(0), Rectangle)
             Dim net As Integer = 0, all As Integer = 0
             For x As Integer = button.Left + 1 To button.Right - 2 Step 8

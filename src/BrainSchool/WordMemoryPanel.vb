@@ -140,15 +140,15 @@ Public Class WordMemoryPanel
             If (Not System.IO.File.Exists(strPathname)) Then Return
 
             Using fileWordSheet As IO.StreamReader = IO.File.OpenText(strPathname)
-            While (True)
-                Dim strWord As String = fileWordSheet.ReadLine
+                While (True)
+                    Dim strWord As String = fileWordSheet.ReadLine
 
-                If (strWord Is Nothing) Then Exit While
+                    If (strWord Is Nothing) Then Exit While
 
-                AddWord(strWord)
-            End While
+                    AddWord(strWord)
+                End While
 
-            fileWordSheet.Close()
+                fileWordSheet.Close()
             End Using
         Catch ex As Exception
         End Try
