@@ -123,7 +123,7 @@ Partial Public Class frmBrainSchool
             XPos += RowHeight
             ' The score is appended with its default Double formatting, so a fractional score
             ' prints all its digits.
-            LevelStr = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("TABlAHYAZQBsACAAMQAgAD0AIAA=") & LevelTotal
+            LevelStr = StringDecoder.TextCodec.Decode("TABlAHYAZQBsACAAMQAgAD0AIAA=") & LevelTotal
             modGlobal.Settings.TextSize = PrintView.MeasureString(LevelStr, fntPrintFont)
             ' The score is centred on the form's Width, not on the measured page. With Width 800
             ' and a text width of 120, x = (800 - 120) / 2 = 340.
@@ -176,7 +176,7 @@ Partial Public Class frmBrainSchool
             PrintView.DrawString(TempStr, fntPrintFont, fntBrush, XPos - modGlobal.Settings.TextSize.Width, CSng(StartY + 2))
             PrintView.DrawImage(GfxBudget.BtnProfit, XPos + 2, StartY)
             XPos += RowHeight
-            LevelStr = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("TABlAHYAZQBsACAAMgAgAD0AIAA=") & LevelTotal
+            LevelStr = StringDecoder.TextCodec.Decode("TABlAHYAZQBsACAAMgAgAD0AIAA=") & LevelTotal
             modGlobal.Settings.TextSize = PrintView.MeasureString(LevelStr, fntPrintFont)
             PrintView.DrawString(LevelStr, fntPrintFont, fntBrush, CSng((Width - modGlobal.Settings.TextSize.Width) / 2), CSng(StartY + MaxWidth))
             StartY += EndRange
@@ -223,7 +223,7 @@ Partial Public Class frmBrainSchool
             PrintView.DrawString(TempStr, fntPrintFont, fntBrush, XPos - modGlobal.Settings.TextSize.Width, CSng(StartY + 2))
             PrintView.DrawImage(GfxBudget.BtnProfit, XPos + 2, StartY)
             XPos += RowHeight
-            LevelStr = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("TABlAHYAZQBsACAAMwAgAD0AIAA=") & LevelTotal
+            LevelStr = StringDecoder.TextCodec.Decode("TABlAHYAZQBsACAAMwAgAD0AIAA=") & LevelTotal
             modGlobal.Settings.TextSize = PrintView.MeasureString(LevelStr, fntPrintFont)
             PrintView.DrawString(LevelStr, fntPrintFont, fntBrush, CSng((Width - modGlobal.Settings.TextSize.Width) / 2), CSng(StartY + MaxWidth))
             StartY += EndRange
@@ -270,7 +270,7 @@ Partial Public Class frmBrainSchool
             PrintView.DrawString(TempStr, fntPrintFont, fntBrush, XPos - modGlobal.Settings.TextSize.Width, CSng(StartY + 2))
             PrintView.DrawImage(GfxBudget.BtnProfit, XPos + 2, StartY)
             XPos += RowHeight
-            LevelStr = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("TABlAHYAZQBsACAANAAgAD0AIAA=") & LevelTotal
+            LevelStr = StringDecoder.TextCodec.Decode("TABlAHYAZQBsACAANAAgAD0AIAA=") & LevelTotal
             modGlobal.Settings.TextSize = PrintView.MeasureString(LevelStr, fntPrintFont)
             PrintView.DrawString(LevelStr, fntPrintFont, fntBrush, CSng((Width - modGlobal.Settings.TextSize.Width) / 2), CSng(StartY + MaxWidth))
             StartY += EndRange
@@ -317,7 +317,7 @@ Partial Public Class frmBrainSchool
             PrintView.DrawString(TempStr, fntPrintFont, fntBrush, XPos - modGlobal.Settings.TextSize.Width, CSng(StartY + 2))
             PrintView.DrawImage(GfxBudget.BtnProfit, XPos + 2, StartY)
             XPos += RowHeight
-            LevelStr = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("TABlAHYAZQBsACAANQAgAD0AIAA=") & LevelTotal
+            LevelStr = StringDecoder.TextCodec.Decode("TABlAHYAZQBsACAANQAgAD0AIAA=") & LevelTotal
             modGlobal.Settings.TextSize = PrintView.MeasureString(LevelStr, fntPrintFont)
             PrintView.DrawString(LevelStr, fntPrintFont, fntBrush, CSng((Width - modGlobal.Settings.TextSize.Width) / 2), CSng(StartY + MaxWidth))
             StartY += EndRange
@@ -329,7 +329,7 @@ Partial Public Class frmBrainSchool
             ' last includes it but no level score does.
             Dim grandtotal As Double = calculateBudgetTotal(modGlobal.Settings.BudgetData)
             TempTotal += grandtotal
-            Dim Output As String = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("KwAgAA==") & grandtotal & F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("IABUAGkAbQBlACAAQgBvAG4AdQBzAA==")
+            Dim Output As String = StringDecoder.TextCodec.Decode("KwAgAA==") & grandtotal & StringDecoder.TextCodec.Decode("IABUAGkAbQBlACAAQgBvAG4AdQBzAA==")
             modGlobal.Settings.TextSize = PrintView.MeasureString(Output, modGlobal.Settings.BoldFont)
             ' After five rows, StartY has grown by 5 * EndRange. That puts this line at 74 + 380 =
             ' 454 in landscape, 37 + 190 = 227 on A3 portrait and 28 + 140 = 168 on other portrait

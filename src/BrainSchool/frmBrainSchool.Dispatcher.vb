@@ -44,11 +44,11 @@ Partial Public Class frmBrainSchool
         ' whether or not a game starts.
         _gameStarting = False
 
-        ' Each case compares against a string returned by VW7v4VW7v8. Under the default Option
+        ' Each case compares against a string returned by the decoder. Under the default Option
         ' Compare Binary, the match is case-sensitive and exact, so gameName must match that value
         ' character for character.
         Select Case gameName
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("TQBhAGcAaQBjAEgAYQB0AHMA")
+            Case StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA")
 
                 ' The unlock check comes first. A level that fails it goes to LjFHGLjFoL even when
                 ' tk is False, so di is reached only for levels that are already unlocked.
@@ -65,10 +65,10 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        ' The sound plays only when this setting equals the value from VW7v4VW7v8.
+                        ' The sound plays only when this setting equals the decoded value.
                         ' Any other value, including an empty string, starts the game silently.
                         ' The sound starts before the launch call, never after a refusal.
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -84,7 +84,7 @@ Partial Public Class frmBrainSchool
                     LjFHGLjFoL()
                 End If
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("SABlAGEAdgBpAGUAcwB0AA==")
+            Case StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA==")
 
                 If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise02Unlocked(aouIvaouNq) Then
 
@@ -93,7 +93,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -106,7 +106,7 @@ Partial Public Class frmBrainSchool
                     LjFHGLjFoL()
                 End If
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwBoAGEAcABlAE0AYQB0AGgAcwA=")
+            Case StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA=")
 
                 If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise05Unlocked(aouIvaouNq) Then
 
@@ -115,7 +115,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -129,7 +129,7 @@ Partial Public Class frmBrainSchool
                 End If
 
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA=")
+            Case StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA=")
                 If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise04Unlocked(aouIvaouNq) Then
 
                     If aouIvaouNq > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
@@ -137,7 +137,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -150,7 +150,7 @@ Partial Public Class frmBrainSchool
                     LjFHGLjFoL()
                 End If
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwBpAG0AcABsAGUAUwB1AG0AcwA=")
+            Case StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA=")
                 If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise03Unlocked(aouIvaouNq) Then
 
                     If aouIvaouNq > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
@@ -158,7 +158,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -171,7 +171,7 @@ Partial Public Class frmBrainSchool
                     LjFHGLjFoL()
                 End If
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("QgBsAG8AYwBrAHMA")
+            Case StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA")
                 If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise07Unlocked(aouIvaouNq) Then
 
                     ' From this case on, the tk test has no level condition. A False tk sends
@@ -182,7 +182,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -197,7 +197,7 @@ Partial Public Class frmBrainSchool
                     LjFHGLjFoL()
                 End If
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("SwBhAGsAdQByAG8A")
+            Case StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A")
                 If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise18Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
@@ -205,7 +205,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -218,7 +218,7 @@ Partial Public Class frmBrainSchool
                     LjFHGLjFoL()
                 End If
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("TQBhAHoAZQBDAHIAYQB6AGUA")
+            Case StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA")
                 If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise20Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
@@ -226,7 +226,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -239,7 +239,7 @@ Partial Public Class frmBrainSchool
                     LjFHGLjFoL()
                 End If
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA==")
+            Case StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA==")
                 If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise14Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
@@ -247,7 +247,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -260,7 +260,7 @@ Partial Public Class frmBrainSchool
                     LjFHGLjFoL()
                 End If
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("VAB3AGkAbgBzAA==")
+            Case StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA==")
                 If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise09Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
@@ -268,7 +268,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -281,7 +281,7 @@ Partial Public Class frmBrainSchool
                     LjFHGLjFoL()
                 End If
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UABhAHAAZQByAFAAdQB6AHoAbABlAA==")
+            Case StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA==")
                 If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise10Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
@@ -289,7 +289,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -302,7 +302,7 @@ Partial Public Class frmBrainSchool
                     LjFHGLjFoL()
                 End If
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA")
+            Case StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA")
                 If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise17Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
@@ -310,7 +310,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -323,7 +323,7 @@ Partial Public Class frmBrainSchool
                     LjFHGLjFoL()
                 End If
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwBjAGgAbwBvAGwAVAByAGkAcAA=")
+            Case StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA=")
                 If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise11Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
@@ -331,7 +331,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -344,7 +344,7 @@ Partial Public Class frmBrainSchool
                     LjFHGLjFoL()
                 End If
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA")
+            Case StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA")
                 If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise16Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
@@ -352,7 +352,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -365,7 +365,7 @@ Partial Public Class frmBrainSchool
                     LjFHGLjFoL()
                 End If
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwB1AEQAbwBrAHUA")
+            Case StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA")
                 If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise19Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
@@ -373,7 +373,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -386,7 +386,7 @@ Partial Public Class frmBrainSchool
                     LjFHGLjFoL()
                 End If
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("VABUAGEAYgBsAGUAcwA=")
+            Case StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA=")
                 If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise06Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
@@ -394,7 +394,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -407,7 +407,7 @@ Partial Public Class frmBrainSchool
                     LjFHGLjFoL()
                 End If
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA=")
+            Case StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA=")
                 If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise08Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
@@ -415,7 +415,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -428,7 +428,7 @@ Partial Public Class frmBrainSchool
                     LjFHGLjFoL()
                 End If
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("VwBvAHIAZABzAHcAbwByAHQAaAA=")
+            Case StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA=")
                 If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise15Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
@@ -436,7 +436,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -449,7 +449,7 @@ Partial Public Class frmBrainSchool
                     LjFHGLjFoL()
                 End If
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwB5AGwAbABhAGIAbABlAHMA")
+            Case StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA")
                 If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise13Unlocked(aouIvaouNq) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
@@ -457,7 +457,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -470,7 +470,7 @@ Partial Public Class frmBrainSchool
                     LjFHGLjFoL()
                 End If
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwBjAGgAbwBvAGwAQgB1AHMA")
+            Case StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA")
                 ' Each case calls its own unlock method on the same nLnqUnLnTf entry. Adding a
                 ' game means adding a case with its own check and launch method, and choosing
                 ' between the level-limited tk rule of the first five cases and the all-levels
@@ -482,7 +482,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
+                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If

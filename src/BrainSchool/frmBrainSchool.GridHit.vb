@@ -68,13 +68,13 @@ Namespace BrainSchool
                     ' slot number differs. Each row has its own set of four names.
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("TQBhAGcAaQBjAEgAYQB0AHMA"), 1)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA"), 1)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("VABUAGEAYgBsAGUAcwA="), 1)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA="), 1)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwBjAGgAbwBvAGwAVAByAGkAcAA="), 1)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA="), 1)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"), 1)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"), 1)
                     End Select
 
                 End If
@@ -83,13 +83,13 @@ Namespace BrainSchool
                 If (mX >= xHotStep + yHotStep And mX <= xHotStep + yHotStep + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("TQBhAGcAaQBjAEgAYQB0AHMA"), 2)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA"), 2)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("VABUAGEAYgBsAGUAcwA="), 2)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA="), 2)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwBjAGgAbwBvAGwAVAByAGkAcAA="), 2)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA="), 2)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"), 2)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"), 2)
                     End Select
 
                 End If
@@ -97,25 +97,25 @@ Namespace BrainSchool
                 If (mX >= xHotStep + yHotStep * 2 And mX <= xHotStep + yHotStep * 2 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("TQBhAGcAaQBjAEgAYQB0AHMA"), 3)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA"), 3)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("VABUAGEAYgBsAGUAcwA="), 3)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA="), 3)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwBjAGgAbwBvAGwAVAByAGkAcAA="), 3)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA="), 3)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"), 3)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"), 3)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 3 And mX <= xHotStep + yHotStep * 3 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("TQBhAGcAaQBjAEgAYQB0AHMA"), 4)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA"), 4)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("VABUAGEAYgBsAGUAcwA="), 4)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA="), 4)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwBjAGgAbwBvAGwAVAByAGkAcAA="), 4)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA="), 4)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"), 4)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"), 4)
                     End Select
                 End If
                 ' Fifth and last column, slot 5. A click right of this column's right edge matches
@@ -123,13 +123,13 @@ Namespace BrainSchool
                 If (mX >= xHotStep + yHotStep * 4 And mX <= xHotStep + yHotStep * 4 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("TQBhAGcAaQBjAEgAYQB0AHMA"), 5)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA"), 5)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("VABUAGEAYgBsAGUAcwA="), 5)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA="), 5)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwBjAGgAbwBvAGwAVAByAGkAcAA="), 5)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA="), 5)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"), 5)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"), 5)
                     End Select
                 End If
             End If
@@ -144,62 +144,62 @@ Namespace BrainSchool
                 If (mX >= xHotStep And mX <= xHotStep + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("SABlAGEAdgBpAGUAcwB0AA=="), 1)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), 1)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("QgBsAG8AYwBrAHMA"), 1)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA"), 1)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwBjAGgAbwBvAGwAQgB1AHMA"), 1)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), 1)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"), 1)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"), 1)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep And mX <= xHotStep + yHotStep + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("SABlAGEAdgBpAGUAcwB0AA=="), 2)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), 2)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("QgBsAG8AYwBrAHMA"), 2)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA"), 2)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwBjAGgAbwBvAGwAQgB1AHMA"), 2)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), 2)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"), 2)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"), 2)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 2 And mX <= xHotStep + yHotStep * 2 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("SABlAGEAdgBpAGUAcwB0AA=="), 3)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), 3)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("QgBsAG8AYwBrAHMA"), 3)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA"), 3)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwBjAGgAbwBvAGwAQgB1AHMA"), 3)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), 3)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"), 3)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"), 3)
                     End Select
 
                 End If
                 If (mX >= xHotStep + yHotStep * 3 And mX <= xHotStep + yHotStep * 3 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("SABlAGEAdgBpAGUAcwB0AA=="), 4)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), 4)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("QgBsAG8AYwBrAHMA"), 4)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA"), 4)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwBjAGgAbwBvAGwAQgB1AHMA"), 4)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), 4)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"), 4)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"), 4)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 4 And mX <= xHotStep + yHotStep * 4 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("SABlAGEAdgBpAGUAcwB0AA=="), 5)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), 5)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("QgBsAG8AYwBrAHMA"), 5)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA"), 5)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwBjAGgAbwBvAGwAQgB1AHMA"), 5)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), 5)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"), 5)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"), 5)
                     End Select
                 End If
             End If
@@ -213,61 +213,61 @@ Namespace BrainSchool
                 If (mX >= xHotStep And mX <= xHotStep + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwBpAG0AcABsAGUAUwB1AG0AcwA="), 1)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA="), 1)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="), 1)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="), 1)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwB5AGwAbABhAGIAbABlAHMA"), 1)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA"), 1)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("SwBhAGsAdQByAG8A"), 1)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), 1)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep And mX <= xHotStep + yHotStep + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwBpAG0AcABsAGUAUwB1AG0AcwA="), 2)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA="), 2)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="), 2)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="), 2)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwB5AGwAbABhAGIAbABlAHMA"), 2)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA"), 2)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("SwBhAGsAdQByAG8A"), 2)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), 2)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 2 And mX <= xHotStep + yHotStep * 2 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwBpAG0AcABsAGUAUwB1AG0AcwA="), 3)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA="), 3)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="), 3)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="), 3)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwB5AGwAbABhAGIAbABlAHMA"), 3)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA"), 3)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("SwBhAGsAdQByAG8A"), 3)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), 3)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 3 And mX <= xHotStep + yHotStep * 3 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwBpAG0AcABsAGUAUwB1AG0AcwA="), 4)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA="), 4)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="), 4)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="), 4)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwB5AGwAbABhAGIAbABlAHMA"), 4)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA"), 4)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("SwBhAGsAdQByAG8A"), 4)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), 4)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 4 And mX <= xHotStep + yHotStep * 4 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwBpAG0AcABsAGUAUwB1AG0AcwA="), 5)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA="), 5)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="), 5)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="), 5)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwB5AGwAbABhAGIAbABlAHMA"), 5)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA"), 5)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("SwBhAGsAdQByAG8A"), 5)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), 5)
                     End Select
                 End If
             End If
@@ -280,61 +280,61 @@ Namespace BrainSchool
                 If (mX >= xHotStep And mX <= xHotStep + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="), 1)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="), 1)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("VAB3AGkAbgBzAA=="), 1)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA=="), 1)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="), 1)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="), 1)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwB1AEQAbwBrAHUA"), 1)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA"), 1)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep And mX <= xHotStep + yHotStep + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="), 2)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="), 2)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("VAB3AGkAbgBzAA=="), 2)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA=="), 2)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="), 2)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="), 2)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwB1AEQAbwBrAHUA"), 2)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA"), 2)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 2 And mX <= xHotStep + yHotStep * 2 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="), 3)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="), 3)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("VAB3AGkAbgBzAA=="), 3)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA=="), 3)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="), 3)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="), 3)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwB1AEQAbwBrAHUA"), 3)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA"), 3)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 3 And mX <= xHotStep + yHotStep * 3 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="), 4)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="), 4)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("VAB3AGkAbgBzAA=="), 4)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA=="), 4)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="), 4)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="), 4)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwB1AEQAbwBrAHUA"), 4)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA"), 4)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 4 And mX <= xHotStep + yHotStep * 4 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="), 5)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="), 5)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("VAB3AGkAbgBzAA=="), 5)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA=="), 5)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="), 5)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="), 5)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwB1AEQAbwBrAHUA"), 5)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA"), 5)
                     End Select
                 End If
             End If
@@ -348,61 +348,61 @@ Namespace BrainSchool
                 If (mX >= xHotStep And mX <= xHotStep + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwBoAGEAcABlAE0AYQB0AGgAcwA="), 1)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA="), 1)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="), 1)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="), 1)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("VwBvAHIAZABzAHcAbwByAHQAaAA="), 1)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA="), 1)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("TQBhAHoAZQBDAHIAYQB6AGUA"), 1)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA"), 1)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep And mX <= xHotStep + yHotStep + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwBoAGEAcABlAE0AYQB0AGgAcwA="), 2)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA="), 2)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="), 2)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="), 2)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("VwBvAHIAZABzAHcAbwByAHQAaAA="), 2)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA="), 2)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("TQBhAHoAZQBDAHIAYQB6AGUA"), 2)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA"), 2)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 2 And mX <= xHotStep + yHotStep * 2 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwBoAGEAcABlAE0AYQB0AGgAcwA="), 3)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA="), 3)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="), 3)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="), 3)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("VwBvAHIAZABzAHcAbwByAHQAaAA="), 3)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA="), 3)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("TQBhAHoAZQBDAHIAYQB6AGUA"), 3)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA"), 3)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 3 And mX <= xHotStep + yHotStep * 3 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwBoAGEAcABlAE0AYQB0AGgAcwA="), 4)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA="), 4)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="), 4)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="), 4)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("VwBvAHIAZABzAHcAbwByAHQAaAA="), 4)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA="), 4)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("TQBhAHoAZQBDAHIAYQB6AGUA"), 4)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA"), 4)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 4 And mX <= xHotStep + yHotStep * 4 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UwBoAGEAcABlAE0AYQB0AGgAcwA="), 5)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA="), 5)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="), 5)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="), 5)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("VwBvAHIAZABzAHcAbwByAHQAaAA="), 5)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA="), 5)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.jEb1XJaicf("TQBhAHoAZQBDAHIAYQB6AGUA"), 5)
+                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA"), 5)
                     End Select
                 End If
             End If

@@ -47,7 +47,7 @@ Partial Public Class frmKakuro
             imgc = New Bitmap(d)
         Catch ex As Exception
             vPPOhvPPYG = cr9Ogcr9Ov.GetManifestResourceStream( _
-            F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("QgByAGEAaQBuAFMAYwBoAG8AbwBsAC4AQgBhAGMAawBnAHIAbwB1AG4AZABTAGgAYQBkAGUAcwBPAGYAQgBsAHUAZQAuAGcAaQBmAA=="))
+            StringDecoder.TextCodec.Decode("QgByAGEAaQBuAFMAYwBoAG8AbwBsAC4AQgBhAGMAawBnAHIAbwB1AG4AZABTAGgAYQBkAGUAcwBPAGYAQgBsAHUAZQAuAGcAaQBmAA=="))
             imgc = New Bitmap(vPPOhvPPYG)
         End Try
 
@@ -120,9 +120,9 @@ Partial Public Class frmKakuro
         ' uncovered right and bottom area keeps the fill colour.
         BKmQKBKmcM = Graphics.FromImage(VmNQJVmNUf)
         If ViBQyViBCP.QVGA Then
-            BKmQKBKmcM.FillRectangle(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.rubqNrubHo, 0, 0, 240, 240)
+            BKmQKBKmcM.FillRectangle(Imaging.AppState.WhiteBrush, 0, 0, 240, 240)
         Else
-            BKmQKBKmcM.FillRectangle(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.rubqNrubHo, 0, 0, 480, 480)
+            BKmQKBKmcM.FillRectangle(Imaging.AppState.WhiteBrush, 0, 0, 480, 480)
         End If
 
         BKmQKBKmcM.DrawImage(fi, 0, 0)
@@ -153,62 +153,62 @@ Partial Public Class frmKakuro
             Case 1
                 If ViBQyViBCP.QVGA Then
                     If ViBQyViBCP.Square Then
-                        hlvOshlvWV.DrawRectangle(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.lA9qOlA9oa, 43, 1, 10, 5)
+                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 43, 1, 10, 5)
                     Else
-                        hlvOshlvWV.DrawRectangle(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.lA9qOlA9oa, 61, 1, 16, 8)
+                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 61, 1, 16, 8)
                     End If
                 Else
-                    hlvOshlvWV.DrawRectangle(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.lA9qOlA9oa, 122, 2, 32, 17)
+                    hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 122, 2, 32, 17)
                 End If
             Case 2
                 If ViBQyViBCP.QVGA Then
                     If ViBQyViBCP.Square Then
-                        hlvOshlvWV.DrawRectangle(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.lA9qOlA9oa, 43, 8, 10, 5)
+                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 43, 8, 10, 5)
                     Else
-                        hlvOshlvWV.DrawRectangle(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.lA9qOlA9oa, 61, 11, 16, 8)
+                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 61, 11, 16, 8)
                     End If
                 Else
-                    hlvOshlvWV.DrawRectangle(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.lA9qOlA9oa, 122, 22, 32, 17)
+                    hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 122, 22, 32, 17)
                 End If
             Case 3
                 If ViBQyViBCP.QVGA Then
                     If ViBQyViBCP.Square Then
-                        hlvOshlvWV.DrawRectangle(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.lA9qOlA9oa, 43, 15, 10, 5)
+                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 43, 15, 10, 5)
                     Else
-                        hlvOshlvWV.DrawRectangle(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.lA9qOlA9oa, 61, 21, 16, 8)
+                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 61, 21, 16, 8)
                     End If
                 Else
-                    hlvOshlvWV.DrawRectangle(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.lA9qOlA9oa, 122, 42, 32, 17)
+                    hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 122, 42, 32, 17)
                 End If
             Case 4
                 If ViBQyViBCP.QVGA Then
                     If ViBQyViBCP.Square Then
-                        hlvOshlvWV.DrawRectangle(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.lA9qOlA9oa, 43, 22, 10, 5)
+                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 43, 22, 10, 5)
                     Else
-                        hlvOshlvWV.DrawRectangle(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.lA9qOlA9oa, 61, 31, 16, 8)
+                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 61, 31, 16, 8)
                     End If
                 Else
-                    hlvOshlvWV.DrawRectangle(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.lA9qOlA9oa, 122, 62, 32, 17)
+                    hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 122, 62, 32, 17)
                 End If
             Case 5
                 If ViBQyViBCP.QVGA Then
                     If ViBQyViBCP.Square Then
-                        hlvOshlvWV.DrawRectangle(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.lA9qOlA9oa, 43, 29, 10, 5)
+                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 43, 29, 10, 5)
                     Else
-                        hlvOshlvWV.DrawRectangle(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.lA9qOlA9oa, 61, 41, 16, 8)
+                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 61, 41, 16, 8)
                     End If
                 Else
-                    hlvOshlvWV.DrawRectangle(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.lA9qOlA9oa, 122, 82, 32, 17)
+                    hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 122, 82, 32, 17)
                 End If
             Case 6
                 If ViBQyViBCP.QVGA Then
                     If ViBQyViBCP.Square Then
-                        hlvOshlvWV.DrawRectangle(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.lA9qOlA9oa, 43, 36, 10, 5)
+                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 43, 36, 10, 5)
                     Else
-                        hlvOshlvWV.DrawRectangle(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.lA9qOlA9oa, 61, 51, 16, 8)
+                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 61, 51, 16, 8)
                     End If
                 Else
-                    hlvOshlvWV.DrawRectangle(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.lA9qOlA9oa, 122, 102, 32, 17)
+                    hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 122, 102, 32, 17)
                 End If
         End Select
 
@@ -231,7 +231,7 @@ Partial Public Class frmKakuro
             imgc = New Bitmap(d)
         Catch ex As Exception
             vPPOhvPPYG = cr9Ogcr9Ov.GetManifestResourceStream( _
-            F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("QgByAGEAaQBuAFMAYwBoAG8AbwBsAC4ARgBvAHIAZQBnAHIAbwB1AG4AZABOAHUAbQBiAGUAcgBzAEEAcgBpAGEAbAAuAGcAaQBmAA=="))
+            StringDecoder.TextCodec.Decode("QgByAGEAaQBuAFMAYwBoAG8AbwBsAC4ARgBvAHIAZQBnAHIAbwB1AG4AZABOAHUAbQBiAGUAcgBzAEEAcgBpAGEAbAAuAGcAaQBmAA=="))
             imgc = New Bitmap(vPPOhvPPYG)
         End Try
 
@@ -349,7 +349,7 @@ Partial Public Class frmKakuro
 
         If RN3QxRN36n.EditCandidateMode = False Then
             AG5MuAG5kV("", _
-             F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwBUAEEATgBEAEEAUgBEAA=="))
+             StringDecoder.TextCodec.Decode("UwBUAEEATgBEAEEAUgBEAA=="))
             ' fn runs before the answer entries are zeroed.
             fn()
             ' In answer mode both the answer value and its companion byte array entry are reset to
@@ -359,7 +359,7 @@ Partial Public Class frmKakuro
             lQPM6lQPWG()
         Else
             AG5MuAG5kV("", _
-             F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("QwBBAE4ARABJAEQAQQBUAEUA"))
+             StringDecoder.TextCodec.Decode("QwBBAE4ARABJAEQAQQBUAEUA"))
             'Erase User Candidates
             mrNPDmrNBA(jDdOyjDdXP, LeZOzLeZ3K, 1) = 0
             ' Candidate slots 1 to 9 are cleared, and slot 0 is never touched here.

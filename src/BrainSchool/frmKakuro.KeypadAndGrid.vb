@@ -275,39 +275,39 @@ Partial Public Class frmKakuro
         ElseIf e.X >= Xc3 And e.X <= Xc4 And e.Y >= Yc0 And e.Y <= Yc1 And RN3QxRN36n.EditCandidateMode = False Then ' Top Right
             ' The sound plays only when this setting is exactly the string "On". The comparison is
             ' case-sensitive.
-            If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = "On" Then
+            If Imaging.AppState.CurrentRecord.SoundsEnabled = "On" Then
 
-                LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.o5epSo5eSV)
+                Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
             End If
             fb = 1
             jaRMqjaRbZ()
         ElseIf e.X >= Xc3 And e.X <= Xc4 And e.Y >= Yc1 And e.Y <= Yc2 And RN3QxRN36n.EditCandidateMode = False Then
-            If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = "On" Then
-                LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.o5epSo5eSV)
+            If Imaging.AppState.CurrentRecord.SoundsEnabled = "On" Then
+                Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
             End If
             fb = 2
             jaRMqjaRbZ()
         ElseIf e.X >= Xc3 And e.X <= Xc4 And e.Y >= Yc2 And e.Y <= Yc3 And RN3QxRN36n.EditCandidateMode = False Then
-            If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = "On" Then
-                LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.o5epSo5eSV)
+            If Imaging.AppState.CurrentRecord.SoundsEnabled = "On" Then
+                Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
             End If
             fb = 3
             jaRMqjaRbZ()
         ElseIf e.X >= Xc3 And e.X <= Xc4 And e.Y >= Yc3 And e.Y <= Yc4 And RN3QxRN36n.EditCandidateMode = False Then
-            If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = "On" Then
-                LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.o5epSo5eSV)
+            If Imaging.AppState.CurrentRecord.SoundsEnabled = "On" Then
+                Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
             End If
             fb = 4
             jaRMqjaRbZ()
         ElseIf e.X >= Xc3 And e.X <= Xc4 And e.Y >= Yc4 And e.Y <= Yc5 And RN3QxRN36n.EditCandidateMode = False Then
-            If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = "On" Then
-                LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.o5epSo5eSV)
+            If Imaging.AppState.CurrentRecord.SoundsEnabled = "On" Then
+                Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
             End If
             fb = 5
             jaRMqjaRbZ()
         ElseIf e.X >= Xc3 And e.X <= Xc4 And e.Y >= Yc5 And e.Y <= Yc6 And RN3QxRN36n.EditCandidateMode = False Then
-            If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = "On" Then
-                LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.o5epSo5eSV)
+            If Imaging.AppState.CurrentRecord.SoundsEnabled = "On" Then
+                Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
             End If
             fb = 6
             jaRMqjaRbZ()

@@ -165,7 +165,7 @@ Partial Public Class frmKakuro
         Dim size As Integer = Math.Max(1, Math.Min(level, 5)) + 3
         Dim digits(size, size) As Integer
         FillRuns(digits, size, 1, New Random(seed))
-        Dim blocked As String = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MAA=")
+        Dim blocked As String = StringDecoder.TextCodec.Decode("MAA=")
         Dim pattern As New System.Text.StringBuilder
         For row As Integer = 1 To 9
             For col As Integer = 1 To 9
@@ -277,8 +277,8 @@ Partial Public Class frmKakuro
             Next
         Next
         RN3QxRN36n.GameFinishedKakuroComplete = True
-        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
-            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tb)
+        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.WinSound)
         End If
         Imaging.AppState.LayoutInfo.SecondsTaken = (Now - _started).TotalSeconds
         Imaging.AppState.LayoutInfo.Completed = True
@@ -291,18 +291,18 @@ Partial Public Class frmKakuro
     ''' turned on or off.
     ''' </summary>
     Private Sub MN2MkMN20N(ByVal number As Integer)
-        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
-            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.o5epSo5eSV)
+        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
         End If
         If RN3QxRN36n.EditCandidateMode = False Then
-            AG5MuAG5kV("", F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwBUAEEATgBEAEEAUgBEAA=="))
+            AG5MuAG5kV("", StringDecoder.TextCodec.Decode("UwBUAEEATgBEAEEAUgBEAA=="))
             fn()
             Jb0PFJb0Au(jDdOyjDdXP, LeZOzLeZ3K) = number
             wVGPBwVGSJ(jDdOyjDdXP, LeZOzLeZ3K) = CByte(fb)
             lQPM6lQPWG()
             CheckFinished()
         Else
-            AG5MuAG5kV("", F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("QwBBAE4ARABJAEQAQQBUAEUA"))
+            AG5MuAG5kV("", StringDecoder.TextCodec.Decode("QwBBAE4ARABJAEQAQQBUAEUA"))
             mrNPDmrNBA(jDdOyjDdXP, LeZOzLeZ3K, number) = CByte(If(mrNPDmrNBA(jDdOyjDdXP, LeZOzLeZ3K, number) = 1, 0, 1))
             lQPM6lQPWG()
         End If

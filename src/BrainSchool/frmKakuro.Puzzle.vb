@@ -97,7 +97,7 @@ Partial Public Class frmKakuro
                 ' The pattern is read row by row, 9 characters per row. Mid is 1-based, so column
                 ' 3 of row 2 is character 3 + 9 = 12.
                 cellText = Mid(lj5Qtlj5lL, col + (row - 1) * 9, 1)
-                If cellText <> F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MAA=") Then
+                If cellText <> StringDecoder.TextCodec.Decode("MAA=") Then
                     ' CInt throws on any character that is neither the compared value nor a
                     ' number, so the pattern may hold only those.
                     Jb0PFJb0Au(col, row) = CInt(cellText)
@@ -246,13 +246,13 @@ Partial Public Class frmKakuro
         If isUQTisUbM Then
             ' In both message branches this value is set before the modal MsgBox and reset after
             ' it returns.
-            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.LNcqYLNc33.ut = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("bQBzAGcAYgBvAHgA")
-            MsgBox(F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("WQBvAHUAcgAgAHQAcgBpAGEAbAAgAG8AZgAgAEsAYQBrAHUAcgBvACAAaQBzACAAbwB2AGUAcgAuACAAUABsAGUAYQBzAGUAIAByAGUAZwBpAHMAdABlAHIAIAB0AG8AIABjAG8AbgB0AGkAbgB1AGUAIABwAGwAYQB5AGkAbgBnACEA"), MsgBoxStyle.Information, F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("VAByAGkAYQBsACAATwB2AGUAcgA="))
-            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.LNcqYLNc33.ut = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("dQBuAGsAbgBvAHcAbgA=")
+            Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode("bQBzAGcAYgBvAHgA")
+            MsgBox(StringDecoder.TextCodec.Decode("WQBvAHUAcgAgAHQAcgBpAGEAbAAgAG8AZgAgAEsAYQBrAHUAcgBvACAAaQBzACAAbwB2AGUAcgAuACAAUABsAGUAYQBzAGUAIAByAGUAZwBpAHMAdABlAHIAIAB0AG8AIABjAG8AbgB0AGkAbgB1AGUAIABwAGwAYQB5AGkAbgBnACEA"), MsgBoxStyle.Information, StringDecoder.TextCodec.Decode("VAByAGkAYQBsACAATwB2AGUAcgA="))
+            Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode("dQBuAGsAbgBvAHcAbgA=")
         ElseIf RN3QxRN36n.GameFinishedKakuroComplete Then
-            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.LNcqYLNc33.ut = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("bQBzAGcAYgBvAHgA")
-            MsgBox(F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("VABoAGkAcwAgAEsAYQBrAHUAcgBvACAAaQBzACAAbwB2AGUAcgAuACAAUABsAGUAYQBzAGUAIABjAHIAZQBhAHQAZQAgAGEAIABuAGUAdwAgAG8AbgBlAC4A"), MsgBoxStyle.Exclamation, F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("SwBhAGsAdQByAG8A"))
-            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.LNcqYLNc33.ut = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("dQBuAGsAbgBvAHcAbgA=")
+            Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode("bQBzAGcAYgBvAHgA")
+            MsgBox(StringDecoder.TextCodec.Decode("VABoAGkAcwAgAEsAYQBrAHUAcgBvACAAaQBzACAAbwB2AGUAcgAuACAAUABsAGUAYQBzAGUAIABjAHIAZQBhAHQAZQAgAGEAIABuAGUAdwAgAG8AbgBlAC4A"), MsgBoxStyle.Exclamation, StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"))
+            Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode("dQBuAGsAbgBvAHcAbgA=")
         Else
             If picNewKeypad.Visible = True Then
                 lQPM6lQPWG()

@@ -97,14 +97,14 @@ Partial Public Class frmSuDoku
 		'--- changes value of given cell:
 
         ' play sound
-        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
-            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.o5epSo5eSV)
+        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
         End If
 
         If xBC9jxBC7H.EditCandidateMode = False Then
             ' not in edit candidate mode
 
-            wOp5LwOpTy("", F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwBUAEEATgBEAEEAUgBEAA=="))
+            wOp5LwOpTy("", StringDecoder.TextCodec.Decode("UwBUAEEATgBEAEEAUgBEAA=="))
             tI74utI7Lk() ' close keypad
 
             ' Snapshot was taken above, so undo restores the cell as it was before this digit and
@@ -122,7 +122,7 @@ Partial Public Class frmSuDoku
         Else
             ' editing or creating candidates
 
-            wOp5LwOpTy("", F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("QwBBAE4ARABJAEQAQQBUAEUA"))
+            wOp5LwOpTy("", StringDecoder.TextCodec.Decode("QwBBAE4ARABJAEQAQQBUAEUA"))
 
             ' toggles given candidate off or on
 
@@ -161,7 +161,7 @@ Partial Public Class frmSuDoku
 		PY44xPY4ah()
 
 		' Full snapshot before zeroing, so the clear itself can be undone.
-		wOp5LwOpTy("", F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("QQBMAEwA")) 'record for undo
+		wOp5LwOpTy("", StringDecoder.TextCodec.Decode("QQBMAEwA")) 'record for undo
 
 		Dim r As Integer
 
@@ -207,7 +207,7 @@ Partial Public Class frmSuDoku
         ReDim lz(2000) ' 2000 plays, then grown as needed
         fm08Bfm0U5 = 0 ' undo point
 
-        wOp5LwOpTy("", F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("QQBMAEwA"))
+        wOp5LwOpTy("", StringDecoder.TextCodec.Decode("QQBMAEwA"))
 
 
 	End Sub
@@ -217,8 +217,8 @@ Partial Public Class frmSuDoku
 
         ' for OK
 
-        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
-            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.o5epSo5eSV)
+        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
         End If
 
         tI74utI7Lk()
@@ -286,8 +286,8 @@ Partial Public Class frmSuDoku
         xBC9jxBC7H.GameFinishedSuDokuComplete = True
 
         ' play win sound
-        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("MQA=") Then
-            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound(LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tb)
+        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+            Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.WinSound)
         End If
 
 
@@ -339,7 +339,7 @@ Partial Public Class frmSuDoku
 
         Select Case undoType
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("QQBMAEwA")
+            Case StringDecoder.TextCodec.Decode("QQBMAEwA")
 
                 ' gather all arrays into long strings
 
@@ -389,7 +389,7 @@ Partial Public Class frmSuDoku
                 ' After this the index points to the next free slot, not the one just written.
                 fm08Bfm0U5 += 1
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("UwBUAEEATgBEAEEAUgBEAA==")
+            Case StringDecoder.TextCodec.Decode("UwBUAEEATgBEAEEAUgBEAA==")
 
                 For r = 1 To 9
                     For c = 1 To 9
@@ -407,7 +407,7 @@ Partial Public Class frmSuDoku
 
                 fm08Bfm0U5 += 1
 
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("QwBBAE4ARABJAEQAQQBUAEUA")
+            Case StringDecoder.TextCodec.Decode("QwBBAE4ARABJAEQAQQBUAEUA")
 
                 For r = 1 To 9
                     For c = 1 To 9
@@ -440,9 +440,9 @@ Partial Public Class frmSuDoku
 
             ' Nothing is stored and the index stays put for an unknown type.
             Case Else
-                LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.LNcqYLNc33.ut = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("bQBzAGcAYgBvAHgA")
-                MsgBox(F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("RQByAHIAbwByADoAVQBuAGQAbwBIAGkAcwB0AG8AcgB5AA=="))
-                LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.LNcqYLNc33.ut = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8("dQBuAGsAbgBvAHcAbgA=")
+                Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode("bQBzAGcAYgBvAHgA")
+                MsgBox(StringDecoder.TextCodec.Decode("RQByAHIAbwByADoAVQBuAGQAbwBIAGkAcwB0AG8AcgB5AA=="))
+                Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode("dQBuAGsAbgBvAHcAbgA=")
 
 
         End Select

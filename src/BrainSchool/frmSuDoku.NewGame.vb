@@ -73,7 +73,7 @@ Inherits System.Windows.Forms.Form
         Catch ex As Exception
             ' if the file is missing, use the embedded image 
             EXb7JEXboI = CGk7ICGkoB.GetManifestResourceStream( _
-             F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8( _
+             StringDecoder.TextCodec.Decode( _
                "QgByAGEAaQBuAFMAYwBoAG8AbwBsAC4ARgBvAHIAZQBnAHIAbwB1AG4AZABOAHUAbQBiAGUAcgBzAEEAcgBpAGEAbAAuAGcAaQBmAA==" _
                ))
             sourceImage = New System.Drawing.Bitmap(EXb7JEXboI)
@@ -224,14 +224,14 @@ Inherits System.Windows.Forms.Form
     ' 
     Private Sub RgO5rRgOvl()
 
-        If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8( _
-          "MQA=") Then LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound( _
-            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.o5epSo5eSV)
+        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode( _
+          "MQA=") Then Imaging.AppState.LeftSpeaker.playSound( _
+            Imaging.AppState.ClickSound)
 
         If Not xBC9jxBC7H.EditCandidateMode Then
 
             ' Record the change, so it can be undone 
-            wOp5LwOpTy("", F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8( _
+            wOp5LwOpTy("", StringDecoder.TextCodec.Decode( _
               "UwBUAEEATgBEAEEAUgBEAA=="))
 
             tI74utI7Lk()
@@ -243,7 +243,7 @@ Inherits System.Windows.Forms.Form
         Else
 
             ' Record the change, so it can be undone 
-            wOp5LwOpTy("", F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8( _
+            wOp5LwOpTy("", StringDecoder.TextCodec.Decode( _
               "QwBBAE4ARABJAEQAQQBUAEUA"))
 
             ' Clear the candidate notes of the cell 
@@ -277,9 +277,9 @@ Inherits System.Windows.Forms.Form
         ' shows a message and leaves the board alone.
         If fm08Bfm0U5 > 1 Then
 
-            If LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.xUCqTxUCWx.Yvrq3Yvryh = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8( _
-                "MQA=") Then LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.DXHpGDXHCJ.playSound( _
-                    LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.T0spZT0sOy)
+            If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode( _
+                "MQA=") Then Imaging.AppState.LeftSpeaker.playSound( _
+                    Imaging.AppState.ClickSound)
 
             ' The position is moved back before lz is read, so the entry restored is the one below
             ' the current position.
@@ -287,13 +287,13 @@ Inherits System.Windows.Forms.Form
         Else
             ' The property is set before the message box and set again after it, so the first
             ' value only holds while the box is open.
-            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.LNcqYLNc33.ut = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8( _
+            Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode( _
             "bQBzAGcAYgBvAHgA")
-            MsgBox(F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8( _
+            MsgBox(StringDecoder.TextCodec.Decode( _
              "TgBvAHQAaABpAG4AZwAgAHQAbwAgAHUAbgBkAG8ALgA="), MsgBoxStyle.Exclamation, _
-              F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8( _
+              StringDecoder.TextCodec.Decode( _
                 "VQBuAGQAbwA="))
-            LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.LNcqYLNc33.ut = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8( _
+            Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode( _
             "dQBuAGsAbgBvAHcAbgA=")
             Exit Sub
         End If
@@ -304,7 +304,7 @@ Inherits System.Windows.Forms.Form
         Dim row As Integer, col As Integer
         Dim undoType As String = lz(fm08Bfm0U5).uType
         Select Case undoType
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8( _
+            Case StringDecoder.TextCodec.Decode( _
             "QQBMAEwA") ' restore the whole puzzle 
                 For row = 1 To 9
                     For col = 1 To 9
@@ -355,7 +355,7 @@ Inherits System.Windows.Forms.Form
                 Next
             ' This restores values and colours only. Original and fixed cells and notes are left
             ' as they are.
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8( _
+            Case StringDecoder.TextCodec.Decode( _
             "UwBUAEEATgBEAEEAUgBEAA==") ' restore the cell values and colors 
                 For row = 1 To 9
                     For col = 1 To 9
@@ -367,7 +367,7 @@ Inherits System.Windows.Forms.Form
                         col + ((row - 1) * 9), 1))
                     Next
                 Next
-            Case F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8( _
+            Case StringDecoder.TextCodec.Decode( _
             "QwBBAE4ARABJAEQAQQBUAEUA") ' restore the candidate notes 
                 For row = 1 To 9
                     For col = 1 To 9
@@ -401,11 +401,11 @@ Inherits System.Windows.Forms.Form
                     Next
                 Next
             Case Else
-                LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.LNcqYLNc33.ut = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8( _
+                Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode( _
                             "bQBzAGcAYgBvAHgA")
-                MsgBox(F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8( _
+                MsgBox(StringDecoder.TextCodec.Decode( _
                 "RQBSAFIATwBSACAAVQBuAGQAbwBNAG8AdgBlAA=="), MsgBoxStyle.OkOnly)
-                LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.LNcqYLNc33.ut = F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8( _
+                Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode( _
                                             "dQBuAGsAbgBvAHcAbgA=")
         End Select
 
@@ -575,7 +575,7 @@ Inherits System.Windows.Forms.Form
         k449Mk44F7 = 1
         Do Until k449Mk44F7 > 9
             imm8yimm8Z(k449Mk44F7) = _
-            F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8( _
+            StringDecoder.TextCodec.Decode( _
             "MQAyADMANAA1ADYANwA4ADkA")
             k449Mk44F7 = k449Mk44F7 + 1
         Loop
@@ -583,7 +583,7 @@ Inherits System.Windows.Forms.Form
         k449Mk44F7 = 1
         Do Until k449Mk44F7 > 9
             bEq8zbEqKs(k449Mk44F7) = _
-                F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8( _
+                StringDecoder.TextCodec.Decode( _
                 "MQAyADMANAA1ADYANwA4ADkA")
             k449Mk44F7 = k449Mk44F7 + 1
         Loop
@@ -591,7 +591,7 @@ Inherits System.Windows.Forms.Form
         k449Mk44F7 = 1
         Do Until k449Mk44F7 > 9
             V6g9AV6g2N(k449Mk44F7) = _
-            F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8( _
+            StringDecoder.TextCodec.Decode( _
             "MQAyADMANAA1ADYANwA4ADkA")
             k449Mk44F7 = k449Mk44F7 + 1
         Loop
@@ -610,7 +610,7 @@ Inherits System.Windows.Forms.Form
                     ' An empty cell is stored as the string below rather than "0".
                     Case 0
                         OXv9UOXvma(row, col) = _
-                          F9juEevYF9juEeVcIKH.bbyRpdvXbbyRpdnwWOT.VW7v4VW7v8( _
+                          StringDecoder.TextCodec.Decode( _
                           "LQA=")
                     Case Else
                         OXv9UOXvma(row, col) = _

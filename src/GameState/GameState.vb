@@ -61,67 +61,6 @@ Namespace LYMDvtoCLYMDvtYahaX
         ''' The registration flag that the game gate tests.
         ''' </summary>
         Public tk As Boolean
-
-        ''' <summary>
-        ''' The sound switch of the current record.
-        ''' </summary>
-        Public Class xUCqTxUCWx
-            Public Shared ReadOnly Property Yvrq3Yvryh() As String
-                Get
-                    Return Imaging.AppState.CurrentRecord.SoundsEnabled
-                End Get
-            End Property
-        End Class
-
-        ''' <summary>
-        ''' The text the program keeps while a message box is up.
-        ''' </summary>
-        Public Class LNcqYLNc33
-            Public Shared Property ut() As String
-                Get
-                    Return Imaging.AppState.CurrentItem.Status
-                End Get
-                Set(ByVal value As String)
-                    Imaging.AppState.CurrentItem.Status = value
-                End Set
-            End Property
-        End Class
-
-        Public ReadOnly Property DXHpGDXHCJ() As hssNET.Speaker
-            Get
-                Return Imaging.AppState.LeftSpeaker
-            End Get
-        End Property
-
-        ''' <summary>
-        ''' The key click, also played for an undo step.
-        ''' </summary>
-        Public ReadOnly Property o5epSo5eSV() As hssNET.Sound
-            Get
-                Return Imaging.AppState.ClickSound
-            End Get
-        End Property
-
-        Public ReadOnly Property T0spZT0sOy() As hssNET.Sound
-            Get
-                Return Imaging.AppState.ClickSound
-            End Get
-        End Property
-
-        ''' <summary>
-        ''' The frame of the chosen colour on a puzzle's keypad, and the fill behind a puzzle's board.
-        ''' </summary>
-        Public ReadOnly lA9qOlA9oa As New Pen(Color.Red)
-        Public ReadOnly rubqNrubHo As New SolidBrush(Color.White)
-
-        ''' <summary>
-        ''' The sound of a finished puzzle.
-        ''' </summary>
-        Public ReadOnly Property tb() As hssNET.Sound
-            Get
-                Return Imaging.AppState.WinSound
-            End Get
-        End Property
     End Module
 End Namespace
 

@@ -40,13 +40,13 @@ Public Class ImageStripControl
   Public Sub AddSlot(ByVal image As Image, ByVal scale As Double)
     ' Adds a button
     If scale <= 0 Or scale > 1 Then
-      Throw New Exception(StringDecoder.TextCodec.jEb1XJaicf("aQBuAHYAYQBsAGkAZAAgAHMAYwBhAGwAZQAgAHYAYQBsAHUAZQA="))
+      Throw New Exception(StringDecoder.TextCodec.Decode("aQBuAHYAYQBsAGkAZAAgAHMAYwBhAGwAZQAgAHYAYQBsAHUAZQA="))
     End If
 
     ' At most 16 buttons, so every index fits as one bit of the Integer flag mask used by
     ' PaintButtons.
     If slots.Count >= 16 Then
-      Throw New Exception(StringDecoder.TextCodec.jEb1XJaicf("VABvAG8AIABtAGEAbgB5ACAAYgB1AHQAdABvAG4AcwAgAGkAbgAgAGsAZQB5AHAAYQBkAA=="))
+      Throw New Exception(StringDecoder.TextCodec.Decode("VABvAG8AIABtAGEAbgB5ACAAYgB1AHQAdABvAG4AcwAgAGkAbgAgAGsAZQB5AHAAYQBkAA=="))
     End If
 
     Dim ti As New ImageSlot

@@ -343,7 +343,7 @@ Module AppState
     Public PageSize As System.Drawing.SizeF
     Public Const RadiansPerDegree As Double = Math.PI / 180
     ''' <summary>
-    ''' These brushes and the pen belong to this module for the life of the program. Callers draw
+    ''' These brushes and pens belong to this module for the life of the program. Callers draw
     ''' with them but must not dispose them or change their Color, because every screen would see
     ''' the change. RedBrush and AlertBrush have the same color but are separate objects.
     ''' </summary>
@@ -351,6 +351,7 @@ Module AppState
     Public HighlightBrush As New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(81, 5, 255))
     Public WhiteBrush As New System.Drawing.SolidBrush(System.Drawing.Color.White)
     Public WhitePen As New System.Drawing.Pen(System.Drawing.Color.White)
+    Public RedPen As New System.Drawing.Pen(System.Drawing.Color.Red)
     Public BlackBrush As New System.Drawing.SolidBrush(System.Drawing.Color.Black)
     Public RedBrush As New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(225, 0, 0))
     Public GoldBrush As New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(255, 206, 0))

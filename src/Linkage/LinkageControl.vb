@@ -830,12 +830,12 @@ Namespace Linkage
 
             ' CDbl below parses with the current culture, so the fixed separator in pattern
             ' strings is first replaced by that culture's decimal separator.
-            code = code.Replace(StringDecoder.TextCodec.jEb1XJaicf("LAA="), NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
+            code = code.Replace(StringDecoder.TextCodec.Decode("LAA="), NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
 
             ' Five fields per link, in order: length in unscaled units, start angle and end angle
             ' in radians, start direction and end direction (-1 means flipped). Fewer than 5 *
             ' (unit count - 1) fields makes indexing parts throw.
-            Dim parts As String() = code.Split(StringDecoder.TextCodec.jEb1XJaicf("IAA=").ToCharArray())
+            Dim parts As String() = code.Split(StringDecoder.TextCodec.Decode("IAA=").ToCharArray())
             Dim pattern As ChainPattern = New ChainPattern
             ReDim pattern._segmentLengths(0 To _jointCount - 2)
             ReDim pattern._startAngles(0 To _jointCount - 2)
@@ -970,7 +970,7 @@ Namespace Linkage
             Dim g As Graphics = CreateGraphics()
 
             Dim imageSize As Integer
-            Dim textSize As SizeF = g.MeasureString(StringDecoder.TextCodec.jEb1XJaicf("TABlAHYAZQBsACAAMAAwAA=="), Font)
+            Dim textSize As SizeF = g.MeasureString(StringDecoder.TextCodec.Decode("TABlAHYAZQBsACAAMAAwAA=="), Font)
 
             g.Dispose()
             ' Example: a 400 by 300 control gives imageSize 75 and an icon 84 px high and at least

@@ -61,10 +61,6 @@ Namespace StringDecoder
 		Return DecodeBase64(text)
 	End Function
 
-	Friend Shared Function jEb1XJaicf(ByVal text As String) As String
-		Return DecodeBase64(text)
-	End Function
-
 End Class
 
 	Friend Module DecoderNames
@@ -102,10 +98,3 @@ Namespace StringTable
 	End Class
 End Namespace
 
-Namespace F9juEevYF9juEeVcIKH
-	Friend Class bbyRpdvXbbyRpdnwWOT
-		Friend Shared Function VW7v4VW7v8(ByVal text As String) As String
-			Return StringDecoder.TextCodec.DecodeBase64(text)
-		End Function
-	End Class
-End Namespace
