@@ -37,7 +37,7 @@ Public Class KakuroTests
     <Fact>
     Public Sub SolvingThePuzzleFinishesItAndItsTimeReachesTheMainWindow()
         Dim form As frmBrainSchool = MainWindow.Open()
-        Assert.True(MainWindow.Launch(form, "VAbD7VAbij", 1, GetType(frmKakuro)))
+        Assert.True(MainWindow.Launch(form, "StartKakuro", 1, GetType(frmKakuro)))
         Dim game As frmKakuro = frmKakuro.DefInstance
         Dim solution As Byte(,) = Field(Of Byte(,))(game, "lkEPElkELH")
         Dim totals As frmKakuro.Tot(,) = Field(Of frmKakuro.Tot(,))(game, "voROUvoRYH")
@@ -66,7 +66,7 @@ Public Class KakuroTests
     <Fact>
     Public Sub EachTransformKeepsTheRunsAndTheirClueTotals()
         Dim form As frmBrainSchool = MainWindow.Open()
-        Assert.True(MainWindow.Launch(form, "VAbD7VAbij", 3, GetType(frmKakuro)))
+        Assert.True(MainWindow.Launch(form, "StartKakuro", 3, GetType(frmKakuro)))
         Dim game As frmKakuro = frmKakuro.DefInstance
         For transform As Integer = 1 To 5
             GetType(frmKakuro).GetField("lj5Qtlj5lL", Flags).SetValue(game, Run(game, "KakuroPattern", 3, transform * 7))

@@ -87,7 +87,7 @@ Public Module MainWindow
     ''' </summary>
     Public Function Launch(ByVal form As frmBrainSchool, ByVal launcher As String, ByVal level As Integer, ByVal game As Type) As Boolean
         Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        GetType(frmBrainSchool).GetField("aouIvaouNq", flags).SetValue(form, level)
+        GetType(frmBrainSchool).GetField("chosenLevel", flags).SetValue(form, level)
         GetType(frmBrainSchool).GetMethod(launcher, flags).Invoke(form, Nothing)
         Return WaitFor(form, Function() IsOpen(game))
     End Function

@@ -52,7 +52,7 @@ Public Class PanelTests
         Dim form As frmBrainSchool = MainWindow.Open()
         ' A Blocks game played before leaves its target; Shape Maths has none.
         AppState.LayoutInfo.BlocksTarget = 15
-        Assert.True(MainWindow.Launch(form, "NNFEWNNFYp", 1, GetType(frmShapeMaths)))
+        Assert.True(MainWindow.Launch(form, "StartShapeMaths", 1, GetType(frmShapeMaths)))
         Assert.Equal(0, AppState.LayoutInfo.BlocksTarget + AppState.LayoutInfo.TrackTarget)
         Dim game As frmShapeMaths = frmShapeMaths.DefInstance
         Dim board As MathShapesPanel = game.Controls.OfType(Of MathShapesPanel)().Single()
@@ -72,7 +72,7 @@ Public Class PanelTests
     <Fact>
     Public Sub PaperPuzzleTakesTheNetThatFoldsIntoTheSolid()
         Dim form As frmBrainSchool = MainWindow.Open()
-        Assert.True(MainWindow.Launch(form, "PEsFIPEsK0", 1, GetType(frmPaperPuzzle)))
+        Assert.True(MainWindow.Launch(form, "StartPaperPuzzle", 1, GetType(frmPaperPuzzle)))
         Dim game As frmPaperPuzzle = frmPaperPuzzle.DefInstance
         Dim puzzle As PaperPuzzlePanel = game.Controls.OfType(Of PaperPuzzlePanel)().Single()
         PlayRound(form, game, Sub(right)
@@ -109,7 +109,7 @@ Public Class PanelTests
     <Fact>
     Public Sub ClassRegisterShowsTheWordsThenMarksTheTypedOnes()
         Dim form As frmBrainSchool = MainWindow.Open()
-        Assert.True(MainWindow.Launch(form, "JOjFLJOjrC", 1, GetType(frmClassRegister)))
+        Assert.True(MainWindow.Launch(form, "StartClassRegister", 1, GetType(frmClassRegister)))
         Dim game As frmClassRegister = frmClassRegister.DefInstance
         Dim register As WordMemoryPanel = game.Controls.OfType(Of WordMemoryPanel)().Single()
         Dim keypad As LetterGrid.LetterGridControl = register.Controls.OfType(Of LetterGrid.LetterGridControl)().Single()

@@ -22,7 +22,7 @@ Public Class PatternTests
     <Fact>
     Public Sub ARoundMarksEachAnswerAndHandsItsScoreToTheMainWindow()
         Dim form As frmBrainSchool = MainWindow.Open()
-        Assert.True(MainWindow.Launch(form, "vacDbvacxo", 5, GetType(frmNumberPatterns)))
+        Assert.True(MainWindow.Launch(form, "StartNumberPatterns", 5, GetType(frmNumberPatterns)))
         Dim game As frmNumberPatterns = frmNumberPatterns.DefInstance
         Assert.Contains(Pattern(game, 0, "patternquestion") & "?", Shown(game))
         Assert.Equal(5, Pattern(game, 0, "patternquestion").Split(","c).Length)
@@ -66,7 +66,7 @@ Public Class PatternTests
     <Fact>
     Public Sub AFirstFullScoreAtLevelFiveShowsTheFinalLevelMessage()
         Dim form As frmBrainSchool = MainWindow.Open()
-        Assert.True(MainWindow.Launch(form, "vacDbvacxo", 5, GetType(frmNumberPatterns)))
+        Assert.True(MainWindow.Launch(form, "StartNumberPatterns", 5, GetType(frmNumberPatterns)))
         Dim game As frmNumberPatterns = frmNumberPatterns.DefInstance
         For pos As Integer = 0 To 9
             MainWindow.Answer(game, Pattern(game, pos, "patternanswer"))

@@ -46,7 +46,7 @@ Public Class SudokuTests
     End Sub
 
     Private Shared Function Open(ByVal form As frmBrainSchool, ByVal level As Integer) As frmSuDoku
-        Assert.True(MainWindow.Launch(form, "cd", level, GetType(frmSuDoku)))
+        Assert.True(MainWindow.Launch(form, "StartSuDoku", level, GetType(frmSuDoku)))
         Return frmSuDoku.DefInstance
     End Function
 

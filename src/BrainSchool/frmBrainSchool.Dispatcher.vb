@@ -3,10 +3,10 @@ Partial Public Class frmBrainSchool
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Holds the level most recently passed to ds. It is set on every call, including calls that
+    ''' Holds the level most recently passed to ChooseGame. It is set on every call, including calls that
     ''' are refused or whose game name matches no case.
     ''' </summary>
-    Private aouIvaouNq As Integer
+    Private chosenLevel As Integer
 
     Private Structure l2ReLpKAl2ReLpfNgSE
         Dim dv As Image
@@ -30,15 +30,15 @@ Partial Public Class frmBrainSchool
 
     ''' <summary>
     ''' Starts the requested game at the requested level, or routes to a refusal. Every case runs
-    ''' the same steps in the same order: the per-game unlock check for the current entry of
-    ''' nLnqUnLnTf, then the tk test, then the optional start sound, then the game's own launch
+    ''' the same steps in the same order: the per-game unlock check for the current pupil's entry of
+    ''' LanguageTables, then the tk test, then the optional start sound, then the game's own launch
     ''' method. A gameName that matches no case leaves only the two assignments below as effects.
     ''' </summary>
-    Private Sub ds(ByVal gameName As String, ByVal level As Integer)
+    Private Sub ChooseGame(ByVal gameName As String, ByVal level As Integer)
 
         ' Assigned before any check, so later code sees the requested level even when the level
         ' turns out to be locked or refused.
-        aouIvaouNq = level
+        chosenLevel = level
 
         ' Cleared before the Select, so it is False after every call, whichever branch runs and
         ' whether or not a game starts.
@@ -50,18 +50,18 @@ Partial Public Class frmBrainSchool
         Select Case gameName
             Case StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA")
 
-                ' The unlock check comes first. A level that fails it goes to LjFHGLjFoL even when
+                ' The unlock check comes first. A level that fails it goes to ShowLevelLocked even when
                 ' tk is False, so di is reached only for levels that are already unlocked.
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise01Unlocked(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise01Unlocked(chosenLevel) Then
 
                     ' In this case and the next four, levels of 1 or less skip the tk test and
                     ' launch after the unlock check alone. That includes 0 and negative values,
-                    ' which then depend only on what TYJtPTYJbg and the matching methods return.
+                    ' which then depend only on what the unlock arrays hold.
                     ' VB's And evaluates both operands, so tk is read even when the level is 1 or
                     ' less.
-                    If aouIvaouNq > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+                    If chosenLevel > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
-                        ' Refusal path. No sound plays and ca is not called.
+                        ' Refusal path. No sound plays and StartMagicHats is not called.
                         di()
                     Else
 
@@ -76,19 +76,19 @@ Partial Public Class frmBrainSchool
 
                         ' Runs only after the unlock check passes and the tk rule for this case is
                         ' satisfied.
-                        ca()
+                        StartMagicHats()
                     End If
                 Else
 
                     ' Locked level. Neither the tk test nor the sound is reached.
-                    LjFHGLjFoL()
+                    ShowLevelLocked()
                 End If
 
             Case StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA==")
 
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise02Unlocked(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise02Unlocked(chosenLevel) Then
 
-                    If aouIvaouNq > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+                    If chosenLevel > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
@@ -99,18 +99,18 @@ Partial Public Class frmBrainSchool
                         End If
 
 
-                        OLQDsOLQyv()
+                        StartHeaviest()
                     End If
                 Else
 
-                    LjFHGLjFoL()
+                    ShowLevelLocked()
                 End If
 
             Case StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA=")
 
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise05Unlocked(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise05Unlocked(chosenLevel) Then
 
-                    If aouIvaouNq > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+                    If chosenLevel > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
@@ -121,18 +121,18 @@ Partial Public Class frmBrainSchool
                         End If
 
 
-                        NNFEWNNFYp()
+                        StartShapeMaths()
                     End If
                 Else
 
-                    LjFHGLjFoL()
+                    ShowLevelLocked()
                 End If
 
 
             Case StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA=")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise04Unlocked(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise04Unlocked(chosenLevel) Then
 
-                    If aouIvaouNq > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+                    If chosenLevel > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
@@ -143,17 +143,17 @@ Partial Public Class frmBrainSchool
                         End If
 
 
-                        JtBDYJtBag()
+                        StartPlasticPuzzle()
                     End If
                 Else
 
-                    LjFHGLjFoL()
+                    ShowLevelLocked()
                 End If
 
             Case StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA=")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise03Unlocked(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise03Unlocked(chosenLevel) Then
 
-                    If aouIvaouNq > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
+                    If chosenLevel > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
                         di()
                     Else
@@ -164,15 +164,15 @@ Partial Public Class frmBrainSchool
                         End If
 
 
-                        tCvDStCvFL()
+                        StartSimpleSums()
                     End If
                 Else
 
-                    LjFHGLjFoL()
+                    ShowLevelLocked()
                 End If
 
             Case StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise07Unlocked(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise07Unlocked(chosenLevel) Then
 
                     ' From this case on, the tk test has no level condition. A False tk sends
                     ' every level, level 1 included, to di. The first five cases are the only ones
@@ -194,11 +194,11 @@ Partial Public Class frmBrainSchool
                     End If
                 Else
 
-                    LjFHGLjFoL()
+                    ShowLevelLocked()
                 End If
 
             Case StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise18Unlocked(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise18Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -211,15 +211,15 @@ Partial Public Class frmBrainSchool
                         End If
 
 
-                        VAbD7VAbij()
+                        StartKakuro()
                     End If
                 Else
 
-                    LjFHGLjFoL()
+                    ShowLevelLocked()
                 End If
 
             Case StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise20Unlocked(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise20Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -232,15 +232,15 @@ Partial Public Class frmBrainSchool
                         End If
 
 
-                        uSsDRuSs8y()
+                        StartMaze()
                     End If
                 Else
 
-                    LjFHGLjFoL()
+                    ShowLevelLocked()
                 End If
 
             Case StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA==")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise14Unlocked(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise14Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -253,15 +253,15 @@ Partial Public Class frmBrainSchool
                         End If
 
 
-                        vacDbvacxo()
+                        StartNumberPatterns()
                     End If
                 Else
 
-                    LjFHGLjFoL()
+                    ShowLevelLocked()
                 End If
 
             Case StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA==")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise09Unlocked(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise09Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -274,15 +274,15 @@ Partial Public Class frmBrainSchool
                         End If
 
 
-                        cb()
+                        StartTwins()
                     End If
                 Else
 
-                    LjFHGLjFoL()
+                    ShowLevelLocked()
                 End If
 
             Case StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA==")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise10Unlocked(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise10Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -295,15 +295,15 @@ Partial Public Class frmBrainSchool
                         End If
 
 
-                        PEsFIPEsK0()
+                        StartPaperPuzzle()
                     End If
                 Else
 
-                    LjFHGLjFoL()
+                    ShowLevelLocked()
                 End If
 
             Case StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise17Unlocked(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise17Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -316,15 +316,15 @@ Partial Public Class frmBrainSchool
                         End If
 
 
-                        sKgGbsKggj()
+                        StartMusicLessons()
                     End If
                 Else
 
-                    LjFHGLjFoL()
+                    ShowLevelLocked()
                 End If
 
             Case StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA=")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise11Unlocked(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise11Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -341,11 +341,11 @@ Partial Public Class frmBrainSchool
                     End If
                 Else
 
-                    LjFHGLjFoL()
+                    ShowLevelLocked()
                 End If
 
             Case StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise16Unlocked(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise16Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -358,15 +358,15 @@ Partial Public Class frmBrainSchool
                         End If
 
 
-                        rHkDTrHk4w()
+                        StartRomanHistory()
                     End If
                 Else
 
-                    LjFHGLjFoL()
+                    ShowLevelLocked()
                 End If
 
             Case StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise19Unlocked(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise19Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -379,15 +379,15 @@ Partial Public Class frmBrainSchool
                         End If
 
 
-                        cd()
+                        StartSuDoku()
                     End If
                 Else
 
-                    LjFHGLjFoL()
+                    ShowLevelLocked()
                 End If
 
             Case StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA=")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise06Unlocked(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise06Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -400,15 +400,15 @@ Partial Public Class frmBrainSchool
                         End If
 
 
-                        uuJDcuuJN4()
+                        StartTTables()
                     End If
                 Else
 
-                    LjFHGLjFoL()
+                    ShowLevelLocked()
                 End If
 
             Case StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA=")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise08Unlocked(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise08Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -421,15 +421,15 @@ Partial Public Class frmBrainSchool
                         End If
 
 
-                        JOjFLJOjrC()
+                        StartClassRegister()
                     End If
                 Else
 
-                    LjFHGLjFoL()
+                    ShowLevelLocked()
                 End If
 
             Case StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA=")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise15Unlocked(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise15Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -446,11 +446,11 @@ Partial Public Class frmBrainSchool
                     End If
                 Else
 
-                    LjFHGLjFoL()
+                    ShowLevelLocked()
                 End If
 
             Case StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise13Unlocked(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise13Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -463,19 +463,19 @@ Partial Public Class frmBrainSchool
                         End If
 
 
-                        l8WGql8W0s()
+                        StartSyllables()
                     End If
                 Else
 
-                    LjFHGLjFoL()
+                    ShowLevelLocked()
                 End If
 
             Case StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA")
-                ' Each case calls its own unlock method on the same nLnqUnLnTf entry. Adding a
+                ' Each case calls its own unlock array on the same LanguageTables entry. Adding a
                 ' game means adding a case with its own check and launch method, and choosing
                 ' between the level-limited tk rule of the first five cases and the all-levels
                 ' rule used here.
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise12Unlocked(aouIvaouNq) Then
+                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise12Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -488,11 +488,11 @@ Partial Public Class frmBrainSchool
                         End If
 
 
-                        dq()
+                        StartSchoolBus()
                     End If
                 Else
 
-                    LjFHGLjFoL()
+                    ShowLevelLocked()
                 End If
 
         End Select

@@ -180,7 +180,7 @@ Partial Public Class frmBrainSchool
     End Sub
 
     Private Sub PrepareLevel()
-        aouIvaouNq = 1
+        chosenLevel = 1
         _progress.Level = 1
     End Sub
 

@@ -21,8 +21,8 @@ Namespace BrainSchool
             ' xHotSpace is the column width. If no mode flag is set, all six stay 0.
             Dim yCur, yRate, yHotStep, xHotStep, xStart, xHotSpace As Integer
 
-            ' im is tested first, so it takes precedence over the other flags. rcu3aivmmK is read
-            ' only when im is False and cDH3rN6iSq is True.
+            ' LargeScreen is tested first, so it takes precedence over the other flags.
+            ' SmallScreenDetailed is read only when LargeScreen is False and SmallScreen is True.
             If Imaging.AppState.ActiveFlags.LargeScreen = True Then
                 ' With these values the rows span 40-112, 146-218, 252-324, 358-430 and 464-536.
                 ' The columns span 44-108, 124-188, 204-268, 284-348 and 364-428.
@@ -34,7 +34,7 @@ Namespace BrainSchool
                 xStart = 72
             ElseIf Imaging.AppState.ActiveFlags.SmallScreen = True Then
                 If Imaging.AppState.ActiveFlags.SmallScreenDetailed = True Then
-                    ' Every value here is exactly half of the im layout. Rows span 20-56, 73-109,
+                    ' Every value here is exactly half of the LargeScreen layout. Rows span 20-56, 73-109,
                     ' 126-162, 179-215 and 232-268. Columns span 22-54, 62-94, 102-134, 142-174
                     ' and 182-214.
                     yCur = 20
@@ -68,28 +68,28 @@ Namespace BrainSchool
                     ' slot number differs. Each row has its own set of four names.
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA"), 1)
+                            ChooseGame(StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA"), 1)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA="), 1)
+                            ChooseGame(StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA="), 1)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA="), 1)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA="), 1)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"), 1)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"), 1)
                     End Select
 
                 End If
-                ' Second column, slot 2: for example 124-188 in the im layout, or 62-94 in the
+                ' Second column, slot 2: for example 124-188 in the LargeScreen layout, or 62-94 in the
                 ' other two.
                 If (mX >= xHotStep + yHotStep And mX <= xHotStep + yHotStep + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA"), 2)
+                            ChooseGame(StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA"), 2)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA="), 2)
+                            ChooseGame(StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA="), 2)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA="), 2)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA="), 2)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"), 2)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"), 2)
                     End Select
 
                 End If
@@ -97,25 +97,25 @@ Namespace BrainSchool
                 If (mX >= xHotStep + yHotStep * 2 And mX <= xHotStep + yHotStep * 2 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA"), 3)
+                            ChooseGame(StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA"), 3)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA="), 3)
+                            ChooseGame(StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA="), 3)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA="), 3)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA="), 3)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"), 3)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"), 3)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 3 And mX <= xHotStep + yHotStep * 3 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA"), 4)
+                            ChooseGame(StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA"), 4)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA="), 4)
+                            ChooseGame(StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA="), 4)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA="), 4)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA="), 4)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"), 4)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"), 4)
                     End Select
                 End If
                 ' Fifth and last column, slot 5. A click right of this column's right edge matches
@@ -123,13 +123,13 @@ Namespace BrainSchool
                 If (mX >= xHotStep + yHotStep * 4 And mX <= xHotStep + yHotStep * 4 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA"), 5)
+                            ChooseGame(StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA"), 5)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA="), 5)
+                            ChooseGame(StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA="), 5)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA="), 5)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA="), 5)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"), 5)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"), 5)
                     End Select
                 End If
             End If
@@ -144,68 +144,68 @@ Namespace BrainSchool
                 If (mX >= xHotStep And mX <= xHotStep + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), 1)
+                            ChooseGame(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), 1)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA"), 1)
+                            ChooseGame(StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA"), 1)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), 1)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), 1)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"), 1)
+                            ChooseGame(StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"), 1)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep And mX <= xHotStep + yHotStep + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), 2)
+                            ChooseGame(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), 2)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA"), 2)
+                            ChooseGame(StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA"), 2)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), 2)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), 2)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"), 2)
+                            ChooseGame(StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"), 2)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 2 And mX <= xHotStep + yHotStep * 2 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), 3)
+                            ChooseGame(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), 3)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA"), 3)
+                            ChooseGame(StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA"), 3)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), 3)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), 3)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"), 3)
+                            ChooseGame(StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"), 3)
                     End Select
 
                 End If
                 If (mX >= xHotStep + yHotStep * 3 And mX <= xHotStep + yHotStep * 3 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), 4)
+                            ChooseGame(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), 4)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA"), 4)
+                            ChooseGame(StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA"), 4)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), 4)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), 4)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"), 4)
+                            ChooseGame(StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"), 4)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 4 And mX <= xHotStep + yHotStep * 4 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), 5)
+                            ChooseGame(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), 5)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA"), 5)
+                            ChooseGame(StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA"), 5)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), 5)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), 5)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"), 5)
+                            ChooseGame(StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"), 5)
                     End Select
                 End If
             End If
 
-            ' Third row top. For example 40 + 2 * 106 = 252 in the im layout, or 20 + 2 * 53 = 126
-            ' in the layout with rcu3aivmmK set.
+            ' Third row top. For example 40 + 2 * 106 = 252 in the LargeScreen layout, or 20 + 2 * 53 = 126
+            ' in the layout with SmallScreenDetailed set.
             yCur = yCur + yRate
 
 
@@ -213,61 +213,61 @@ Namespace BrainSchool
                 If (mX >= xHotStep And mX <= xHotStep + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA="), 1)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA="), 1)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="), 1)
+                            ChooseGame(StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="), 1)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA"), 1)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA"), 1)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), 1)
+                            ChooseGame(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), 1)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep And mX <= xHotStep + yHotStep + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA="), 2)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA="), 2)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="), 2)
+                            ChooseGame(StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="), 2)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA"), 2)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA"), 2)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), 2)
+                            ChooseGame(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), 2)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 2 And mX <= xHotStep + yHotStep * 2 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA="), 3)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA="), 3)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="), 3)
+                            ChooseGame(StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="), 3)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA"), 3)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA"), 3)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), 3)
+                            ChooseGame(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), 3)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 3 And mX <= xHotStep + yHotStep * 3 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA="), 4)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA="), 4)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="), 4)
+                            ChooseGame(StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="), 4)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA"), 4)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA"), 4)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), 4)
+                            ChooseGame(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), 4)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 4 And mX <= xHotStep + yHotStep * 4 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA="), 5)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA="), 5)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="), 5)
+                            ChooseGame(StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="), 5)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA"), 5)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA"), 5)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), 5)
+                            ChooseGame(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), 5)
                     End Select
                 End If
             End If
@@ -280,61 +280,61 @@ Namespace BrainSchool
                 If (mX >= xHotStep And mX <= xHotStep + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="), 1)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="), 1)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA=="), 1)
+                            ChooseGame(StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA=="), 1)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="), 1)
+                            ChooseGame(StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="), 1)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA"), 1)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA"), 1)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep And mX <= xHotStep + yHotStep + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="), 2)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="), 2)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA=="), 2)
+                            ChooseGame(StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA=="), 2)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="), 2)
+                            ChooseGame(StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="), 2)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA"), 2)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA"), 2)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 2 And mX <= xHotStep + yHotStep * 2 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="), 3)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="), 3)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA=="), 3)
+                            ChooseGame(StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA=="), 3)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="), 3)
+                            ChooseGame(StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="), 3)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA"), 3)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA"), 3)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 3 And mX <= xHotStep + yHotStep * 3 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="), 4)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="), 4)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA=="), 4)
+                            ChooseGame(StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA=="), 4)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="), 4)
+                            ChooseGame(StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="), 4)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA"), 4)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA"), 4)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 4 And mX <= xHotStep + yHotStep * 4 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="), 5)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="), 5)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA=="), 5)
+                            ChooseGame(StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA=="), 5)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="), 5)
+                            ChooseGame(StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="), 5)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA"), 5)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA"), 5)
                     End Select
                 End If
             End If
@@ -348,61 +348,61 @@ Namespace BrainSchool
                 If (mX >= xHotStep And mX <= xHotStep + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA="), 1)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA="), 1)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="), 1)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="), 1)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA="), 1)
+                            ChooseGame(StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA="), 1)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA"), 1)
+                            ChooseGame(StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA"), 1)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep And mX <= xHotStep + yHotStep + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA="), 2)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA="), 2)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="), 2)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="), 2)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA="), 2)
+                            ChooseGame(StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA="), 2)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA"), 2)
+                            ChooseGame(StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA"), 2)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 2 And mX <= xHotStep + yHotStep * 2 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA="), 3)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA="), 3)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="), 3)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="), 3)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA="), 3)
+                            ChooseGame(StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA="), 3)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA"), 3)
+                            ChooseGame(StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA"), 3)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 3 And mX <= xHotStep + yHotStep * 3 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA="), 4)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA="), 4)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="), 4)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="), 4)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA="), 4)
+                            ChooseGame(StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA="), 4)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA"), 4)
+                            ChooseGame(StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA"), 4)
                     End Select
                 End If
                 If (mX >= xHotStep + yHotStep * 4 And mX <= xHotStep + yHotStep * 4 + xHotSpace) Then
                     Select Case (b)
                         Case 1
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA="), 5)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA="), 5)
                         Case 2
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="), 5)
+                            ChooseGame(StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="), 5)
                         Case 3
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA="), 5)
+                            ChooseGame(StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA="), 5)
                         Case 4
-                            P4Wn3ngYnY(StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA"), 5)
+                            ChooseGame(StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA"), 5)
                     End Select
                 End If
             End If

@@ -3,27 +3,27 @@ Partial Public Class frmBrainSchool
     Inherits System.Windows.Forms.Form
 
 #Region "Starting a game"
-    ' The games on the menu pages, by page and row, as DoHelp2 names them.
+    ' The games on the menu pages, by page and row, as HandleMenuClick names them.
     Private ReadOnly gszMagicHat As String = StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA")
-    Private ReadOnly gszMagicHat2 As String = StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA==")
-    Private ReadOnly gszSpipleSums As String = StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA=")
-    Private ReadOnly gszPlasticPupple As String = StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA=")
-    Private ReadOnly gszCarAadrasPause As String = StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA=")
+    Private ReadOnly gszHeaviest As String = StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA==")
+    Private ReadOnly gszSimpleSums As String = StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA=")
+    Private ReadOnly gszPlasticPuzzle As String = StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA=")
+    Private ReadOnly gszShapeMaths As String = StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA=")
     Private ReadOnly gszTables As String = StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA=")
-    Private ReadOnly gszTables2 As String = StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA")
-    Private ReadOnly gszClassResister As String = StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA=")
+    Private ReadOnly gszBlocks As String = StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA")
+    Private ReadOnly gszClassRegister As String = StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA=")
     Private ReadOnly gszTwins As String = StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA==")
-    Private ReadOnly gszTwins2 As String = StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA==")
+    Private ReadOnly gszPaperPuzzle As String = StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA==")
     Private ReadOnly gszSchoolTrip As String = StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA=")
-    Private ReadOnly gszSchoolTrip2 As String = StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA")
-    Private ReadOnly gszSchoolBus As String = StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA")
+    Private ReadOnly gszSchoolBus As String = StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA")
+    Private ReadOnly gszSyllables As String = StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA")
     Private ReadOnly gszNumberPatterns As String = StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA==")
-    Private ReadOnly gszNumberPatterns2 As String = StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA=")
+    Private ReadOnly gszWordsworth As String = StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA=")
     Private ReadOnly gszRomanHistory As String = StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA")
-    Private ReadOnly gszRomanHistory2 As String = StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA")
-    Private ReadOnly gszVideo As String = StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A")
-    Private ReadOnly gszPaperScissors As String = StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA")
-    Private ReadOnly gszPaperScissors2 As String = StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA")
+    Private ReadOnly gszMusicLessons As String = StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA")
+    Private ReadOnly gszKakuro As String = StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A")
+    Private ReadOnly gszSuDoku As String = StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA")
+    Private ReadOnly gszMaze As String = StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA")
 
     Private Sub picGameDisplay_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles picGameDisplay.MouseDown
         If Not mnuMain.Enabled Then Exit Sub
@@ -31,21 +31,10 @@ Partial Public Class frmBrainSchool
             DrawMenuPage()
             Exit Sub
         End If
-        DoHelp2(e.X, e.Y, _selectedIndex + 1)
+        HandleMenuClick(e.X, e.Y, _selectedIndex + 1)
     End Sub
 
-    ''' <summary>
-    ''' DoHelp2 and HandleGridHit hand the chosen game and level to the one dispatcher, ds.
-    ''' </summary>
-    Private Sub DoSilly(ByVal gameName As String, ByVal level As Integer)
-        ds(gameName, level)
-    End Sub
-
-    Private Sub P4Wn3ngYnY(ByVal gameName As String, ByVal level As Integer)
-        ds(gameName, level)
-    End Sub
-
-    Private Sub LjFHGLjFoL()
+    Private Sub ShowLevelLocked()
         MsgBox("This level is locked. Get full marks at the level before it to unlock it.", MsgBoxStyle.Exclamation, "Locked")
     End Sub
 
@@ -64,76 +53,76 @@ Partial Public Class frmBrainSchool
         Imaging.AppState.LayoutInfo.Aborted = False
         ClearGameDisplay()
         Imaging.AppState.LayoutInfo.GameName = gameName
-        Imaging.AppState.LayoutInfo.Level = aouIvaouNq
-        _progress.Level = aouIvaouNq
+        Imaging.AppState.LayoutInfo.Level = chosenLevel
+        _progress.Level = chosenLevel
         BeginGame()
     End Sub
 
-    Private Sub ca()
+    Private Sub StartMagicHats()
         LaunchGame(StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA"))
     End Sub
 
-    Private Sub OLQDsOLQyv()
+    Private Sub StartHeaviest()
         LaunchGame(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="))
     End Sub
 
-    Private Sub NNFEWNNFYp()
+    Private Sub StartShapeMaths()
         LaunchGame(StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA="))
     End Sub
 
-    Private Sub JtBDYJtBag()
+    Private Sub StartPlasticPuzzle()
         LaunchGame(StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="))
     End Sub
 
-    Private Sub tCvDStCvFL()
+    Private Sub StartSimpleSums()
         LaunchGame(StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA="))
     End Sub
 
-    Private Sub VAbD7VAbij()
+    Private Sub StartKakuro()
         LaunchGame(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"))
     End Sub
 
-    Private Sub uSsDRuSs8y()
+    Private Sub StartMaze()
         LaunchGame(StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA"))
     End Sub
 
-    Private Sub vacDbvacxo()
+    Private Sub StartNumberPatterns()
         LaunchGame(StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="))
     End Sub
 
-    Private Sub cb()
+    Private Sub StartTwins()
         LaunchGame(StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA=="))
     End Sub
 
-    Private Sub PEsFIPEsK0()
+    Private Sub StartPaperPuzzle()
         LaunchGame(StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="))
     End Sub
 
-    Private Sub sKgGbsKggj()
+    Private Sub StartMusicLessons()
         LaunchGame(StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"))
     End Sub
 
-    Private Sub rHkDTrHk4w()
+    Private Sub StartRomanHistory()
         LaunchGame(StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"))
     End Sub
 
-    Private Sub cd()
+    Private Sub StartSuDoku()
         LaunchGame(StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA"))
     End Sub
 
-    Private Sub uuJDcuuJN4()
+    Private Sub StartTTables()
         LaunchGame(StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA="))
     End Sub
 
-    Private Sub JOjFLJOjrC()
+    Private Sub StartClassRegister()
         LaunchGame(StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="))
     End Sub
 
-    Private Sub l8WGql8W0s()
+    Private Sub StartSyllables()
         LaunchGame(StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA"))
     End Sub
 
-    Private Sub dq()
+    Private Sub StartSchoolBus()
         LaunchGame(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"))
     End Sub
 

@@ -5,8 +5,8 @@ Partial Public Class frmBrainSchool
     Private Const constStartY As Integer = 40
     Private mProgressVars As PS2
 
-#Region "Main Silly Stuff"
-    Private Sub DoHelp2(ByVal X As Integer, ByVal Y As Integer, ByVal pX As Integer)
+#Region "Menu page clicks"
+    Private Sub HandleMenuClick(ByVal X As Integer, ByVal Y As Integer, ByVal pX As Integer)
         Dim I, h, o As Integer
         Dim ffff, gggg, tttt As Integer
         ' If neither Imaging.AppState.ActiveFlags.LargeScreen nor Imaging.AppState.ActiveFlags.SmallScreen is set, every bound stays 0, so only a click at exactly
@@ -47,16 +47,16 @@ Partial Public Class frmBrainSchool
         If Y >= I And Y <= I + tttt Then
             If X >= o And X <= o + ffff Then
                 ' A pX outside 1 to 4 matches no Case, so the click does nothing. The second
-                ' argument to DoSilly is the column number, 1 to 5 from left to right.
+                ' argument to ChooseGame is the column number, 1 to 5 from left to right.
                 Select Case pX
                     Case 1
-                        DoSilly(gszMagicHat, 1)
+                        ChooseGame(gszMagicHat, 1)
                     Case 2
-                        DoSilly(gszTables, 1)
+                        ChooseGame(gszTables, 1)
                     Case 3
-                        DoSilly(gszSchoolTrip, 1)
+                        ChooseGame(gszSchoolTrip, 1)
                     Case 4
-                        DoSilly(gszRomanHistory, 1)
+                        ChooseGame(gszRomanHistory, 1)
                 End Select
             End If
             ' Column k (0 to 4) spans o + gggg*k to o + gggg*k + ffff. In the large layout, column
@@ -64,49 +64,49 @@ Partial Public Class frmBrainSchool
             If X >= o + gggg And X <= o + gggg + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszMagicHat, 2)
+                        ChooseGame(gszMagicHat, 2)
                     Case 2
-                        DoSilly(gszTables, 2)
+                        ChooseGame(gszTables, 2)
                     Case 3
-                        DoSilly(gszSchoolTrip, 2)
+                        ChooseGame(gszSchoolTrip, 2)
                     Case 4
-                        DoSilly(gszRomanHistory, 2)
+                        ChooseGame(gszRomanHistory, 2)
                 End Select
             End If
             If X >= o + gggg * 2 And X <= o + gggg * 2 + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszMagicHat, 3)
+                        ChooseGame(gszMagicHat, 3)
                     Case 2
-                        DoSilly(gszTables, 3)
+                        ChooseGame(gszTables, 3)
                     Case 3
-                        DoSilly(gszSchoolTrip, 3)
+                        ChooseGame(gszSchoolTrip, 3)
                     Case 4
-                        DoSilly(gszRomanHistory, 3)
+                        ChooseGame(gszRomanHistory, 3)
                 End Select
             End If
             If X >= o + gggg * 3 And X <= o + gggg * 3 + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszMagicHat, 4)
+                        ChooseGame(gszMagicHat, 4)
                     Case 2
-                        DoSilly(gszTables, 4)
+                        ChooseGame(gszTables, 4)
                     Case 3
-                        DoSilly(gszSchoolTrip, 4)
+                        ChooseGame(gszSchoolTrip, 4)
                     Case 4
-                        DoSilly(gszRomanHistory, 4)
+                        ChooseGame(gszRomanHistory, 4)
                 End Select
             End If
             If X >= o + gggg * 4 And X <= o + gggg * 4 + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszMagicHat, 5)
+                        ChooseGame(gszMagicHat, 5)
                     Case 2
-                        DoSilly(gszTables, 5)
+                        ChooseGame(gszTables, 5)
                     Case 3
-                        DoSilly(gszSchoolTrip, 5)
+                        ChooseGame(gszSchoolTrip, 5)
                     Case 4
-                        DoSilly(gszRomanHistory, 5)
+                        ChooseGame(gszRomanHistory, 5)
                 End Select
             End If
         End If
@@ -117,61 +117,61 @@ Partial Public Class frmBrainSchool
             If X >= o And X <= o + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszMagicHat2, 1)
+                        ChooseGame(gszHeaviest, 1)
                     Case 2
-                        DoSilly(gszTables2, 1)
+                        ChooseGame(gszBlocks, 1)
                     Case 3
-                        DoSilly(gszSchoolTrip2, 1)
+                        ChooseGame(gszSchoolBus, 1)
                     Case 4
-                        DoSilly(gszRomanHistory2, 1)
+                        ChooseGame(gszMusicLessons, 1)
                 End Select
             End If
             If X >= o + gggg And X <= o + gggg + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszMagicHat2, 2)
+                        ChooseGame(gszHeaviest, 2)
                     Case 2
-                        DoSilly(gszTables2, 2)
+                        ChooseGame(gszBlocks, 2)
                     Case 3
-                        DoSilly(gszSchoolTrip2, 2)
+                        ChooseGame(gszSchoolBus, 2)
                     Case 4
-                        DoSilly(gszRomanHistory2, 2)
+                        ChooseGame(gszMusicLessons, 2)
                 End Select
             End If
             If X >= o + gggg * 2 And X <= o + gggg * 2 + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszMagicHat2, 3)
+                        ChooseGame(gszHeaviest, 3)
                     Case 2
-                        DoSilly(gszTables2, 3)
+                        ChooseGame(gszBlocks, 3)
                     Case 3
-                        DoSilly(gszSchoolTrip2, 3)
+                        ChooseGame(gszSchoolBus, 3)
                     Case 4
-                        DoSilly(gszRomanHistory2, 3)
+                        ChooseGame(gszMusicLessons, 3)
                 End Select
             End If
             If X >= o + gggg * 3 And X <= o + gggg * 3 + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszMagicHat2, 4)
+                        ChooseGame(gszHeaviest, 4)
                     Case 2
-                        DoSilly(gszTables2, 4)
+                        ChooseGame(gszBlocks, 4)
                     Case 3
-                        DoSilly(gszSchoolTrip2, 4)
+                        ChooseGame(gszSchoolBus, 4)
                     Case 4
-                        DoSilly(gszRomanHistory2, 4)
+                        ChooseGame(gszMusicLessons, 4)
                 End Select
             End If
             If X >= o + gggg * 4 And X <= o + gggg * 4 + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszMagicHat2, 5)
+                        ChooseGame(gszHeaviest, 5)
                     Case 2
-                        DoSilly(gszTables2, 5)
+                        ChooseGame(gszBlocks, 5)
                     Case 3
-                        DoSilly(gszSchoolTrip2, 5)
+                        ChooseGame(gszSchoolBus, 5)
                     Case 4
-                        DoSilly(gszRomanHistory2, 5)
+                        ChooseGame(gszMusicLessons, 5)
                 End Select
             End If
         End If
@@ -180,61 +180,61 @@ Partial Public Class frmBrainSchool
             If X >= o And X <= o + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszSpipleSums, 1)
+                        ChooseGame(gszSimpleSums, 1)
                     Case 2
-                        DoSilly(gszClassResister, 1)
+                        ChooseGame(gszClassRegister, 1)
                     Case 3
-                        DoSilly(gszSchoolBus, 1)
+                        ChooseGame(gszSyllables, 1)
                     Case 4
-                        DoSilly(gszVideo, 1)
+                        ChooseGame(gszKakuro, 1)
                 End Select
             End If
             If X >= o + gggg And X <= o + gggg + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszSpipleSums, 2)
+                        ChooseGame(gszSimpleSums, 2)
                     Case 2
-                        DoSilly(gszClassResister, 2)
+                        ChooseGame(gszClassRegister, 2)
                     Case 3
-                        DoSilly(gszSchoolBus, 2)
+                        ChooseGame(gszSyllables, 2)
                     Case 4
-                        DoSilly(gszVideo, 2)
+                        ChooseGame(gszKakuro, 2)
                 End Select
             End If
             If X >= o + gggg * 2 And X <= o + gggg * 2 + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszSpipleSums, 3)
+                        ChooseGame(gszSimpleSums, 3)
                     Case 2
-                        DoSilly(gszClassResister, 3)
+                        ChooseGame(gszClassRegister, 3)
                     Case 3
-                        DoSilly(gszSchoolBus, 3)
+                        ChooseGame(gszSyllables, 3)
                     Case 4
-                        DoSilly(gszVideo, 3)
+                        ChooseGame(gszKakuro, 3)
                 End Select
             End If
             If X >= o + gggg * 3 And X <= o + gggg * 3 + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszSpipleSums, 4)
+                        ChooseGame(gszSimpleSums, 4)
                     Case 2
-                        DoSilly(gszClassResister, 4)
+                        ChooseGame(gszClassRegister, 4)
                     Case 3
-                        DoSilly(gszSchoolBus, 4)
+                        ChooseGame(gszSyllables, 4)
                     Case 4
-                        DoSilly(gszVideo, 4)
+                        ChooseGame(gszKakuro, 4)
                 End Select
             End If
             If X >= o + gggg * 4 And X <= o + gggg * 4 + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszSpipleSums, 5)
+                        ChooseGame(gszSimpleSums, 5)
                     Case 2
-                        DoSilly(gszClassResister, 5)
+                        ChooseGame(gszClassRegister, 5)
                     Case 3
-                        DoSilly(gszSchoolBus, 5)
+                        ChooseGame(gszSyllables, 5)
                     Case 4
-                        DoSilly(gszVideo, 5)
+                        ChooseGame(gszKakuro, 5)
                 End Select
             End If
         End If
@@ -243,61 +243,61 @@ Partial Public Class frmBrainSchool
             If X >= o And X <= o + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszPlasticPupple, 1)
+                        ChooseGame(gszPlasticPuzzle, 1)
                     Case 2
-                        DoSilly(gszTwins, 1)
+                        ChooseGame(gszTwins, 1)
                     Case 3
-                        DoSilly(gszNumberPatterns, 1)
+                        ChooseGame(gszNumberPatterns, 1)
                     Case 4
-                        DoSilly(gszPaperScissors, 1)
+                        ChooseGame(gszSuDoku, 1)
                 End Select
             End If
             If X >= o + gggg And X <= o + gggg + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszPlasticPupple, 2)
+                        ChooseGame(gszPlasticPuzzle, 2)
                     Case 2
-                        DoSilly(gszTwins, 2)
+                        ChooseGame(gszTwins, 2)
                     Case 3
-                        DoSilly(gszNumberPatterns, 2)
+                        ChooseGame(gszNumberPatterns, 2)
                     Case 4
-                        DoSilly(gszPaperScissors, 2)
+                        ChooseGame(gszSuDoku, 2)
                 End Select
             End If
             If X >= o + gggg * 2 And X <= o + gggg * 2 + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszPlasticPupple, 3)
+                        ChooseGame(gszPlasticPuzzle, 3)
                     Case 2
-                        DoSilly(gszTwins, 3)
+                        ChooseGame(gszTwins, 3)
                     Case 3
-                        DoSilly(gszNumberPatterns, 3)
+                        ChooseGame(gszNumberPatterns, 3)
                     Case 4
-                        DoSilly(gszPaperScissors, 3)
+                        ChooseGame(gszSuDoku, 3)
                 End Select
             End If
             If X >= o + gggg * 3 And X <= o + gggg * 3 + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszPlasticPupple, 4)
+                        ChooseGame(gszPlasticPuzzle, 4)
                     Case 2
-                        DoSilly(gszTwins, 4)
+                        ChooseGame(gszTwins, 4)
                     Case 3
-                        DoSilly(gszNumberPatterns, 4)
+                        ChooseGame(gszNumberPatterns, 4)
                     Case 4
-                        DoSilly(gszPaperScissors, 4)
+                        ChooseGame(gszSuDoku, 4)
                 End Select
             End If
             If X >= o + gggg * 4 And X <= o + gggg * 4 + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszPlasticPupple, 5)
+                        ChooseGame(gszPlasticPuzzle, 5)
                     Case 2
-                        DoSilly(gszTwins, 5)
+                        ChooseGame(gszTwins, 5)
                     Case 3
-                        DoSilly(gszNumberPatterns, 5)
+                        ChooseGame(gszNumberPatterns, 5)
                     Case 4
-                        DoSilly(gszPaperScissors, 5)
+                        ChooseGame(gszSuDoku, 5)
                 End Select
             End If
         End If
@@ -306,61 +306,61 @@ Partial Public Class frmBrainSchool
             If X >= o And X <= o + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszCarAadrasPause, 1)
+                        ChooseGame(gszShapeMaths, 1)
                     Case 2
-                        DoSilly(gszTwins2, 1)
+                        ChooseGame(gszPaperPuzzle, 1)
                     Case 3
-                        DoSilly(gszNumberPatterns2, 1)
+                        ChooseGame(gszWordsworth, 1)
                     Case 4
-                        DoSilly(gszPaperScissors2, 1)
+                        ChooseGame(gszMaze, 1)
                 End Select
             End If
             If X >= o + gggg And X <= o + gggg + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszCarAadrasPause, 2)
+                        ChooseGame(gszShapeMaths, 2)
                     Case 2
-                        DoSilly(gszTwins2, 2)
+                        ChooseGame(gszPaperPuzzle, 2)
                     Case 3
-                        DoSilly(gszNumberPatterns2, 2)
+                        ChooseGame(gszWordsworth, 2)
                     Case 4
-                        DoSilly(gszPaperScissors2, 2)
+                        ChooseGame(gszMaze, 2)
                 End Select
             End If
             If X >= o + gggg * 2 And X <= o + gggg * 2 + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszCarAadrasPause, 3)
+                        ChooseGame(gszShapeMaths, 3)
                     Case 2
-                        DoSilly(gszTwins2, 3)
+                        ChooseGame(gszPaperPuzzle, 3)
                     Case 3
-                        DoSilly(gszNumberPatterns2, 3)
+                        ChooseGame(gszWordsworth, 3)
                     Case 4
-                        DoSilly(gszPaperScissors2, 3)
+                        ChooseGame(gszMaze, 3)
                 End Select
             End If
             If X >= o + gggg * 3 And X <= o + gggg * 3 + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszCarAadrasPause, 4)
+                        ChooseGame(gszShapeMaths, 4)
                     Case 2
-                        DoSilly(gszTwins2, 4)
+                        ChooseGame(gszPaperPuzzle, 4)
                     Case 3
-                        DoSilly(gszNumberPatterns2, 4)
+                        ChooseGame(gszWordsworth, 4)
                     Case 4
-                        DoSilly(gszPaperScissors2, 4)
+                        ChooseGame(gszMaze, 4)
                 End Select
             End If
             If X >= o + gggg * 4 And X <= o + gggg * 4 + ffff Then
                 Select Case pX
                     Case 1
-                        DoSilly(gszCarAadrasPause, 5)
+                        ChooseGame(gszShapeMaths, 5)
                     Case 2
-                        DoSilly(gszTwins2, 5)
+                        ChooseGame(gszPaperPuzzle, 5)
                     Case 3
-                        DoSilly(gszNumberPatterns2, 5)
+                        ChooseGame(gszWordsworth, 5)
                     Case 4
-                        DoSilly(gszPaperScissors2, 5)
+                        ChooseGame(gszMaze, 5)
                 End Select
             End If
         End If

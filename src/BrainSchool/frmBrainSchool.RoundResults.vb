@@ -44,7 +44,7 @@ Partial Public Class frmBrainSchool
             Imaging.AppState.LayoutInfo.GameName = ""
             Return False
         End If
-        If Imaging.AppState.LayoutInfo.GameName = gszVideo Or Imaging.AppState.LayoutInfo.GameName = gszPaperScissors Then
+        If Imaging.AppState.LayoutInfo.GameName = gszKakuro Or Imaging.AppState.LayoutInfo.GameName = gszSuDoku Then
             ShowDetailedResults()
         Else
             ShowScoreSummary()
@@ -59,7 +59,7 @@ Partial Public Class frmBrainSchool
     ''' count these grades.
     ''' </summary>
     Friend Sub RecordGrade(ByVal gameName As String, ByVal level As Integer, ByVal grade As Integer)
-        Dim game As Integer = Array.IndexOf(New String() {gszMagicHat, gszMagicHat2, gszSpipleSums, gszPlasticPupple, gszCarAadrasPause, gszTables, gszTables2, gszClassResister, gszTwins, gszTwins2, gszSchoolTrip, gszSchoolTrip2, gszSchoolBus, gszNumberPatterns, gszNumberPatterns2, gszRomanHistory, gszRomanHistory2, gszVideo, gszPaperScissors, gszPaperScissors2}, gameName) + 1
+        Dim game As Integer = Array.IndexOf(New String() {gszMagicHat, gszHeaviest, gszSimpleSums, gszPlasticPuzzle, gszShapeMaths, gszTables, gszBlocks, gszClassRegister, gszTwins, gszPaperPuzzle, gszSchoolTrip, gszSchoolBus, gszSyllables, gszNumberPatterns, gszWordsworth, gszRomanHistory, gszMusicLessons, gszKakuro, gszSuDoku, gszMaze}, gameName) + 1
         If game = 0 Or level < 1 Or level > 5 Then Exit Sub
         Dim record As ValueType = Imaging.AppState.LanguageTables(Imaging.AppState.RowCount)
         Dim grades() As String = CType(record.GetType().GetField("Exercise" & game.ToString("00") & "Grade").GetValue(record), String())

@@ -266,7 +266,7 @@ Partial Public Class frmBrainSchool
 		ClearGameDisplay()
 		AppState.LayoutInfo.GameName = StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA=")
 
-		AppState.LayoutInfo.Level = aouIvaouNq
+		AppState.LayoutInfo.Level = chosenLevel
 		' _progress.Level is set before BeginGame runs, so the game starts with the chosen level.
 		_progress.Level = AppState.LayoutInfo.Level	'added to be able to add in spaces
 		BeginGame()
@@ -284,9 +284,9 @@ Partial Public Class frmBrainSchool
 		ClearGameDisplay()
 		AppState.LayoutInfo.GameName = StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA")
 
-		AppState.LayoutInfo.Level = aouIvaouNq
+		AppState.LayoutInfo.Level = chosenLevel
 		AppState.LayoutInfo.BlocksScore = 0
-		' The level is used as an index into Targets, so aouIvaouNq must be in range for that
+		' The level is used as an index into Targets, so chosenLevel must be in range for that
 		' grid; the score is reset before the target is read.
 		AppState.LayoutInfo.BlocksTarget = AppState.SeventhGrid.MaxNumber(AppState.LayoutInfo.Level)
 		_progress.Level = AppState.LayoutInfo.Level	'added to be able to add in spaces
@@ -306,7 +306,7 @@ Partial Public Class frmBrainSchool
 		ClearGameDisplay()
 		AppState.LayoutInfo.GameName = StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA=")
 
-		AppState.LayoutInfo.Level = aouIvaouNq
+		AppState.LayoutInfo.Level = chosenLevel
 		AppState.LayoutInfo.TrackScore = 0
 		' As in the blocks game, the level must be a valid index into SeventeenthGrid.Targets.
 		AppState.LayoutInfo.TrackTarget = AppState.SeventeenthGrid.MaxNumber(AppState.LayoutInfo.Level)
