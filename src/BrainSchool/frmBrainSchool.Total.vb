@@ -9,7 +9,7 @@ Partial Public Class frmBrainSchool
 	''' twelve sections. Every section has the same shape. A flag array can select full credit.
 	''' Otherwise a level array selects one of five weights from AppState.CellBounds. The chosen
 	''' weight is scaled by one minus the measured value over the section's reference in the
-	''' matching grid's io. index must be valid for LanguageTables, and every array read must cover
+	''' matching grid's QuizLength. index must be valid for LanguageTables, and every array read must cover
 	''' the entries used. The reads in the If and Select Case lines sit outside any Try, so an
 	''' out-of-range read goes to the caller.
 	''' </summary>
@@ -19,9 +19,9 @@ Partial Public Class frmBrainSchool
 		Dim total, ratio As Double
 		Dim points As Integer
 		' First section: measured values come from lUTwpsiCq6 and references from
-		' AppState.SeventhGrid.io.
+		' AppState.SeventhGrid.QuizLength.
 		For i = 1 To 5
-			' A True flag gives the answer the udy1EJU4k8 weight, and its level in euVwI0g3vB is
+			' A True flag gives the answer the BeginnerTime weight, and its level in euVwI0g3vB is
 			' not read.
 			If AppState.LanguageTables(index).ambwwfhJf3(i) = True Then
 				Try
@@ -29,7 +29,7 @@ Partial Public Class frmBrainSchool
 					' It turns negative when the measured value is above the reference, so an
 					' answer can lower the total. For example, measured 1 against reference 4
 					' gives 0.75, and measured 6 against reference 4 gives -0.5.
-					ratio = 1 - AppState.LanguageTables(index).lUTwpsiCq6(i) / AppState.SeventhGrid.io(i)
+					ratio = 1 - AppState.LanguageTables(index).lUTwpsiCq6(i) / AppState.SeventhGrid.QuizLength(i)
 				Catch ex As Exception
 					' If reading or dividing throws anything, the answer scores 0 points and the
 					' total carries on.
@@ -38,14 +38,14 @@ Partial Public Class frmBrainSchool
 				' Int rounds down toward negative infinity. For example, 0.75 × 10 = 7.5 becomes
 				' 7, and -0.5 × 5 = -2.5 becomes -3. The conversion to points sits outside the
 				' Try, so a failure here goes to the caller.
-				points = Int(ratio * AppState.CellBounds.udy1EJU4k8)
+				points = Int(ratio * AppState.CellBounds.BeginnerTime)
 				total = total + points
 			Else
 				' A level outside 1 to 5 matches no case, and that answer adds nothing.
 				Select Case AppState.LanguageTables(index).euVwI0g3vB(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).lUTwpsiCq6(i) / AppState.SeventhGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).lUTwpsiCq6(i) / AppState.SeventhGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -53,658 +53,658 @@ Partial Public Class frmBrainSchool
 						' ties going to the even one. Full credit and levels 3 to 5 use Int
 						' instead. With a ratio of 0.75 and a weight of 10, the 7.5 becomes 8 here
 						' but 7 under Int. 6.5 becomes 6, and -2.5 becomes -2 rather than -3.
-						points = CInt(ratio * AppState.CellBounds.vJL1VkUmG6)
+						points = CInt(ratio * AppState.CellBounds.IntermediateTime)
 						' total is already whole here, so Int leaves it unchanged.
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).lUTwpsiCq6(i) / AppState.SeventhGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).lUTwpsiCq6(i) / AppState.SeventhGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.NNW1hFcsDb)
+						points = CInt(ratio * AppState.CellBounds.AdvancedTime)
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).lUTwpsiCq6(i) / AppState.SeventhGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).lUTwpsiCq6(i) / AppState.SeventhGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
 						' Applying Int twice gives the same value as applying it once.
-						points = Int(Int(ratio * AppState.CellBounds.cfq140Do5s))
+						points = Int(Int(ratio * AppState.CellBounds.ExpertTime))
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).lUTwpsiCq6(i) / AppState.SeventhGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).lUTwpsiCq6(i) / AppState.SeventhGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YoQ1kcNvdM))
+						points = Int(Int(ratio * AppState.CellBounds.MasterTime))
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).lUTwpsiCq6(i) / AppState.SeventhGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).lUTwpsiCq6(i) / AppState.SeventhGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YyZ1Pb8Psy))
+						points = Int(Int(ratio * AppState.CellBounds.GrandMasterTime))
 						total = total + points
 				End Select
 			End If
 		Next
 		' Second section: flag DMX3icif26, level hu, measured b7A3dVts3u, reference
-		' AppState.FirstGrid.io. The weight and rounding for each level match the first section,
+		' AppState.FirstGrid.QuizLength. The weight and rounding for each level match the first section,
 		' and the same holds for every section after it.
 		For i = 1 To 5
 			If AppState.LanguageTables(index).DMX3icif26(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).b7A3dVts3u(i) / AppState.FirstGrid.io(i)
+					ratio = 1 - AppState.LanguageTables(index).b7A3dVts3u(i) / AppState.FirstGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
-				points = Int(Int(ratio * AppState.CellBounds.udy1EJU4k8))
+				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
 				Select Case AppState.LanguageTables(index).hu(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).b7A3dVts3u(i) / AppState.FirstGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).b7A3dVts3u(i) / AppState.FirstGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.vJL1VkUmG6)
+						points = CInt(ratio * AppState.CellBounds.IntermediateTime)
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).b7A3dVts3u(i) / AppState.FirstGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).b7A3dVts3u(i) / AppState.FirstGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.NNW1hFcsDb)
+						points = CInt(ratio * AppState.CellBounds.AdvancedTime)
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).b7A3dVts3u(i) / AppState.FirstGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).b7A3dVts3u(i) / AppState.FirstGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.cfq140Do5s))
+						points = Int(Int(ratio * AppState.CellBounds.ExpertTime))
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).b7A3dVts3u(i) / AppState.FirstGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).b7A3dVts3u(i) / AppState.FirstGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YoQ1kcNvdM))
+						points = Int(Int(ratio * AppState.CellBounds.MasterTime))
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).b7A3dVts3u(i) / AppState.FirstGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).b7A3dVts3u(i) / AppState.FirstGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YyZ1Pb8Psy))
+						points = Int(Int(ratio * AppState.CellBounds.GrandMasterTime))
 						total = total + points
 				End Select
 			End If
 		Next
 		' Third section: flag ftNKyDPL04, level X0lKhZ8IHi, measured FclKEsMXOK, reference
-		' AppState.ThirteenthGrid.io.
+		' AppState.ThirteenthGrid.QuizLength.
 		For i = 1 To 5
 			If AppState.LanguageTables(index).ftNKyDPL04(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.io(i)
+					ratio = 1 - AppState.LanguageTables(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
-				points = Int(Int(ratio * AppState.CellBounds.udy1EJU4k8))
+				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
 				Select Case AppState.LanguageTables(index).X0lKhZ8IHi(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.vJL1VkUmG6)
+						points = CInt(ratio * AppState.CellBounds.IntermediateTime)
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.NNW1hFcsDb)
+						points = CInt(ratio * AppState.CellBounds.AdvancedTime)
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.cfq140Do5s))
+						points = Int(Int(ratio * AppState.CellBounds.ExpertTime))
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YoQ1kcNvdM))
+						points = Int(Int(ratio * AppState.CellBounds.MasterTime))
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YyZ1Pb8Psy))
+						points = Int(Int(ratio * AppState.CellBounds.GrandMasterTime))
 						total = total + points
 				End Select
 			End If
 		Next
 		' Fourth section: flag nZ53MR9ToG, level vGkw0BH5tr, measured ESAwe313ui, reference
-		' AppState.SecondGrid.io.
+		' AppState.SecondGrid.QuizLength.
 		For i = 1 To 5
 			If AppState.LanguageTables(index).nZ53MR9ToG(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).ESAwe313ui(i) / AppState.SecondGrid.io(i)
+					ratio = 1 - AppState.LanguageTables(index).ESAwe313ui(i) / AppState.SecondGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
-				points = Int(Int(ratio * AppState.CellBounds.udy1EJU4k8))
+				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
 				Select Case AppState.LanguageTables(index).vGkw0BH5tr(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).ESAwe313ui(i) / AppState.SecondGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).ESAwe313ui(i) / AppState.SecondGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.vJL1VkUmG6)
+						points = CInt(ratio * AppState.CellBounds.IntermediateTime)
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).ESAwe313ui(i) / AppState.SecondGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).ESAwe313ui(i) / AppState.SecondGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.NNW1hFcsDb)
+						points = CInt(ratio * AppState.CellBounds.AdvancedTime)
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).ESAwe313ui(i) / AppState.SecondGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).ESAwe313ui(i) / AppState.SecondGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.cfq140Do5s))
+						points = Int(Int(ratio * AppState.CellBounds.ExpertTime))
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).ESAwe313ui(i) / AppState.SecondGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).ESAwe313ui(i) / AppState.SecondGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YoQ1kcNvdM))
+						points = Int(Int(ratio * AppState.CellBounds.MasterTime))
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).ESAwe313ui(i) / AppState.SecondGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).ESAwe313ui(i) / AppState.SecondGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YyZ1Pb8Psy))
+						points = Int(Int(ratio * AppState.CellBounds.GrandMasterTime))
 						total = total + points
 				End Select
 			End If
 		Next
 		' Fifth section: flag RLOwnZKN5f, level OaFwkvYQMM, measured hw, reference
-		' AppState.ThirdGrid.io.
+		' AppState.ThirdGrid.QuizLength.
 		For i = 1 To 5
 			If AppState.LanguageTables(index).RLOwnZKN5f(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).hw(i) / AppState.ThirdGrid.io(i)
+					ratio = 1 - AppState.LanguageTables(index).hw(i) / AppState.ThirdGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
-				points = Int(Int(ratio * AppState.CellBounds.udy1EJU4k8))
+				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
 				Select Case AppState.LanguageTables(index).OaFwkvYQMM(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).hw(i) / AppState.ThirdGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).hw(i) / AppState.ThirdGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.vJL1VkUmG6)
+						points = CInt(ratio * AppState.CellBounds.IntermediateTime)
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).hw(i) / AppState.ThirdGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).hw(i) / AppState.ThirdGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.NNW1hFcsDb)
+						points = CInt(ratio * AppState.CellBounds.AdvancedTime)
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).hw(i) / AppState.ThirdGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).hw(i) / AppState.ThirdGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.cfq140Do5s))
+						points = Int(Int(ratio * AppState.CellBounds.ExpertTime))
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).hw(i) / AppState.ThirdGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).hw(i) / AppState.ThirdGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YoQ1kcNvdM))
+						points = Int(Int(ratio * AppState.CellBounds.MasterTime))
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).hw(i) / AppState.ThirdGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).hw(i) / AppState.ThirdGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YyZ1Pb8Psy))
+						points = Int(Int(ratio * AppState.CellBounds.GrandMasterTime))
 						total = total + points
 				End Select
 			End If
 		Next
 		' Sixth section: flag eKow8BSl9B, level SUPw6A9vLH, measured s5rwS1K4pH, reference
-		' AppState.FifthGrid.io.
+		' AppState.FifthGrid.QuizLength.
 		For i = 1 To 5
 			If AppState.LanguageTables(index).eKow8BSl9B(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.io(i)
+					ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
-				points = Int(Int(ratio * AppState.CellBounds.udy1EJU4k8))
+				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
 				Select Case AppState.LanguageTables(index).SUPw6A9vLH(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.vJL1VkUmG6)
+						points = CInt(ratio * AppState.CellBounds.IntermediateTime)
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.NNW1hFcsDb)
+						points = CInt(ratio * AppState.CellBounds.AdvancedTime)
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.cfq140Do5s))
+						points = Int(Int(ratio * AppState.CellBounds.ExpertTime))
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YoQ1kcNvdM))
+						points = Int(Int(ratio * AppState.CellBounds.MasterTime))
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YyZ1Pb8Psy))
+						points = Int(Int(ratio * AppState.CellBounds.GrandMasterTime))
 						total = total + points
 				End Select
 			End If
 		Next
 		' Seventh section: flag ia, level XBiw27175H, measured Af3wDwH7wl, reference
-		' AppState.TenthGrid.io.
+		' AppState.TenthGrid.QuizLength.
 		For i = 1 To 5
 			If AppState.LanguageTables(index).ia(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).Af3wDwH7wl(i) / AppState.TenthGrid.io(i)
+					ratio = 1 - AppState.LanguageTables(index).Af3wDwH7wl(i) / AppState.TenthGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
-				points = Int(Int(ratio * AppState.CellBounds.udy1EJU4k8))
+				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
 				Select Case AppState.LanguageTables(index).XBiw27175H(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).Af3wDwH7wl(i) / AppState.TenthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).Af3wDwH7wl(i) / AppState.TenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.vJL1VkUmG6)
+						points = CInt(ratio * AppState.CellBounds.IntermediateTime)
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).Af3wDwH7wl(i) / AppState.TenthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).Af3wDwH7wl(i) / AppState.TenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.NNW1hFcsDb)
+						points = CInt(ratio * AppState.CellBounds.AdvancedTime)
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).Af3wDwH7wl(i) / AppState.TenthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).Af3wDwH7wl(i) / AppState.TenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.cfq140Do5s))
+						points = Int(Int(ratio * AppState.CellBounds.ExpertTime))
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).Af3wDwH7wl(i) / AppState.TenthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).Af3wDwH7wl(i) / AppState.TenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YoQ1kcNvdM))
+						points = Int(Int(ratio * AppState.CellBounds.MasterTime))
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).Af3wDwH7wl(i) / AppState.TenthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).Af3wDwH7wl(i) / AppState.TenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YyZ1Pb8Psy))
+						points = Int(Int(ratio * AppState.CellBounds.GrandMasterTime))
 						total = total + points
 				End Select
 			End If
 		Next
 		' Eighth section: flag Ap4wL0aQhy, level mkYwoJh7Wv, measured k4JwYHx0ft, reference
-		' AppState.EighthGrid.io.
+		' AppState.EighthGrid.QuizLength.
 		For i = 1 To 5
 			If AppState.LanguageTables(index).Ap4wL0aQhy(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).k4JwYHx0ft(i) / AppState.EighthGrid.io(i)
+					ratio = 1 - AppState.LanguageTables(index).k4JwYHx0ft(i) / AppState.EighthGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
-				points = Int(Int(ratio * AppState.CellBounds.udy1EJU4k8))
+				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
 				Select Case AppState.LanguageTables(index).mkYwoJh7Wv(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).k4JwYHx0ft(i) / AppState.EighthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).k4JwYHx0ft(i) / AppState.EighthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.vJL1VkUmG6)
+						points = CInt(ratio * AppState.CellBounds.IntermediateTime)
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).k4JwYHx0ft(i) / AppState.EighthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).k4JwYHx0ft(i) / AppState.EighthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.NNW1hFcsDb)
+						points = CInt(ratio * AppState.CellBounds.AdvancedTime)
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).k4JwYHx0ft(i) / AppState.EighthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).k4JwYHx0ft(i) / AppState.EighthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.cfq140Do5s))
+						points = Int(Int(ratio * AppState.CellBounds.ExpertTime))
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).k4JwYHx0ft(i) / AppState.EighthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).k4JwYHx0ft(i) / AppState.EighthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YoQ1kcNvdM))
+						points = Int(Int(ratio * AppState.CellBounds.MasterTime))
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).k4JwYHx0ft(i) / AppState.EighthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).k4JwYHx0ft(i) / AppState.EighthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YyZ1Pb8Psy))
+						points = Int(Int(ratio * AppState.CellBounds.GrandMasterTime))
 						total = total + points
 				End Select
 			End If
 		Next
 		' Ninth section: flag pj3wCciHLM, level uB7wv8Br8P, measured QwvwOakcbC, reference
-		' AppState.NinthGrid.io.
+		' AppState.NinthGrid.QuizLength.
 		For i = 1 To 5
 			If AppState.LanguageTables(index).pj3wCciHLM(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).QwvwOakcbC(i) / AppState.NinthGrid.io(i)
+					ratio = 1 - AppState.LanguageTables(index).QwvwOakcbC(i) / AppState.NinthGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
-				points = Int(Int(ratio * AppState.CellBounds.udy1EJU4k8))
+				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
 				Select Case AppState.LanguageTables(index).uB7wv8Br8P(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).QwvwOakcbC(i) / AppState.NinthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).QwvwOakcbC(i) / AppState.NinthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.vJL1VkUmG6)
+						points = CInt(ratio * AppState.CellBounds.IntermediateTime)
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).QwvwOakcbC(i) / AppState.NinthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).QwvwOakcbC(i) / AppState.NinthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.NNW1hFcsDb)
+						points = CInt(ratio * AppState.CellBounds.AdvancedTime)
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).QwvwOakcbC(i) / AppState.NinthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).QwvwOakcbC(i) / AppState.NinthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.cfq140Do5s))
+						points = Int(Int(ratio * AppState.CellBounds.ExpertTime))
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).QwvwOakcbC(i) / AppState.NinthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).QwvwOakcbC(i) / AppState.NinthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YoQ1kcNvdM))
+						points = Int(Int(ratio * AppState.CellBounds.MasterTime))
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).QwvwOakcbC(i) / AppState.NinthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).QwvwOakcbC(i) / AppState.NinthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YyZ1Pb8Psy))
+						points = Int(Int(ratio * AppState.CellBounds.GrandMasterTime))
 						total = total + points
 				End Select
 			End If
 		Next
 		' Tenth section: flag TU4wFQVL3P, level jupKe3FcQQ, measured KmawzosRRR, reference
-		' AppState.TwelfthGrid.io.
+		' AppState.TwelfthGrid.QuizLength.
 		For i = 1 To 5
 			If AppState.LanguageTables(index).TU4wFQVL3P(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).KmawzosRRR(i) / AppState.TwelfthGrid.io(i)
+					ratio = 1 - AppState.LanguageTables(index).KmawzosRRR(i) / AppState.TwelfthGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
-				points = Int(Int(ratio * AppState.CellBounds.udy1EJU4k8))
+				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
 				Select Case AppState.LanguageTables(index).jupKe3FcQQ(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).KmawzosRRR(i) / AppState.TwelfthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).KmawzosRRR(i) / AppState.TwelfthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.vJL1VkUmG6)
+						points = CInt(ratio * AppState.CellBounds.IntermediateTime)
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).KmawzosRRR(i) / AppState.TwelfthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).KmawzosRRR(i) / AppState.TwelfthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.NNW1hFcsDb)
+						points = CInt(ratio * AppState.CellBounds.AdvancedTime)
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).KmawzosRRR(i) / AppState.TwelfthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).KmawzosRRR(i) / AppState.TwelfthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.cfq140Do5s))
+						points = Int(Int(ratio * AppState.CellBounds.ExpertTime))
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).KmawzosRRR(i) / AppState.TwelfthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).KmawzosRRR(i) / AppState.TwelfthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YoQ1kcNvdM))
+						points = Int(Int(ratio * AppState.CellBounds.MasterTime))
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).KmawzosRRR(i) / AppState.TwelfthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).KmawzosRRR(i) / AppState.TwelfthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YyZ1Pb8Psy))
+						points = Int(Int(ratio * AppState.CellBounds.GrandMasterTime))
 						total = total + points
 				End Select
 			End If
 		Next
 		' Eleventh section: flag mGAKcKlox7, level rYvKS6jDIE, measured ie, reference
-		' AppState.FourteenthGrid.io.
+		' AppState.FourteenthGrid.QuizLength.
 		For i = 1 To 5
 			If AppState.LanguageTables(index).mGAKcKlox7(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).ie(i) / AppState.FourteenthGrid.io(i)
+					ratio = 1 - AppState.LanguageTables(index).ie(i) / AppState.FourteenthGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
-				points = Int(Int(ratio * AppState.CellBounds.udy1EJU4k8))
+				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
 				Select Case AppState.LanguageTables(index).rYvKS6jDIE(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).ie(i) / AppState.FourteenthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).ie(i) / AppState.FourteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.vJL1VkUmG6)
+						points = CInt(ratio * AppState.CellBounds.IntermediateTime)
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).ie(i) / AppState.FourteenthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).ie(i) / AppState.FourteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.NNW1hFcsDb)
+						points = CInt(ratio * AppState.CellBounds.AdvancedTime)
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).ie(i) / AppState.FourteenthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).ie(i) / AppState.FourteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.cfq140Do5s))
+						points = Int(Int(ratio * AppState.CellBounds.ExpertTime))
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).ie(i) / AppState.FourteenthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).ie(i) / AppState.FourteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YoQ1kcNvdM))
+						points = Int(Int(ratio * AppState.CellBounds.MasterTime))
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).ie(i) / AppState.FourteenthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).ie(i) / AppState.FourteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YyZ1Pb8Psy))
+						points = Int(Int(ratio * AppState.CellBounds.GrandMasterTime))
 						total = total + points
 				End Select
 			End If
 		Next
 		' Twelfth section: flag FZnKqAaBxd, level CdlKOtvjAL, measured GfJKUxqapo, reference
-		' AppState.FifteenthGrid.io.
+		' AppState.FifteenthGrid.QuizLength.
 		For i = 1 To 5
 			If AppState.LanguageTables(index).FZnKqAaBxd(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).GfJKUxqapo(i) / AppState.FifteenthGrid.io(i)
+					ratio = 1 - AppState.LanguageTables(index).GfJKUxqapo(i) / AppState.FifteenthGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
-				points = Int(Int(ratio * AppState.CellBounds.udy1EJU4k8))
+				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
 				Select Case AppState.LanguageTables(index).CdlKOtvjAL(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).GfJKUxqapo(i) / AppState.FifteenthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).GfJKUxqapo(i) / AppState.FifteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.vJL1VkUmG6)
+						points = CInt(ratio * AppState.CellBounds.IntermediateTime)
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).GfJKUxqapo(i) / AppState.FifteenthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).GfJKUxqapo(i) / AppState.FifteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = CInt(ratio * AppState.CellBounds.NNW1hFcsDb)
+						points = CInt(ratio * AppState.CellBounds.AdvancedTime)
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).GfJKUxqapo(i) / AppState.FifteenthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).GfJKUxqapo(i) / AppState.FifteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.cfq140Do5s))
+						points = Int(Int(ratio * AppState.CellBounds.ExpertTime))
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).GfJKUxqapo(i) / AppState.FifteenthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).GfJKUxqapo(i) / AppState.FifteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YoQ1kcNvdM))
+						points = Int(Int(ratio * AppState.CellBounds.MasterTime))
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).GfJKUxqapo(i) / AppState.FifteenthGrid.io(i)
+							ratio = 1 - AppState.LanguageTables(index).GfJKUxqapo(i) / AppState.FifteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
-						points = Int(Int(ratio * AppState.CellBounds.YyZ1Pb8Psy))
+						points = Int(Int(ratio * AppState.CellBounds.GrandMasterTime))
 						total = total + points
 				End Select
 			End If

@@ -110,40 +110,6 @@ Module AppState
         Public ExpertTime As Double
         Public MasterTime As Double
         Public GrandMasterTime As Double
-
-        ''' <summary>
-        ''' The time bonus reads the six point values under these names.
-        ''' </summary>
-        Public ReadOnly Property udy1EJU4k8() As Double
-            Get
-                Return BeginnerTime
-            End Get
-        End Property
-        Public ReadOnly Property vJL1VkUmG6() As Double
-            Get
-                Return IntermediateTime
-            End Get
-        End Property
-        Public ReadOnly Property NNW1hFcsDb() As Double
-            Get
-                Return AdvancedTime
-            End Get
-        End Property
-        Public ReadOnly Property cfq140Do5s() As Double
-            Get
-                Return ExpertTime
-            End Get
-        End Property
-        Public ReadOnly Property YoQ1kcNvdM() As Double
-            Get
-                Return MasterTime
-            End Get
-        End Property
-        Public ReadOnly Property YyZ1Pb8Psy() As Double
-            Get
-                Return GrandMasterTime
-            End Get
-        End Property
     End Structure
     Public IsSoundOn As Boolean
     Public AudioChannel As hssNET.Channel
@@ -188,15 +154,6 @@ Module AppState
         Public QuizString() As String
         Public Answer() As String
         Public CustomQuestion() As Boolean
-
-        ''' <summary>
-        ''' The time bonus reads the quiz length under this name.
-        ''' </summary>
-        Public ReadOnly Property io() As Integer()
-            Get
-                Return QuizLength
-            End Get
-        End Property
     End Structure
     Public FirstGrid As TextGrid
     Public SecondGrid As TextGrid
