@@ -11,7 +11,7 @@ Public Class SudokuTests
     End Function
 
     Private Shared Function Board(ByVal game As frmSuDoku) As Integer(,)
-        Return Field(Of Integer(,))(game, "lx")
+        Return Field(Of Integer(,))(game, "cellValues")
     End Function
 
     Private Shared Function Run(ByVal game As frmSuDoku, ByVal name As String, ParamArray ByVal arguments() As Object) As Object
@@ -61,14 +61,14 @@ Public Class SudokuTests
     End Function
 
     Private Shared Function GivenCell(ByVal game As frmSuDoku) As Point
-        Return Enumerable.Range(0, 81).Select(Function(a) New Point(a Mod 9 + 1, a \ 9 + 1)).First(Function(p) Field(Of Byte(,))(game, "NjA7lNjA1A")(p.X, p.Y) = 1)
+        Return Enumerable.Range(0, 81).Select(Function(a) New Point(a Mod 9 + 1, a \ 9 + 1)).First(Function(p) Field(Of Byte(,))(game, "givenCells")(p.X, p.Y) = 1)
     End Function
 
     <Fact>
     Public Sub SolvingThePuzzleEndsTheGameAndTheMainWindowShowsTheTime()
         Dim form As frmBrainSchool = MainWindow.Open()
         Dim game As frmSuDoku = Open(form, 1)
-        Dim solution As Byte(,) = Field(Of Byte(,))(game, "B107jB10mD")
+        Dim solution As Byte(,) = Field(Of Byte(,))(game, "solutionGrid")
         Dim empty As List(Of Point) = EmptyCells(game)
         Assert.Equal(36, empty.Count)
         ChooseCell(game, GivenCell(game).X, GivenCell(game).Y)
@@ -97,9 +97,9 @@ Public Class SudokuTests
         Dim form As frmBrainSchool = MainWindow.Open()
         Dim game As frmSuDoku = Open(form, 5)
         For Each level As Integer In {5, 1}
-            If level = 1 Then Run(game, "nd", 1)
-            Dim givens As Byte(,) = Field(Of Byte(,))(game, "NjA7lNjA1A")
-            Dim solution As Byte(,) = Field(Of Byte(,))(game, "B107jB10mD")
+            If level = 1 Then Run(game, "StartNewGame", 1)
+            Dim givens As Byte(,) = Field(Of Byte(,))(game, "givenCells")
+            Dim solution As Byte(,) = Field(Of Byte(,))(game, "solutionGrid")
             Dim count As Integer = 0
             For x As Integer = 1 To 9
                 For y As Integer = 1 To 9
@@ -128,7 +128,7 @@ Public Class SudokuTests
     Public Sub TheBoardChecksFindTheLineThatBreaksTheRules()
         Dim form As frmBrainSchool = MainWindow.Open()
         Dim game As frmSuDoku = Open(form, 1)
-        Dim solution As Byte(,) = Field(Of Byte(,))(game, "B107jB10mD")
+        Dim solution As Byte(,) = Field(Of Byte(,))(game, "solutionGrid")
         Dim check = Function() New Boolean() {CBool(Run(game, "IsRowOk", False)), CBool(Run(game, "IsColumnOk", False)), CBool(Run(game, "IsDigmaBlockOk", False))}
         Dim fill = Sub(value As Func(Of Integer, Integer, Integer))
                        For x As Integer = 1 To 9
@@ -154,7 +154,7 @@ Public Class SudokuTests
     Public Sub PencilMarksEraseClearAndUndoStepBackToTheStart()
         Dim form As frmBrainSchool = MainWindow.Open()
         Dim game As frmSuDoku = Open(form, 1)
-        Dim notes As Byte(,,) = Field(Of Byte(,,))(game, "LNM7iLNMLn")
+        Dim notes As Byte(,,) = Field(Of Byte(,,))(game, "candidateMarks")
         Dim start As Integer(,) = CType(Board(game).Clone(), Integer(,))
         Dim empty As List(Of Point) = EmptyCells(game)
         Dim first As Point = empty(0), second As Point = empty(1)
@@ -171,7 +171,7 @@ Public Class SudokuTests
         Press(game, "colour3")
         Press(game, "5")
         Assert.Equal(5, Board(game)(first.X, first.Y))
-        Assert.Equal(3, CInt(Field(Of Byte(,))(game, "nNd7hnNdfV")(first.X, first.Y)))
+        Assert.Equal(3, CInt(Field(Of Byte(,))(game, "cellColours")(first.X, first.Y)))
         ChooseCell(game, second.X, second.Y)
         Press(game, "6")
         Press(game, "erase")

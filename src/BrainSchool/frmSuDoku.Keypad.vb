@@ -382,18 +382,18 @@ Partial Public Class frmSuDoku
                 ' full-size screen. Full size, column 4: the image sits at 3w + 7, the frame at 3w
                 ' + 6.
                 OriginalSuDokuGridGraphics.DrawRectangle(ActiveCellRectangleBorderPen, _
-                    (gnSuDokuCol - 1) * mnButtonWidth + 1 + GetCimPosGroup(gnSuDokuCol), (gnSuDokuRow - 1) * mnButtonWidth + 1 + GetCimPosGroup(gnSuDokuRow), mnButtonWidth, mnButtonWidth)
+                    (gnSuDokuCol - 1) * mnButtonWidth + 1 + BoxGapOffset(gnSuDokuCol), (gnSuDokuRow - 1) * mnButtonWidth + 1 + BoxGapOffset(gnSuDokuRow), mnButtonWidth, mnButtonWidth)
             Else '320x480
                 OriginalSuDokuGridGraphics.DrawRectangle(ActiveCellRectangleBorderPen, _
-                     (gnSuDokuCol - 1) * mnButtonWidth + 1 + GetCimPosGroup(gnSuDokuCol), (gnSuDokuRow - 1) * mnButtonWidth + 1 + GetCimPosGroup(gnSuDokuRow), mnButtonWidth - 2, mnButtonWidth - 2)
+                     (gnSuDokuCol - 1) * mnButtonWidth + 1 + BoxGapOffset(gnSuDokuCol), (gnSuDokuRow - 1) * mnButtonWidth + 1 + BoxGapOffset(gnSuDokuRow), mnButtonWidth - 2, mnButtonWidth - 2)
             End If
         Else
             ' Two nested rectangles one pixel apart make the frame two pixels thick on the
             ' full-size screen.
             OriginalSuDokuGridGraphics.DrawRectangle(ActiveCellRectangleBorderPen, _
-                            (gnSuDokuCol - 1) * mnButtonWidth + 4 + GetCimPosGroup(gnSuDokuCol), (gnSuDokuRow - 1) * mnButtonWidth + 4 + GetCimPosGroup(gnSuDokuRow), mnButtonWidth - 0, mnButtonWidth - 0)
+                            (gnSuDokuCol - 1) * mnButtonWidth + 4 + BoxGapOffset(gnSuDokuCol), (gnSuDokuRow - 1) * mnButtonWidth + 4 + BoxGapOffset(gnSuDokuRow), mnButtonWidth - 0, mnButtonWidth - 0)
             OriginalSuDokuGridGraphics.DrawRectangle(ActiveCellRectangleBorderPen, _
-                    (gnSuDokuCol - 1) * mnButtonWidth + 5 + GetCimPosGroup(gnSuDokuCol), (gnSuDokuRow - 1) * mnButtonWidth + 5 + GetCimPosGroup(gnSuDokuRow), mnButtonWidth - 2, mnButtonWidth - 2)
+                    (gnSuDokuCol - 1) * mnButtonWidth + 5 + BoxGapOffset(gnSuDokuCol), (gnSuDokuRow - 1) * mnButtonWidth + 5 + BoxGapOffset(gnSuDokuRow), mnButtonWidth - 2, mnButtonWidth - 2)
         End If
 
         picSuDokuGrid.Image = bmpBufferSuDokuGrid
@@ -405,29 +405,29 @@ Partial Public Class frmSuDoku
     ''' Extra pixel offset of a row or column, from the block lines before it. QVGA gives 0, 1 or 2;
     ''' the larger screen gives 0, 2 or 4. Any index outside 1 to 9 gives 0.
     ''' </summary>
-    Private Function GetCimPosGroup(ByVal mnIndexS As Integer) As Integer
-        Dim cimPosGroup As Integer
+    Private Function BoxGapOffset(ByVal mnIndexS As Integer) As Integer
+        Dim gapOffset As Integer
         Select Case mnIndexS
             Case 1, 2, 3
                 If moOrient.QVGA = True Then
-                    cimPosGroup = 0
+                    gapOffset = 0
                 Else
-                    cimPosGroup = 0
+                    gapOffset = 0
                 End If
             Case 4, 5, 6
                 If moOrient.QVGA = True Then
-                    cimPosGroup = 1
+                    gapOffset = 1
                 Else
-                    cimPosGroup = 2
+                    gapOffset = 2
                 End If
             Case 7, 8, 9
                 If moOrient.QVGA = True Then
-                    cimPosGroup = 2
+                    gapOffset = 2
                 Else
-                    cimPosGroup = 4
+                    gapOffset = 4
                 End If
         End Select
-        Return cimPosGroup
+        Return gapOffset
     End Function
 
     Private Sub DrawNewKeypad()

@@ -17,33 +17,33 @@ Partial Public Class frmSuDoku
         Text = "Sudoku"
         mnuVarious.Text = "Menu"
         mnuUndo.Text = "Undo"
-        lx = New Integer(9, 9) {}
-        elSuDokuGrid = lx : Game = lx
-        nNd7hnNdfV = New Byte(9, 9) {}
-        Marks = nNd7hnNdfV
-        LNM7iLNMLn = New Byte(9, 9, 9) {}
-        Note = LNM7iLNMLn : pencilMarks = LNM7iLNMLn
-        B107jB10mD = New Byte(9, 9) {}
-        JustMark = B107jB10mD
-        NjA7lNjA1A = New Byte(9, 9) {}
-        DonNum = NjA7lNjA1A
+        cellValues = New Integer(9, 9) {}
+        elSuDokuGrid = cellValues : Game = cellValues
+        cellColours = New Byte(9, 9) {}
+        Marks = cellColours
+        candidateMarks = New Byte(9, 9, 9) {}
+        Note = candidateMarks : pencilMarks = candidateMarks
+        solutionGrid = New Byte(9, 9) {}
+        JustMark = solutionGrid
+        givenCells = New Byte(9, 9) {}
+        DonNum = givenCells
         mnColRowHighlight = New Byte(9, 9) {}
-        P0P7aP0PFv = New Image(9, 6) {}
-        SuDokuGridBitmap = P0P7aP0PFv
-        lw = New Image(9, 6) {}
-        KeypadImages = lw
-        xBC9jxBC7H = New ProgramFlags
-        moFlags = xBC9jxBC7H : flgProgram = xBC9jxBC7H
-        T3r9kT3rtq = New Orient
-        moOrient = T3r9kT3rtq : CurOrient = T3r9kT3rtq : orientation = T3r9kT3rtq
-        CGk7ICGkoB = asmExecuting
+        digitImages = New Image(9, 6) {}
+        SuDokuGridBitmap = digitImages
+        keypadDigitImages = New Image(9, 6) {}
+        KeypadImages = keypadDigitImages
+        gameFlags = New ProgramFlags
+        moFlags = gameFlags : flgProgram = gameFlags
+        screenShape = New Orient
+        moOrient = screenShape : CurOrient = screenShape : orientation = screenShape
+        resourceAssembly = asmExecuting
 
         SetPenColors(0)
-        PvY7LPvYYw = New SolidBrush(Color.White)
-        VY37UVY3pl = New SolidBrush(mf)
-        D1S7WD1Sey = New SolidBrush(cEs8ecEsD9)
-        oc27Voc2rr = New SolidBrush(mf)
-        wlj7Zwlj7X = New Pen(mf)
+        gridBackBrush = New SolidBrush(Color.White)
+        lightBrush = New SolidBrush(shade1)
+        darkBrush = New SolidBrush(shade10)
+        cellFillBrush = New SolidBrush(shade1)
+        cellPen = New Pen(shade1)
         OthersBrush = New SolidBrush(Color.LightSteelBlue)
         brush = New SolidBrush(Color.Black)
         ActiveCellRectangleBorderPen = New Pen(Color.Red)
@@ -54,7 +54,7 @@ Partial Public Class frmSuDoku
         blnFormLoaded = True
         SetLayout()
         timTime.Interval = 1000
-        nd(Imaging.AppState.LayoutInfo.Level)
+        StartNewGame(Imaging.AppState.LayoutInfo.Level)
         intSeconds = 0
         intMinutes = 0
         timTime.Enabled = True
@@ -73,44 +73,44 @@ Partial Public Class frmSuDoku
     ''' follow it.
     ''' </summary>
     Private Sub SetLayout()
-        T3r9kT3rtq.QVGA = ClientSize.Width < 480
-        T3r9kT3rtq.Square = T3r9kT3rtq.QVGA And ClientSize.Height < 300
-        b8v8wb8v0t = If(T3r9kT3rtq.Square, 18, If(T3r9kT3rtq.QVGA, 26, 52))
-        mnButtonWidth = b8v8wb8v0t
-        cellSize = b8v8wb8v0t
-        Dim side As Integer = 9 * b8v8wb8v0t + 10
-        Dim keypad As Integer = If(T3r9kT3rtq.Square, 54, If(T3r9kT3rtq.QVGA, 80, 160))
+        screenShape.QVGA = ClientSize.Width < 480
+        screenShape.Square = screenShape.QVGA And ClientSize.Height < 300
+        gridCellSize = If(screenShape.Square, 18, If(screenShape.QVGA, 26, 52))
+        mnButtonWidth = gridCellSize
+        cellSize = gridCellSize
+        Dim side As Integer = 9 * gridCellSize + 10
+        Dim keypad As Integer = If(screenShape.Square, 54, If(screenShape.QVGA, 80, 160))
         picSuDokuGrid.Bounds = New Rectangle(0, 0, side, side)
         picNewKeypad.Size = New Size(keypad, keypad)
 
-        bcJ8nbcJ3I = New Bitmap(side, side)
-        bmpBufferSuDokuGrid = bcJ8nbcJ3I
-        OriginalSuDokuGridGraphics = Graphics.FromImage(bcJ8nbcJ3I)
+        gridBuffer = New Bitmap(side, side)
+        bmpBufferSuDokuGrid = gridBuffer
+        OriginalSuDokuGridGraphics = Graphics.FromImage(gridBuffer)
         gfx = OriginalSuDokuGridGraphics
-        jZS8kjZS9F = Placeholder(side, side, Color.White)
-        ykC75ykC4u = New Bitmap(keypad, keypad)
-        NewKeypadGraphics = Graphics.FromImage(ykC75ykC4u)
+        gridBackground = Placeholder(side, side, Color.White)
+        keypadPicture = New Bitmap(keypad, keypad)
+        NewKeypadGraphics = Graphics.FromImage(keypadPicture)
         dgfx = NewKeypadGraphics
-        INK76INKfr = Placeholder(keypad, keypad, Color.White)
+        keypadBase = Placeholder(keypad, keypad, Color.White)
         bmpBufferKeypad = Placeholder(keypad \ 4, keypad \ 4, Color.White)
         buttonimg = bmpBufferKeypad
 
         ' The sprite sheet is missing art: until it is cut, blank pictures of each size stand in.
-        Dim digit As Integer = If(T3r9kT3rtq.Square, 17, If(T3r9kT3rtq.QVGA, 25, 51))
-        Dim key As Integer = If(T3r9kT3rtq.QVGA, 17, 51)
+        Dim digit As Integer = If(screenShape.Square, 17, If(screenShape.QVGA, 25, 51))
+        Dim key As Integer = If(screenShape.QVGA, 17, 51)
         For number As Integer = 1 To 9
             For shade As Integer = 0 To 6
-                P0P7aP0PFv(number, shade) = New Bitmap(digit, digit)
-                lw(number, shade) = New Bitmap(key, key)
+                digitImages(number, shade) = New Bitmap(digit, digit)
+                keypadDigitImages(number, shade) = New Bitmap(key, key)
             Next
         Next
-        Dim strip As Size = If(T3r9kT3rtq.Square, New Size(53, 5), If(T3r9kT3rtq.QVGA, New Size(71, 7), New Size(116, 12)))
-        loL7cloL1J = New Bitmap(strip.Width, strip.Height)
-        qKh7dqKh28 = New Bitmap(strip.Width, strip.Height)
+        Dim strip As Size = If(screenShape.Square, New Size(53, 5), If(screenShape.QVGA, New Size(71, 7), New Size(116, 12)))
+        sliderImage = New Bitmap(strip.Width, strip.Height)
+        sliderThumb = New Bitmap(strip.Width, strip.Height)
         ls = New ImageAttributes()
-        cxL5qcxLEK("")
-        markImage = loL7cloL1J : rep = loL7cloL1J : BlueMark = loL7cloL1J
-        RedMark = qKh7dqKh28
+        LoadSpriteSheet("")
+        markImage = sliderImage : rep = sliderImage : BlueMark = sliderImage
+        RedMark = sliderThumb
         ElementAttributes = ls : _MainImageAdjust = ls
     End Sub
 
@@ -159,8 +159,8 @@ Partial Public Class frmSuDoku
 
 #Region " Events "
     Private Sub picSuDokuGrid_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles picSuDokuGrid.MouseDown
-        GGB7eGGBUw = 0
-        o7J7fo7Jqy = 0
+        activeRow = 0
+        activeCol = 0
         MainMouseDown(e.X, e.Y, e.Button = MouseButtons.Right)
     End Sub
 
@@ -193,12 +193,12 @@ Partial Public Class frmSuDoku
     End Sub
 
     Private Sub mnuNewGame_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuNewGame.Click
-        ZKR5uZKRyQ()
+        NewGame()
     End Sub
 
     Private Sub mnuClearBoard_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuClearBoard.Click
         picNewKeypad.Visible = False
-        vT05CvT0Af(True)
+        ClearBoard(True)
     End Sub
 
     Private Sub mnuQuit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuQuit.Click
@@ -234,41 +234,32 @@ Partial Public Class frmSuDoku
 
 #Region " Keypad and drawing "
     Private Sub KeypadNumberClicked(ByVal number As Integer)
-        no07gno0Rs = mnNewKeypadClicked
-        dPB5BdPBYs(number)
+        chosenColour = mnNewKeypadClicked
+        EnterDigit(number)
     End Sub
 
     Private Sub ClickClearLeft()
-        RgO5rRgOvl()
+        EraseCell()
     End Sub
 
     Private Sub ClickClearCenter()
-        n2q5En2q4q()
+        ConfirmCell()
     End Sub
 
-    Private Sub tI74utI7Lk()
-        HideKeypad()
-    End Sub
 
     Private Sub DrawKeyPad()
-        mr()
+        RepaintKeypad()
     End Sub
 
-    Private Sub mw()
-        DrawNewKeypad()
-    End Sub
 
-    Private Sub ty65Oty6Ht()
-        DrawNotes()
-    End Sub
 
     ''' <summary>
     ''' Marks the chosen colour key red and, in candidate mode, the mode key blue.
     ''' </summary>
-    Private Sub X7f5dX7fRD()
+    Private Sub MarkKeypadKeys()
         Dim key As Integer = picNewKeypad.Width \ 4
-        If mnNewKeypadClicked > 0 Then DrawMark(mnNewKeypadClicked, UeL74UeLIn, key * 3 + 2, (mnNewKeypadClicked - 1) * key \ 2 + 2, "Red")
-        If moFlags.EditCandidateMode Then DrawMark(7, UeL74UeLIn, key * 3 + 2, key * 3 + 2, "Blue")
+        If mnNewKeypadClicked > 0 Then DrawMark(mnNewKeypadClicked, keypadGraphics, key * 3 + 2, (mnNewKeypadClicked - 1) * key \ 2 + 2, "Red")
+        If moFlags.EditCandidateMode Then DrawMark(7, keypadGraphics, key * 3 + 2, key * 3 + 2, "Blue")
     End Sub
 
     ''' <summary>
@@ -278,17 +269,11 @@ Partial Public Class frmSuDoku
         DrawNewGrid()
         RefreshSuDokuGridAfterFindCandidates()
         RefreshSuDokuActiveCell()
-        mr()
+        RepaintKeypad()
         picSuDokuGrid.Refresh()
     End Sub
 
-    Private Sub BFc4hBFcWe()
-        RefreshSuDokuApplication()
-    End Sub
 
-    Private Sub waH50waHCQ()
-        RefreshSuDokuApplication()
-    End Sub
 
     Private Sub ActualSuDokuGridFromBackupSuDokuGrid()
         DrawNewGrid()
@@ -297,11 +282,11 @@ Partial Public Class frmSuDoku
 
     Private Sub OriginalCandidatesFromSuDokuGrid()
         moFlags.EditCandidateMode = False
-        mr()
+        RepaintKeypad()
     End Sub
 
     Private Function RefreshSuDokuActiveCellLegal() As Boolean
-        Return GGB7eGGBUw > 0 And o7J7fo7Jqy > 0
+        Return activeRow > 0 And activeCol > 0
     End Function
 
     Private Sub EmptyFindCandidate(ByVal col As Integer, ByVal row As Integer)
@@ -312,50 +297,36 @@ Partial Public Class frmSuDoku
     ''' A digit is drawn in the colour it was written in; givens in the first.
     ''' </summary>
     Private Sub HighlightSudokuGridCell(ByVal col As Integer, ByVal row As Integer)
-        mnColRowHighlight(col, row) = nNd7hnNdfV(col, row)
+        mnColRowHighlight(col, row) = cellColours(col, row)
     End Sub
-
-    Private Function get_eltolo(ByVal index As Integer) As Integer
-        Return GetCimPosGroup(index)
-    End Function
-
-    Private Function mv(ByVal index As Integer) As Integer
-        Return GetCimPosGroup(index)
-    End Function
 
     ''' <summary>
     ''' A thin frame round every cell and a thick one round every 3x3 box.
     ''' </summary>
     Private Sub DrawGridLines()
-        Dim w As Integer = b8v8wb8v0t
+        Dim w As Integer = gridCellSize
         For i As Integer = 1 To 9
             For j As Integer = 1 To 9
-                OH88mOH83N.DrawRectangle(penThinLine, (i - 1) * w + get_eltolo(i), (j - 1) * w + get_eltolo(j), w, w)
+                gridGraphics.DrawRectangle(penThinLine, (i - 1) * w + BoxGapOffset(i), (j - 1) * w + BoxGapOffset(j), w, w)
             Next
         Next
         For i As Integer = 1 To 7 Step 3
             For j As Integer = 1 To 7 Step 3
-                OH88mOH83N.DrawRectangle(penThickLine, (i - 1) * w + get_eltolo(i), (j - 1) * w + get_eltolo(j), 3 * w, 3 * w)
+                gridGraphics.DrawRectangle(penThickLine, (i - 1) * w + BoxGapOffset(i), (j - 1) * w + BoxGapOffset(j), 3 * w, 3 * w)
             Next
         Next
     End Sub
 
-    Private Sub J7K4wJ7KRd()
-        ZeroPadexQdex()
-    End Sub
 
-    Private Sub PY44xPY4ah()
-        ZeroNoted()
-    End Sub
 #End Region
 
 #Region " The puzzle "
     ''' <summary>
     ''' A new game at the level of the last one.
     ''' </summary>
-    Private Sub etN64etNqA()
+    Private Sub RestartAtLevel()
         picNewKeypad.Visible = False
-        nd(xBC9jxBC7H.LevelSelected)
+        StartNewGame(gameFlags.LevelSelected)
     End Sub
 
     ''' <summary>
@@ -402,21 +373,21 @@ Partial Public Class frmSuDoku
     ''' <summary>
     ''' Generates: the full grid of the chosen puzzle goes onto the board.
     ''' </summary>
-    Private Sub OIO6VOIO4t()
+    Private Sub GeneratePuzzle()
         GroupWmid()
         For a As Integer = 0 To 80
-            lx(a Mod 9 + 1, a \ 9 + 1) = CInt(Mid(Qmw9gQmwLn, a + 1, 1))
+            cellValues(a Mod 9 + 1, a \ 9 + 1) = CInt(Mid(fullGridText, a + 1, 1))
         Next
     End Sub
 
     ''' <summary>
     ''' Solves: the board read back from its text is the solution, kept as the original.
     ''' </summary>
-    Private Sub JSP5yJSPpy()
+    Private Sub SolvePuzzle()
         DigestGridContents()
         For r As Integer = 1 To 9
             For c As Integer = 1 To 9
-                B107jB10mD(r, c) = CByte(lx(r, c))
+                solutionGrid(r, c) = CByte(cellValues(r, c))
             Next
         Next
     End Sub
@@ -425,16 +396,16 @@ Partial Public Class frmSuDoku
     ''' Masks: only the level's givens stay; then the two drawn digits trade places and the board is
     ''' mirrored as the drawn transform says (2 across, 3 down, 4 both).
     ''' </summary>
-    Private Sub IJc5zIJc5D()
+    Private Sub MaskPuzzle()
         InterpretProblem()
         For r As Integer = 1 To 9
             For c As Integer = 1 To 9
-                If lx(r, c) = prc8MprcBj Then lx(r, c) = POh8NPOhlY Else If lx(r, c) = POh8NPOhlY Then lx(r, c) = prc8MprcBj
-                If B107jB10mD(r, c) = prc8MprcBj Then B107jB10mD(r, c) = CByte(POh8NPOhlY) Else If B107jB10mD(r, c) = POh8NPOhlY Then B107jB10mD(r, c) = CByte(prc8MprcBj)
+                If cellValues(r, c) = swapDigitA Then cellValues(r, c) = swapDigitB Else If cellValues(r, c) = swapDigitB Then cellValues(r, c) = swapDigitA
+                If solutionGrid(r, c) = swapDigitA Then solutionGrid(r, c) = CByte(swapDigitB) Else If solutionGrid(r, c) = swapDigitB Then solutionGrid(r, c) = CByte(swapDigitA)
             Next
         Next
-        If yWq8PyWq1V = 2 Or yWq8PyWq1V = 4 Then SqAC2(True)
-        If yWq8PyWq1V = 3 Or yWq8PyWq1V = 4 Then SqAC3(True)
+        If drawnTransform = 2 Or drawnTransform = 4 Then SqAC2(True)
+        If drawnTransform = 3 Or drawnTransform = 4 Then SqAC3(True)
     End Sub
 
     ''' <summary>
@@ -462,13 +433,13 @@ Partial Public Class frmSuDoku
             Dim seen As New System.Collections.Generic.List(Of Integer)
             For i As Integer = 1 To 9
                 Dim at As Point = cell(group, i)
-                If lx(at.X, at.Y) >= 1 And lx(at.X, at.Y) <= 9 And Not seen.Contains(lx(at.X, at.Y)) Then seen.Add(lx(at.X, at.Y))
+                If cellValues(at.X, at.Y) >= 1 And cellValues(at.X, at.Y) <= 9 And Not seen.Contains(cellValues(at.X, at.Y)) Then seen.Add(cellValues(at.X, at.Y))
             Next
             If seen.Count < 9 Then
                 allOk = False
                 If markErrors Then
                     For i As Integer = 1 To 9
-                        nNd7hnNdfV(cell(group, i).X, cell(group, i).Y) = 2
+                        cellColours(cell(group, i).X, cell(group, i).Y) = 2
                     Next
                 End If
             End If
@@ -476,13 +447,10 @@ Partial Public Class frmSuDoku
         Return allOk
     End Function
 
-    Private Sub mq()
-        IsFinished()
-    End Sub
 
     Private Sub GiveCongrats()
         intCompletedStep = 0
-        Cfv5JCfvtl()
+        FinishGame()
     End Sub
 #End Region
 

@@ -5,20 +5,20 @@ Namespace BrainSchool
 Partial Public Class frmSuDoku
 	Inherits System.Windows.Forms.Form
 
-	Private JZq7AJZqdw As Boolean
-	Private VY37UVY3pl As System.Drawing.SolidBrush
-	Private oc27Voc2rr As System.Drawing.SolidBrush
-	Private D1S7WD1Sey As System.Drawing.SolidBrush
-	Private wlj7Zwlj7X As System.Drawing.Pen
-	Private UeL74UeLIn As System.Drawing.Graphics
-	Private ykC75ykC4u As System.Drawing.Image
-	Private INK76INKfr As System.Drawing.Image
-	Private no07gno0Rs As Integer
-	Private XdJ7vXdJC5 As Boolean
-	Private fm08Bfm0U5 As Integer 'current location in undo array
-	Private lz() As Und
+	Private writingSlotFlag As Boolean
+	Private lightBrush As System.Drawing.SolidBrush
+	Private cellFillBrush As System.Drawing.SolidBrush
+	Private darkBrush As System.Drawing.SolidBrush
+	Private cellPen As System.Drawing.Pen
+	Private keypadGraphics As System.Drawing.Graphics
+	Private keypadPicture As System.Drawing.Image
+	Private keypadBase As System.Drawing.Image
+	Private chosenColour As Integer
+	Private gameAvailable As Boolean
+	Private undoPosition As Integer 'current location in undo array
+	Private undoSteps() As Und
 
-    Private Sub t7F4zt7FWH(ByVal row As Integer, ByVal col As Integer)
+    Private Sub CheckTotals(ByVal row As Integer, ByVal col As Integer)
 
         ' each row, column, square MUST total to 45
         ' check vertical
@@ -27,7 +27,7 @@ Partial Public Class frmSuDoku
         Dim i As Integer
         For i = 1 To 9
             ' Digits 1 to 9 add up to 45, so a column that totals anything else cannot be full.
-            total = total + lx(i, col)
+            total = total + cellValues(i, col)
         Next i
         If total = 45 Then
 
@@ -39,60 +39,60 @@ Partial Public Class frmSuDoku
         ' check horizontal
         total = 0
         For i = 1 To 9
-            total = total + lx(row, i)
+            total = total + cellValues(row, i)
         Next i
 
         If total = 45 Then
             ' completed row
-            mq()
+            IsFinished()
         End If
 
     End Sub
 
 
-	Private Sub Yi15AYi1cC(ByVal row As Integer, ByVal col As Integer)
+	Private Sub SetCellColour(ByVal row As Integer, ByVal col As Integer)
 
 
 		'--- writes color based on value of given cell:
 
-		Select Case nNd7hnNdfV(row, col)
+		Select Case cellColours(row, col)
 
 			' Values outside 0 to 6 leave the brush and pen with their colours from the previous
 			' call.
 			Case 0
-				oc27Voc2rr.Color = VY37UVY3pl.Color
-				wlj7Zwlj7X.Color = VY37UVY3pl.Color
+				cellFillBrush.Color = lightBrush.Color
+				cellPen.Color = lightBrush.Color
 
 			Case 1
-				oc27Voc2rr.Color = D1S7WD1Sey.Color
-				wlj7Zwlj7X.Color = D1S7WD1Sey.Color
+				cellFillBrush.Color = darkBrush.Color
+				cellPen.Color = darkBrush.Color
 
 			Case 2
-				oc27Voc2rr.Color = Color.Red
-				wlj7Zwlj7X.Color = Color.Red
+				cellFillBrush.Color = Color.Red
+				cellPen.Color = Color.Red
 
 			Case 3
-				oc27Voc2rr.Color = Color.Orange
-				wlj7Zwlj7X.Color = Color.Orange
+				cellFillBrush.Color = Color.Orange
+				cellPen.Color = Color.Orange
 
 			Case 4
-				oc27Voc2rr.Color = Color.Yellow
-				wlj7Zwlj7X.Color = Color.Yellow
+				cellFillBrush.Color = Color.Yellow
+				cellPen.Color = Color.Yellow
 
 			Case 5
-				oc27Voc2rr.Color = Color.Green
-				wlj7Zwlj7X.Color = Color.Green
+				cellFillBrush.Color = Color.Green
+				cellPen.Color = Color.Green
 
 			Case 6
-				oc27Voc2rr.Color = Color.Blue
-				wlj7Zwlj7X.Color = Color.Blue
+				cellFillBrush.Color = Color.Blue
+				cellPen.Color = Color.Blue
 
 		End Select
 
 	End Sub
 
 
-	Private Sub dPB5BdPBYs(ByVal value As Integer)
+	Private Sub EnterDigit(ByVal value As Integer)
 
 		'--- changes value of given cell:
 
@@ -101,45 +101,45 @@ Partial Public Class frmSuDoku
             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
         End If
 
-        If xBC9jxBC7H.EditCandidateMode = False Then
+        If gameFlags.EditCandidateMode = False Then
             ' not in edit candidate mode
 
-            wOp5LwOpTy("", StringDecoder.TextCodec.Decode("UwBUAEEATgBEAEEAUgBEAA=="))
-            tI74utI7Lk() ' close keypad
+            RecordUndo("", StringDecoder.TextCodec.Decode("UwBUAEEATgBEAEEAUgBEAA=="))
+            HideKeypad() ' close keypad
 
             ' Snapshot was taken above, so undo restores the cell as it was before this digit and
             ' colour.
-            lx(GGB7eGGBUw, o7J7fo7Jqy) = value
+            cellValues(activeRow, activeCol) = value
             ' The cell takes the currently selected colour index, which is separate from the
             ' digit.
-            nNd7hnNdfV(GGB7eGGBUw, o7J7fo7Jqy) = no07gno0Rs
+            cellColours(activeRow, activeCol) = chosenColour
 
-            BFc4hBFcWe()
+            RefreshSuDokuApplication()
 
             ' Only the changed cell's column and row are checked, not the whole board.
-            t7F4zt7FWH(GGB7eGGBUw, o7J7fo7Jqy)
+            CheckTotals(activeRow, activeCol)
 
         Else
             ' editing or creating candidates
 
-            wOp5LwOpTy("", StringDecoder.TextCodec.Decode("QwBBAE4ARABJAEQAQQBUAEUA"))
+            RecordUndo("", StringDecoder.TextCodec.Decode("QwBBAE4ARABJAEQAQQBUAEUA"))
 
             ' toggles given candidate off or on
 
-            If LNM7iLNMLn(GGB7eGGBUw, o7J7fo7Jqy, value) = 1 Then
+            If candidateMarks(activeRow, activeCol, value) = 1 Then
 
                 ' Candidate flags are 0 or 1; any value other than 1 becomes 1 on toggle.
-                LNM7iLNMLn(GGB7eGGBUw, o7J7fo7Jqy, value) = 0
+                candidateMarks(activeRow, activeCol, value) = 0
 
             Else
 
-                LNM7iLNMLn(GGB7eGGBUw, o7J7fo7Jqy, value) = 1
+                candidateMarks(activeRow, activeCol, value) = 1
 
             End If
 
-            BFc4hBFcWe()
+            RefreshSuDokuApplication()
             ' Candidate edits never run the completed-line check.
-            waH50waHCQ()
+            RefreshSuDokuApplication()
 
         End If
 
@@ -147,21 +147,21 @@ Partial Public Class frmSuDoku
 	End Sub
 
 
-	Private Sub vT05CvT0Af(ByVal flag As Boolean)
+	Private Sub ClearBoard(ByVal flag As Boolean)
 
 		' Guard against re-entry while a clear is in progress; the flag is reset at the end.
-		If GSu8EGSumC Then
+		If boardBusy Then
 			Exit Sub
 		End If
 
-		GSu8EGSumC = True
-		XdJ7vXdJC5 = False 'clear game available status
+		boardBusy = True
+		gameAvailable = False 'clear game available status
 
-		J7K4wJ7KRd()
-		PY44xPY4ah()
+		ClearCellColours()
+		ClearCandidateMarks()
 
 		' Full snapshot before zeroing, so the clear itself can be undone.
-		wOp5LwOpTy("", StringDecoder.TextCodec.Decode("QQBMAEwA")) 'record for undo
+		RecordUndo("", StringDecoder.TextCodec.Decode("QQBMAEwA")) 'record for undo
 
 		Dim r As Integer
 
@@ -171,49 +171,49 @@ Partial Public Class frmSuDoku
 
             For c = 1 To 9
 
-                lx(r, c) = 0
-                NjA7lNjA1A(r, c) = 0
-                nNd7hnNdfV(r, c) = 0
-                B107jB10mD(r, c) = 0
+                cellValues(r, c) = 0
+                givenCells(r, c) = 0
+                cellColours(r, c) = 0
+                solutionGrid(r, c) = 0
 
                 ' clear candidates
-                LNM7iLNMLn(r, c, 1) = 0
+                candidateMarks(r, c, 1) = 0
                 ' Candidate index 0 is never used; digits 1 to 9 map to indexes 1 to 9.
-                LNM7iLNMLn(r, c, 2) = 0
-                LNM7iLNMLn(r, c, 3) = 0
-                LNM7iLNMLn(r, c, 4) = 0
-                LNM7iLNMLn(r, c, 5) = 0
-                LNM7iLNMLn(r, c, 6) = 0
-                LNM7iLNMLn(r, c, 7) = 0
-                LNM7iLNMLn(r, c, 8) = 0
-                LNM7iLNMLn(r, c, 9) = 0
+                candidateMarks(r, c, 2) = 0
+                candidateMarks(r, c, 3) = 0
+                candidateMarks(r, c, 4) = 0
+                candidateMarks(r, c, 5) = 0
+                candidateMarks(r, c, 6) = 0
+                candidateMarks(r, c, 7) = 0
+                candidateMarks(r, c, 8) = 0
+                candidateMarks(r, c, 9) = 0
 
 
             Next c
 
         Next r
 
-		BFc4hBFcWe()
+		RefreshSuDokuApplication()
 
-		GSu8EGSumC = False
+		boardBusy = False
 
     End Sub
 
 
-	Private Sub a7D5Da7DsP()
+	Private Sub ResetUndo()
 
         ' Slots 0 to 2000, so 2001 in all; the snapshot below fills slot 0 and leaves the index at
         ' 1.
-        ReDim lz(2000) ' 2000 plays, then grown as needed
-        fm08Bfm0U5 = 0 ' undo point
+        ReDim undoSteps(2000) ' 2000 plays, then grown as needed
+        undoPosition = 0 ' undo point
 
-        wOp5LwOpTy("", StringDecoder.TextCodec.Decode("QQBMAEwA"))
+        RecordUndo("", StringDecoder.TextCodec.Decode("QQBMAEwA"))
 
 
 	End Sub
 
 
-    Private Sub n2q5En2q4q()
+    Private Sub ConfirmCell()
 
         ' for OK
 
@@ -221,69 +221,69 @@ Partial Public Class frmSuDoku
             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
         End If
 
-        tI74utI7Lk()
+        HideKeypad()
 
         ' The keypad is hidden only when this setting is on; otherwise it stays visible.
-        If xBC9jxBC7H.OkAlwaysClosesKeypad Then
+        If gameFlags.OkAlwaysClosesKeypad Then
             picNewKeypad.Visible = False
         End If
 
-        BFc4hBFcWe()
+        RefreshSuDokuApplication()
 
     End Sub
 
-	Private Sub AiQ5FAiQxB()
+	Private Sub InitKeypadImage()
 
 		' initialize new pic box if it exists
 
-		xB25IxB2We()
+		PaintKeypad()
 		' Drawing must happen before assigning the image, otherwise the box shows the old picture.
-		WEY5GWEYdf()
+		PresentKeypad()
 
 	End Sub
 
 
-	Private Sub WEY5GWEYdf()
+	Private Sub PresentKeypad()
 
 		'--- transfer the newpic image to the newpicbox image:
 
-		picNewKeypad.Image = ykC75ykC4u
+		picNewKeypad.Image = keypadPicture
 
 	End Sub
 
 
-	Private Sub mr()
+	Private Sub RepaintKeypad()
 
-		xB25IxB2We()
-		WEY5GWEYdf()
+		PaintKeypad()
+		PresentKeypad()
 
 	End Sub
 
 
-	Private Sub xB25IxB2We()
+	Private Sub PaintKeypad()
 
 		'--- writes the newpic:
 
 		'--- erase everything in the newpic:
-		If UeL74UeLIn IsNot Nothing Then UeL74UeLIn.Dispose()
-		UeL74UeLIn = Graphics.FromImage(ykC75ykC4u)
+		If keypadGraphics IsNot Nothing Then keypadGraphics.Dispose()
+		keypadGraphics = Graphics.FromImage(keypadPicture)
 		' Drawing the base image over the whole picture erases the previous overlay before header
 		' and moves are redrawn.
-		UeL74UeLIn.DrawImage(INK76INKfr, 0, 0) 'reload bottom image
+		keypadGraphics.DrawImage(keypadBase, 0, 0) 'reload bottom image
 
 		'--- write newpic's header
-		X7f5dX7fRD()
+		MarkKeypadKeys()
 
 		'--- writes all available moves' details into newpic:
-		lXK5MlXKpy()
+		DrawKeypadDetails()
 
 	End Sub
 
-	Private Sub Cfv5JCfvtl()
+	Private Sub FinishGame()
 
 
         ' flag solution was returned
-        xBC9jxBC7H.GameFinishedSuDokuComplete = True
+        gameFlags.GameFinishedSuDokuComplete = True
 
         ' play win sound
         If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
@@ -302,7 +302,7 @@ Partial Public Class frmSuDoku
 	End Sub
 
 
-	Private Sub Vcb5KVcbsf()
+	Private Sub ResetCellFlags()
 
 		'--- inits an entirely new game:
 
@@ -313,7 +313,7 @@ Partial Public Class frmSuDoku
 
 				'--- these flags tell program what can be done:
 
-				NjA7lNjA1A(r, c) = 1
+				givenCells(r, c) = 1
 
 			Next c
 		Next r
@@ -321,11 +321,11 @@ Partial Public Class frmSuDoku
 
 	End Sub
 
-	Private Sub wOp5LwOpTy(ByVal transform As String, ByVal undoType As String)
+	Private Sub RecordUndo(ByVal transform As String, ByVal undoType As String)
 
         ' adds to undo array
 
-        DSs7CDSs8u = True
+        undoInProgress = True
 
         Dim g As Integer
         Dim colors, fixedCells, cells, original As String
@@ -333,7 +333,7 @@ Partial Public Class frmSuDoku
 
         ' The type is written before the Select, so an unrecognized type still tags the slot but
         ' does not advance the index.
-        lz(fm08Bfm0U5).uType = undoType
+        undoSteps(undoPosition).uType = undoType
 
         Dim r, c As Integer
 
@@ -349,63 +349,63 @@ Partial Public Class frmSuDoku
                         ' Row-major order: cell (r, c) lands at 1-based position (r - 1) * 9 + c
                         ' while every value is one digit, e.g. (2, 3) gives 12, and each string is
                         ' 81 characters.
-                        cells += CStr(lx(r, c))
-                        colors += CStr(nNd7hnNdfV(r, c))
-                        original += CStr(B107jB10mD(r, c))
-                        fixedCells += CStr(NjA7lNjA1A(r, c))
+                        cells += CStr(cellValues(r, c))
+                        colors += CStr(cellColours(r, c))
+                        original += CStr(solutionGrid(r, c))
+                        fixedCells += CStr(givenCells(r, c))
 
-                        candidates(1) += CStr(LNM7iLNMLn(r, c, 1))
-                        candidates(2) += CStr(LNM7iLNMLn(r, c, 2))
-                        candidates(3) += CStr(LNM7iLNMLn(r, c, 3))
-                        candidates(4) += CStr(LNM7iLNMLn(r, c, 4))
-                        candidates(5) += CStr(LNM7iLNMLn(r, c, 5))
-                        candidates(6) += CStr(LNM7iLNMLn(r, c, 6))
-                        candidates(7) += CStr(LNM7iLNMLn(r, c, 7))
-                        candidates(8) += CStr(LNM7iLNMLn(r, c, 8))
-                        candidates(9) += CStr(LNM7iLNMLn(r, c, 9))
+                        candidates(1) += CStr(candidateMarks(r, c, 1))
+                        candidates(2) += CStr(candidateMarks(r, c, 2))
+                        candidates(3) += CStr(candidateMarks(r, c, 3))
+                        candidates(4) += CStr(candidateMarks(r, c, 4))
+                        candidates(5) += CStr(candidateMarks(r, c, 5))
+                        candidates(6) += CStr(candidateMarks(r, c, 6))
+                        candidates(7) += CStr(candidateMarks(r, c, 7))
+                        candidates(8) += CStr(candidateMarks(r, c, 8))
+                        candidates(9) += CStr(candidateMarks(r, c, 9))
 
                     Next c
 
                 Next r
 
                 ' add candidate array to undo array
-                lz(fm08Bfm0U5).Work1 = candidates(1)
-                lz(fm08Bfm0U5).Work2 = candidates(2)
-                lz(fm08Bfm0U5).Work3 = candidates(3)
-                lz(fm08Bfm0U5).Work4 = candidates(4)
-                lz(fm08Bfm0U5).Work5 = candidates(5)
-                lz(fm08Bfm0U5).Work6 = candidates(6)
-                lz(fm08Bfm0U5).Work7 = candidates(7)
-                lz(fm08Bfm0U5).Work8 = candidates(8)
-                lz(fm08Bfm0U5).Work9 = candidates(9)
+                undoSteps(undoPosition).Work1 = candidates(1)
+                undoSteps(undoPosition).Work2 = candidates(2)
+                undoSteps(undoPosition).Work3 = candidates(3)
+                undoSteps(undoPosition).Work4 = candidates(4)
+                undoSteps(undoPosition).Work5 = candidates(5)
+                undoSteps(undoPosition).Work6 = candidates(6)
+                undoSteps(undoPosition).Work7 = candidates(7)
+                undoSteps(undoPosition).Work8 = candidates(8)
+                undoSteps(undoPosition).Work9 = candidates(9)
 
 
-                lz(fm08Bfm0U5).Transform = transform
-                lz(fm08Bfm0U5).Cells = cells
-                lz(fm08Bfm0U5).Fixed = fixedCells
-                lz(fm08Bfm0U5).Colors = colors
-                lz(fm08Bfm0U5).Original = original
+                undoSteps(undoPosition).Transform = transform
+                undoSteps(undoPosition).Cells = cells
+                undoSteps(undoPosition).Fixed = fixedCells
+                undoSteps(undoPosition).Colors = colors
+                undoSteps(undoPosition).Original = original
 
                 ' After this the index points to the next free slot, not the one just written.
-                fm08Bfm0U5 += 1
+                undoPosition += 1
 
             Case StringDecoder.TextCodec.Decode("UwBUAEEATgBEAEEAUgBEAA==")
 
                 For r = 1 To 9
                     For c = 1 To 9
 
-                        cells += CStr(lx(r, c))
-                        colors += CStr(nNd7hnNdfV(r, c))
+                        cells += CStr(cellValues(r, c))
+                        colors += CStr(cellColours(r, c))
 
                     Next c
 
                 Next r
 
-                lz(fm08Bfm0U5).Transform = transform
-                lz(fm08Bfm0U5).Cells = cells
-                lz(fm08Bfm0U5).Colors = colors
+                undoSteps(undoPosition).Transform = transform
+                undoSteps(undoPosition).Cells = cells
+                undoSteps(undoPosition).Colors = colors
 
-                fm08Bfm0U5 += 1
+                undoPosition += 1
 
             Case StringDecoder.TextCodec.Decode("QwBBAE4ARABJAEQAQQBUAEUA")
 
@@ -415,7 +415,7 @@ Partial Public Class frmSuDoku
                         ' add current piece's candidates
                         For g = 1 To 9
 
-                            candidates(g) += CStr(LNM7iLNMLn(r, c, g))
+                            candidates(g) += CStr(candidateMarks(r, c, g))
 
                         Next g
 
@@ -424,19 +424,19 @@ Partial Public Class frmSuDoku
                 Next r
 
 
-                lz(fm08Bfm0U5).Work1 = candidates(1)
-                lz(fm08Bfm0U5).Work2 = candidates(2)
-                lz(fm08Bfm0U5).Work3 = candidates(3)
-                lz(fm08Bfm0U5).Work4 = candidates(4)
-                lz(fm08Bfm0U5).Work5 = candidates(5)
-                lz(fm08Bfm0U5).Work6 = candidates(6)
-                lz(fm08Bfm0U5).Work7 = candidates(7)
-                lz(fm08Bfm0U5).Work8 = candidates(8)
-                lz(fm08Bfm0U5).Work9 = candidates(9)
+                undoSteps(undoPosition).Work1 = candidates(1)
+                undoSteps(undoPosition).Work2 = candidates(2)
+                undoSteps(undoPosition).Work3 = candidates(3)
+                undoSteps(undoPosition).Work4 = candidates(4)
+                undoSteps(undoPosition).Work5 = candidates(5)
+                undoSteps(undoPosition).Work6 = candidates(6)
+                undoSteps(undoPosition).Work7 = candidates(7)
+                undoSteps(undoPosition).Work8 = candidates(8)
+                undoSteps(undoPosition).Work9 = candidates(9)
 
-                lz(fm08Bfm0U5).Transform = transform
+                undoSteps(undoPosition).Transform = transform
 
-                fm08Bfm0U5 += 1
+                undoPosition += 1
 
             ' Nothing is stored and the index stays put for an unknown type.
             Case Else
@@ -448,32 +448,32 @@ Partial Public Class frmSuDoku
         End Select
 
         ' This flag is true only while that slot flag is written.
-        JZq7AJZqdw = True
+        writingSlotFlag = True
 
         ' This clears the flag on the next free slot, which the next snapshot will use.
-        If fm08Bfm0U5 > lz.GetUpperBound(0) Then ReDim Preserve lz(fm08Bfm0U5 + 2000)
-        lz(fm08Bfm0U5).BallOfStringFlagSet = False
+        If undoPosition > undoSteps.GetUpperBound(0) Then ReDim Preserve undoSteps(undoPosition + 2000)
+        undoSteps(undoPosition).BallOfStringFlagSet = False
 
-        JZq7AJZqdw = False
+        writingSlotFlag = False
 
         ' This flag stays true for the whole time a snapshot is being built.
-        DSs7CDSs8u = False
+        undoInProgress = False
 
 
     End Sub
 
-	Private Sub lXK5MlXKpy()
+	Private Sub DrawKeypadDetails()
 
 		'--- writes all available moves' details into newpic:
 
-		If xBC9jxBC7H.EditCandidateMode Then
+		If gameFlags.EditCandidateMode Then
 
 			'--- show candidates on grid:
-            ty65Oty6Ht()
+            DrawNotes()
 
 		Else
 
-			mw()
+			DrawNewKeypad()
 
 		End If
 

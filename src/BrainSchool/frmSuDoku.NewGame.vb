@@ -4,17 +4,17 @@ Inherits System.Windows.Forms.Form
 
     #Region " Declarations "
 
-    Dim CGk7ICGkoB As System.Reflection.Assembly ' Used to get the executing assembly
-    Dim EXb7JEXboI As System.IO.Stream ' Used to open internal resources
+    Dim resourceAssembly As System.Reflection.Assembly ' Used to get the executing assembly
+    Dim resourceStream As System.IO.Stream ' Used to open internal resources
     ''' <summary>
     ''' Indexed as (number 1-9, variant 0-6).
     ''' </summary>
-    Dim P0P7aP0PFv As Image(,) ' Image array for cell number images
-    Dim lw As Image(,) ' Image array for the second set of number images
-    Dim loL7cloL1J As Image ' slider area image
-    Dim qKh7dqKh28 As Image ' slider thumb image
+    Dim digitImages As Image(,) ' Image array for cell number images
+    Dim keypadDigitImages As Image(,) ' Image array for the second set of number images
+    Dim sliderImage As Image ' slider area image
+    Dim sliderThumb As Image ' slider thumb image
 
-    Dim RPE7nRPEN6 As Integer ' Loop counter
+    Dim digitIndex As Integer ' Loop counter
     Dim vE58xvE5UJ As Integer
     Dim imm8yimm8Z As String()
     Dim bEq8zbEqKs As String()
@@ -27,14 +27,14 @@ Inherits System.Windows.Forms.Form
     Dim TJY9HTJYiX As Integer
     Dim OLM9IOLMG3 As Boolean
     Dim QkH9LQkHWv As Integer
-    Dim k449Mk44F7 As Integer
+    Dim loopIndex As Integer
     Dim yft9NyftPn As Integer
     Dim cRb9OcRbBh As Integer
     Dim DdT9PDdTUp As Integer
     Dim mh As Integer
     Dim CkC9RCkCBq As Integer
     Dim qwA9SqwA8v As Integer
-    Dim OXv9UOXvma As String(,)
+    Dim cellTexts As String(,)
     Dim s579Ws57oT As Integer
     Dim LGr9XLGrOQ As Integer
     Dim S679YS67rl As Integer(,)
@@ -60,7 +60,7 @@ Inherits System.Windows.Forms.Form
     ' <param name="fileName">The image file</param>
     ' =============================================================================
     ' 
-    Private Sub cxL5qcxLEK(ByVal fileName As String)
+    Private Sub LoadSpriteSheet(ByVal fileName As String)
 
         Dim sourceImage As System.Drawing.Bitmap ' Source image
         Dim col As Integer ' Loop counter 
@@ -72,11 +72,11 @@ Inherits System.Windows.Forms.Form
             sourceImage = New System.Drawing.Bitmap(fileName)
         Catch ex As Exception
             ' if the file is missing, use the embedded image 
-            EXb7JEXboI = CGk7ICGkoB.GetManifestResourceStream( _
+            resourceStream = resourceAssembly.GetManifestResourceStream( _
              StringDecoder.TextCodec.Decode( _
                "QgByAGEAaQBuAFMAYwBoAG8AbwBsAC4ARgBvAHIAZQBnAHIAbwB1AG4AZABOAHUAbQBiAGUAcgBzAEEAcgBpAGEAbAAuAGcAaQBmAA==" _
                ))
-            sourceImage = New System.Drawing.Bitmap(EXb7JEXboI)
+            sourceImage = New System.Drawing.Bitmap(resourceStream)
         End Try
 
         ' When this returns False, nothing is cropped, and the number and slider images keep
@@ -94,28 +94,28 @@ Inherits System.Windows.Forms.Form
         ' Each screen size reads its pictures from its own place on the sheet. In every layout the
         ' pitch is one pixel more than the picture size, which leaves a one-pixel gap between
         ' pictures.
-        If T3r9kT3rtq.QVGA Then ' QVGA Device 
-            If T3r9kT3rtq.Square Then ' Square QVGA version 
+        If screenShape.QVGA Then ' QVGA Device 
+            If screenShape.Square Then ' Square QVGA version 
                 ' Break the image into numbers 
-                For RPE7nRPEN6 = 1 To 9
+                For digitIndex = 1 To 9
                     ' Seven variants (0 to 6) for each number 1 to 9, so both arrays must already
                     ' allow indexes up to (9, 6).
                     For col = 0 To 6
                         ' the 307 below is the start of the shading that follows the number         
-                        P0P7aP0PFv(RPE7nRPEN6, col) = New Bitmap(17, 17)
-                        canvas = Graphics.FromImage(P0P7aP0PFv(RPE7nRPEN6, col))
+                        digitImages(digitIndex, col) = New Bitmap(17, 17)
+                        canvas = Graphics.FromImage(digitImages(digitIndex, col))
                         ' Square QVGA uses 17x17 pictures at an 18-pixel pitch. For example,
                         ' number 3, variant 2 starts at (377 + 36, 307 + 36) = (413, 343).
                         canvas.DrawImage(sourceImage, New Rectangle(0, 0, 17, 17), _
                          New Rectangle(377 + col * 18, _
-                           307 + (RPE7nRPEN6 - 1) * 18, 17, 17), _
+                           307 + (digitIndex - 1) * 18, 17, 17), _
                         GraphicsUnit.Pixel)
                         ' draw the same image into the second array 
-                        lw(RPE7nRPEN6, col) = New Bitmap(17, 17)
-                        canvas = Graphics.FromImage(lw(RPE7nRPEN6, col))
+                        keypadDigitImages(digitIndex, col) = New Bitmap(17, 17)
+                        canvas = Graphics.FromImage(keypadDigitImages(digitIndex, col))
                         canvas.DrawImage(sourceImage, New Rectangle(0, 0, 17, 17), _
                         New Rectangle(377 + col * 18, _
-                           307 + (RPE7nRPEN6 - 1) * 18, 17, 17), _
+                           307 + (digitIndex - 1) * 18, 17, 17), _
                         GraphicsUnit.Pixel)
                     Next
                 Next
@@ -123,16 +123,16 @@ Inherits System.Windows.Forms.Form
                 ' slider images 
                 ' Square QVGA 
 
-                loL7cloL1J = New System.Drawing.Bitmap(53, 5)
-                canvas = Graphics.FromImage(loL7cloL1J)
+                sliderImage = New System.Drawing.Bitmap(53, 5)
+                canvas = Graphics.FromImage(sliderImage)
                 ' The area strip starts 6 rows above the thumb strip at y = 290. Both are 53x5,
                 ' and 26 + 27 = 53.
                 canvas.DrawImage(sourceImage, New Rectangle(0, 0, 53, 5), _
                     New Rectangle(455, 290 - 6, 26 + 27, 5), _
                   GraphicsUnit.Pixel)
 
-                qKh7dqKh28 = New Bitmap(53, 5)
-                canvas = Graphics.FromImage(qKh7dqKh28)
+                sliderThumb = New Bitmap(53, 5)
+                canvas = Graphics.FromImage(sliderThumb)
                 canvas.DrawImage(sourceImage, New Rectangle(0, 0, 53, 5), _
                     New Rectangle(455, 290, 26 + 27, 5), _
                   GraphicsUnit.Pixel)
@@ -140,36 +140,36 @@ Inherits System.Windows.Forms.Form
                 ' QVGA 
 
                 ' Break the image into numbers 
-                For RPE7nRPEN6 = 1 To 9
+                For digitIndex = 1 To 9
                     For col = 0 To 6
-                        P0P7aP0PFv(RPE7nRPEN6, col) = New Bitmap(25, 25)
-                        canvas = Graphics.FromImage(P0P7aP0PFv(RPE7nRPEN6, col))
+                        digitImages(digitIndex, col) = New Bitmap(25, 25)
+                        canvas = Graphics.FromImage(digitImages(digitIndex, col))
                         ' QVGA uses 25x25 pictures at a 26-pixel pitch from y = 1. For example,
                         ' number 2, variant 0 starts at (377, 27).
                         canvas.DrawImage(sourceImage, New Rectangle(0, 0, 25, 25), _
                         New Rectangle(377 + col * 26, _
-                           1 + (RPE7nRPEN6 - 1) * 26, 25, 25), _
+                           1 + (digitIndex - 1) * 26, 25, 25), _
                         GraphicsUnit.Pixel)
                         ' the 307 below is the start of the shading that follows the number
-                        lw(RPE7nRPEN6, col) = New Bitmap(17, 17)
-                        canvas = Graphics.FromImage(lw(RPE7nRPEN6, col))
+                        keypadDigitImages(digitIndex, col) = New Bitmap(17, 17)
+                        canvas = Graphics.FromImage(keypadDigitImages(digitIndex, col))
                         canvas.DrawImage(sourceImage, New Rectangle(0, 0, 17, 17), _
                         New Rectangle(377 + col * 18, _
-                           307 + (RPE7nRPEN6 - 1) * 18, 17, 17), _
+                           307 + (digitIndex - 1) * 18, 17, 17), _
                         GraphicsUnit.Pixel)
                     Next
                 Next
 
                 ' slider images 
                 ' QVGA 
-                loL7cloL1J = New System.Drawing.Bitmap(71, 7)
-                canvas = Graphics.FromImage(loL7cloL1J)
+                sliderImage = New System.Drawing.Bitmap(71, 7)
+                canvas = Graphics.FromImage(sliderImage)
                 ' The area strip covers y = 284 to 290, and the thumb strip starts at y = 292.
                 canvas.DrawImage(sourceImage, New Rectangle(0, 0, 71, 7), _
                     New Rectangle(377, 290 - 6, 71, 7), _
                   GraphicsUnit.Pixel)
-                qKh7dqKh28 = New Bitmap(71, 7)
-                canvas = Graphics.FromImage(qKh7dqKh28)
+                sliderThumb = New Bitmap(71, 7)
+                canvas = Graphics.FromImage(sliderThumb)
                 canvas.DrawImage(sourceImage, New Rectangle(0, 0, 71, 7), _
                     New Rectangle(377, 292, 71, 7), _
                   GraphicsUnit.Pixel)
@@ -178,43 +178,43 @@ Inherits System.Windows.Forms.Form
             ' VGA Device 
 
             ' Break the image into numbers 
-            For RPE7nRPEN6 = 1 To 9
+            For digitIndex = 1 To 9
                 For col = 0 To 6
-                    P0P7aP0PFv(RPE7nRPEN6, col) = New Bitmap(51, 51)
-                    canvas = Graphics.FromImage(P0P7aP0PFv(RPE7nRPEN6, col))
+                    digitImages(digitIndex, col) = New Bitmap(51, 51)
+                    canvas = Graphics.FromImage(digitImages(digitIndex, col))
                     ' VGA uses 51x51 pictures at a 52-pixel pitch from (1, 1). For example, number
                     ' 9, variant 6 starts at (313, 417) and ends at (364, 468).
                     canvas.DrawImage(sourceImage, New Rectangle(0, 0, 51, 51), _
                         New Rectangle(1 + col * 52, _
-                        1 + (RPE7nRPEN6 - 1) * 52, 51, 51), _
+                        1 + (digitIndex - 1) * 52, 51, 51), _
                         GraphicsUnit.Pixel)
                     ' draw the same image into the second array 
-                    lw(RPE7nRPEN6, col) = New Bitmap(51, 51)
-                    canvas = Graphics.FromImage(lw(RPE7nRPEN6, col))
+                    keypadDigitImages(digitIndex, col) = New Bitmap(51, 51)
+                    canvas = Graphics.FromImage(keypadDigitImages(digitIndex, col))
                     canvas.DrawImage(sourceImage, New Rectangle(0, 0, 51, 51), _
                     New Rectangle(1 + col * 52, _
-                       1 + (RPE7nRPEN6 - 1) * 52, 51, 51), _
+                       1 + (digitIndex - 1) * 52, 51, 51), _
                     GraphicsUnit.Pixel)
                 Next
             Next
 
             ' slider images 
             ' VGA 
-            loL7cloL1J = New System.Drawing.Bitmap(116, 12)
-            canvas = Graphics.FromImage(loL7cloL1J)
+            sliderImage = New System.Drawing.Bitmap(116, 12)
+            canvas = Graphics.FromImage(sliderImage)
             ' The slider strips are 116x12, with the area at y = 247 and the thumb 13 rows lower
             ' at y = 260.
             canvas.DrawImage(sourceImage, New Rectangle(0, 0, 116, 12), _
                 New Rectangle(377, 247, 116, 12), _
               GraphicsUnit.Pixel)
-            qKh7dqKh28 = New Bitmap(116, 12)
-            canvas = Graphics.FromImage(qKh7dqKh28)
+            sliderThumb = New Bitmap(116, 12)
+            canvas = Graphics.FromImage(sliderThumb)
             canvas.DrawImage(sourceImage, New Rectangle(0, 0, 116, 12), _
                 New Rectangle(377, 260, 116, 12), _
               GraphicsUnit.Pixel)
         End If
         sourceImage.Dispose()
-        If EXb7JEXboI IsNot Nothing Then EXb7JEXboI.Close()
+        If resourceStream IsNot Nothing Then resourceStream.Close()
     End Sub
 
     ' <summary>
@@ -222,45 +222,45 @@ Inherits System.Windows.Forms.Form
     ' </summary>
     ' =============================================================================
     ' 
-    Private Sub RgO5rRgOvl()
+    Private Sub EraseCell()
 
         If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode( _
           "MQA=") Then Imaging.AppState.LeftSpeaker.playSound( _
             Imaging.AppState.ClickSound)
 
-        If Not xBC9jxBC7H.EditCandidateMode Then
+        If Not gameFlags.EditCandidateMode Then
 
             ' Record the change, so it can be undone 
-            wOp5LwOpTy("", StringDecoder.TextCodec.Decode( _
+            RecordUndo("", StringDecoder.TextCodec.Decode( _
               "UwBUAEEATgBEAEEAUgBEAA=="))
 
-            tI74utI7Lk()
+            HideKeypad()
 
             ' Make the cell blank 
-            lx(GGB7eGGBUw, o7J7fo7Jqy) = 0
-            nNd7hnNdfV(GGB7eGGBUw, o7J7fo7Jqy) = 0
-            BFc4hBFcWe()
+            cellValues(activeRow, activeCol) = 0
+            cellColours(activeRow, activeCol) = 0
+            RefreshSuDokuApplication()
         Else
 
             ' Record the change, so it can be undone 
-            wOp5LwOpTy("", StringDecoder.TextCodec.Decode( _
+            RecordUndo("", StringDecoder.TextCodec.Decode( _
               "QwBBAE4ARABJAEQAQQBUAEUA"))
 
             ' Clear the candidate notes of the cell 
-            LNM7iLNMLn(GGB7eGGBUw, o7J7fo7Jqy, 1) = 0
-            LNM7iLNMLn(GGB7eGGBUw, o7J7fo7Jqy, 2) = 0
-            LNM7iLNMLn(GGB7eGGBUw, o7J7fo7Jqy, 3) = 0
-            LNM7iLNMLn(GGB7eGGBUw, o7J7fo7Jqy, 4) = 0
-            LNM7iLNMLn(GGB7eGGBUw, o7J7fo7Jqy, 5) = 0
-            LNM7iLNMLn(GGB7eGGBUw, o7J7fo7Jqy, 6) = 0
-            LNM7iLNMLn(GGB7eGGBUw, o7J7fo7Jqy, 7) = 0
-            LNM7iLNMLn(GGB7eGGBUw, o7J7fo7Jqy, 8) = 0
-            LNM7iLNMLn(GGB7eGGBUw, o7J7fo7Jqy, 9) = 0
+            candidateMarks(activeRow, activeCol, 1) = 0
+            candidateMarks(activeRow, activeCol, 2) = 0
+            candidateMarks(activeRow, activeCol, 3) = 0
+            candidateMarks(activeRow, activeCol, 4) = 0
+            candidateMarks(activeRow, activeCol, 5) = 0
+            candidateMarks(activeRow, activeCol, 6) = 0
+            candidateMarks(activeRow, activeCol, 7) = 0
+            candidateMarks(activeRow, activeCol, 8) = 0
+            candidateMarks(activeRow, activeCol, 9) = 0
 
-            BFc4hBFcWe()
-            xB25IxB2We()
-            WEY5GWEYdf()
-            waH50waHCQ()
+            RefreshSuDokuApplication()
+            PaintKeypad()
+            PresentKeypad()
+            RefreshSuDokuApplication()
         End If
     End Sub
 
@@ -271,19 +271,19 @@ Inherits System.Windows.Forms.Form
     ' or forwards through our sequence or actions</param>
     ' =============================================================================
     ' 
-    Private Sub uUK5suUKM1(ByVal isForward As Boolean)
+    Private Sub StepUndo(ByVal isForward As Boolean)
 
         ' Position 1 is the floor. Undo only runs from position 2 upward, and at 1 or below it
         ' shows a message and leaves the board alone.
-        If fm08Bfm0U5 > 1 Then
+        If undoPosition > 1 Then
 
             If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode( _
                 "MQA=") Then Imaging.AppState.LeftSpeaker.playSound( _
                     Imaging.AppState.ClickSound)
 
-            ' The position is moved back before lz is read, so the entry restored is the one below
+            ' The position is moved back before undoSteps is read, so the entry restored is the one below
             ' the current position.
-            fm08Bfm0U5 = fm08Bfm0U5 - 1
+            undoPosition = undoPosition - 1
         Else
             ' The property is set before the message box and set again after it, so the first
             ' value only holds while the box is open.
@@ -298,11 +298,11 @@ Inherits System.Windows.Forms.Form
             Exit Sub
         End If
         ' This stays True until the restore and redraw below are done.
-        DSs7CDSs8u = True 'mark that we are moving thru undos for 
+        undoInProgress = True 'mark that we are moving thru undos for 
         'the time being 
 
         Dim row As Integer, col As Integer
-        Dim undoType As String = lz(fm08Bfm0U5).uType
+        Dim undoType As String = undoSteps(undoPosition).uType
         Select Case undoType
             Case StringDecoder.TextCodec.Decode( _
             "QQBMAEwA") ' restore the whole puzzle 
@@ -312,44 +312,44 @@ Inherits System.Windows.Forms.Form
                         ' (row, col) is character col + (row - 1) * 9; for example row 3, col 5
                         ' reads character 23. A string shorter than 81 characters gives Mid an
                         ' empty string, and CInt then fails.
-                        lx(row, col) = _
-                          CInt(Mid(lz(fm08Bfm0U5).Cells, _
+                        cellValues(row, col) = _
+                          CInt(Mid(undoSteps(undoPosition).Cells, _
                            col + ((row - 1) * 9), 1))
-                        nNd7hnNdfV(row, col) = _
-                         CInt(Mid(lz(fm08Bfm0U5).Colors, _
+                        cellColours(row, col) = _
+                         CInt(Mid(undoSteps(undoPosition).Colors, _
                         col + ((row - 1) * 9), 1))
-                        B107jB10mD(row, col) = _
-                          CInt(Mid(lz(fm08Bfm0U5).Original, _
+                        solutionGrid(row, col) = _
+                          CInt(Mid(undoSteps(undoPosition).Original, _
                          col + ((row - 1) * 9), 1))
-                        NjA7lNjA1A(row, col) = _
-                                           CInt(Mid(lz(fm08Bfm0U5).Fixed, _
+                        givenCells(row, col) = _
+                                           CInt(Mid(undoSteps(undoPosition).Fixed, _
                                          col + ((row - 1) * 9), 1))
-                        LNM7iLNMLn(row, col, 1) = _
-                                                                   CInt(Mid(lz(fm08Bfm0U5).Work1, _
+                        candidateMarks(row, col, 1) = _
+                                                                   CInt(Mid(undoSteps(undoPosition).Work1, _
                                          col + ((row - 1) * 9), 1))
-                        LNM7iLNMLn(row, col, 2) = _
-                                                                   CInt(Mid(lz(fm08Bfm0U5).Work2, _
+                        candidateMarks(row, col, 2) = _
+                                                                   CInt(Mid(undoSteps(undoPosition).Work2, _
                                          col + ((row - 1) * 9), 1))
-                        LNM7iLNMLn(row, col, 3) = _
-                                                                   CInt(Mid(lz(fm08Bfm0U5).Work3, _
+                        candidateMarks(row, col, 3) = _
+                                                                   CInt(Mid(undoSteps(undoPosition).Work3, _
                                          col + ((row - 1) * 9), 1))
-                        LNM7iLNMLn(row, col, 4) = _
-                                                                   CInt(Mid(lz(fm08Bfm0U5).Work4, _
+                        candidateMarks(row, col, 4) = _
+                                                                   CInt(Mid(undoSteps(undoPosition).Work4, _
                                          col + ((row - 1) * 9), 1))
-                        LNM7iLNMLn(row, col, 5) = _
-                                                                   CInt(Mid(lz(fm08Bfm0U5).Work5, _
+                        candidateMarks(row, col, 5) = _
+                                                                   CInt(Mid(undoSteps(undoPosition).Work5, _
                                          col + ((row - 1) * 9), 1))
-                        LNM7iLNMLn(row, col, 6) = _
-                                                                   CInt(Mid(lz(fm08Bfm0U5).Work6, _
+                        candidateMarks(row, col, 6) = _
+                                                                   CInt(Mid(undoSteps(undoPosition).Work6, _
                                          col + ((row - 1) * 9), 1))
-                        LNM7iLNMLn(row, col, 7) = _
-                                                                   CInt(Mid(lz(fm08Bfm0U5).Work7, _
+                        candidateMarks(row, col, 7) = _
+                                                                   CInt(Mid(undoSteps(undoPosition).Work7, _
                                          col + ((row - 1) * 9), 1))
-                        LNM7iLNMLn(row, col, 8) = _
-                                                                   CInt(Mid(lz(fm08Bfm0U5).Work8, _
+                        candidateMarks(row, col, 8) = _
+                                                                   CInt(Mid(undoSteps(undoPosition).Work8, _
                                          col + ((row - 1) * 9), 1))
-                        LNM7iLNMLn(row, col, 9) = _
-                                                                   CInt(Mid(lz(fm08Bfm0U5).Work9, _
+                        candidateMarks(row, col, 9) = _
+                                                                   CInt(Mid(undoSteps(undoPosition).Work9, _
                                          col + ((row - 1) * 9), 1))
                     Next
                 Next
@@ -359,11 +359,11 @@ Inherits System.Windows.Forms.Form
             "UwBUAEEATgBEAEEAUgBEAA==") ' restore the cell values and colors 
                 For row = 1 To 9
                     For col = 1 To 9
-                        lx(row, col) = _
-                          CInt(Mid(lz(fm08Bfm0U5).Cells, _
+                        cellValues(row, col) = _
+                          CInt(Mid(undoSteps(undoPosition).Cells, _
                            col + ((row - 1) * 9), 1))
-                        nNd7hnNdfV(row, col) = _
-                         CInt(Mid(lz(fm08Bfm0U5).Colors, _
+                        cellColours(row, col) = _
+                         CInt(Mid(undoSteps(undoPosition).Colors, _
                         col + ((row - 1) * 9), 1))
                     Next
                 Next
@@ -371,32 +371,32 @@ Inherits System.Windows.Forms.Form
             "QwBBAE4ARABJAEQAQQBUAEUA") ' restore the candidate notes 
                 For row = 1 To 9
                     For col = 1 To 9
-                        LNM7iLNMLn(row, col, 1) = _
-                                   CInt(Mid(lz(fm08Bfm0U5).Work1, _
+                        candidateMarks(row, col, 1) = _
+                                   CInt(Mid(undoSteps(undoPosition).Work1, _
                                                      col + ((row - 1) * 9), 1))
-                        LNM7iLNMLn(row, col, 2) = _
-                                                   CInt(Mid(lz(fm08Bfm0U5).Work2, _
+                        candidateMarks(row, col, 2) = _
+                                                   CInt(Mid(undoSteps(undoPosition).Work2, _
                                                                      col + ((row - 1) * 9), 1))
-                        LNM7iLNMLn(row, col, 3) = _
-                                   CInt(Mid(lz(fm08Bfm0U5).Work3, _
+                        candidateMarks(row, col, 3) = _
+                                   CInt(Mid(undoSteps(undoPosition).Work3, _
                                                      col + ((row - 1) * 9), 1))
-                        LNM7iLNMLn(row, col, 4) = _
-                                                   CInt(Mid(lz(fm08Bfm0U5).Work4, _
+                        candidateMarks(row, col, 4) = _
+                                                   CInt(Mid(undoSteps(undoPosition).Work4, _
                                                                      col + ((row - 1) * 9), 1))
-                        LNM7iLNMLn(row, col, 5) = _
-                                   CInt(Mid(lz(fm08Bfm0U5).Work5, _
+                        candidateMarks(row, col, 5) = _
+                                   CInt(Mid(undoSteps(undoPosition).Work5, _
                                                      col + ((row - 1) * 9), 1))
-                        LNM7iLNMLn(row, col, 6) = _
-                                                   CInt(Mid(lz(fm08Bfm0U5).Work6, _
+                        candidateMarks(row, col, 6) = _
+                                                   CInt(Mid(undoSteps(undoPosition).Work6, _
                                                                      col + ((row - 1) * 9), 1))
-                        LNM7iLNMLn(row, col, 7) = _
-                                   CInt(Mid(lz(fm08Bfm0U5).Work7, _
+                        candidateMarks(row, col, 7) = _
+                                   CInt(Mid(undoSteps(undoPosition).Work7, _
                                                      col + ((row - 1) * 9), 1))
-                        LNM7iLNMLn(row, col, 8) = _
-                                                   CInt(Mid(lz(fm08Bfm0U5).Work8, _
+                        candidateMarks(row, col, 8) = _
+                                                   CInt(Mid(undoSteps(undoPosition).Work8, _
                                                                      col + ((row - 1) * 9), 1))
-                        LNM7iLNMLn(row, col, 9) = _
-                                   CInt(Mid(lz(fm08Bfm0U5).Work9, _
+                        candidateMarks(row, col, 9) = _
+                                   CInt(Mid(undoSteps(undoPosition).Work9, _
                                                      col + ((row - 1) * 9), 1))
                     Next
                 Next
@@ -410,27 +410,27 @@ Inherits System.Windows.Forms.Form
         End Select
 
 
-        BFc4hBFcWe()
-        JZq7AJZqdw = True
-        JZq7AJZqdw = False
-        DSs7CDSs8u = False 'mark that we are no longer in undo redo mode
+        RefreshSuDokuApplication()
+        writingSlotFlag = True
+        writingSlotFlag = False
+        undoInProgress = False 'mark that we are no longer in undo redo mode
     End Sub
 
-    Private Sub nc(ByVal sender As Object, ByVal e As EventArgs) Handles mnuUndo.Click
+    Private Sub mnuUndo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuUndo.Click
         timRandom.Enabled = True
-        ' The flag stays set for the redraw and the undo, which stops nd from starting a new game
+        ' The flag stays set for the redraw and the undo, which stops StartNewGame from starting a new game
         ' meanwhile.
-        GSu8EGSumC = True
+        boardBusy = True
         picNewKeypad.Visible = False
-        BFc4hBFcWe()
-        uUK5suUKM1(True)
-        GSu8EGSumC = False
+        RefreshSuDokuApplication()
+        StepUndo(True)
+        boardBusy = False
     End Sub
 
     ' =============================================================================
     ' 
-    Private Sub ZKR5uZKRyQ()
-        etN64etNqA()
+    Private Sub NewGame()
+        RestartAtLevel()
     End Sub
 
     ' <summary>
@@ -439,56 +439,56 @@ Inherits System.Windows.Forms.Form
     ' <param name="level">The selected level</param>
     ' =============================================================================
     ' 
-    Private Sub nd(ByVal level As Integer)
+    Private Sub StartNewGame(ByVal level As Integer)
 
-        a7D5Da7DsP()
+        ResetUndo()
 
-        ' New-game requests are ignored while GSu8EGSumC is set. The undo handler sets it as well,
-        ' so a new game cannot start in the middle of an undo. a7D5Da7DsP above runs even when the
+        ' New-game requests are ignored while boardBusy is set. The undo handler sets it as well,
+        ' so a new game cannot start in the middle of an undo. ResetUndo above runs even when the
         ' request is ignored.
-        If GSu8EGSumC = True Then Exit Sub
+        If boardBusy = True Then Exit Sub
 
-        GSu8EGSumC = True
+        boardBusy = True
 
         ' Store the selected level 
-        xBC9jxBC7H.LevelSelected = level
+        gameFlags.LevelSelected = level
 
         ' Set the current mouse cursor to a wait cursor 
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
-        J7K4wJ7KRd()
+        ClearCellColours()
 
-        PY44xPY4ah()
+        ClearCandidateMarks()
 
         Randomize()
         ' Rnd() is in [0, 1), and CInt rounds to the nearest whole number. This gives 1 to 9,
         ' where 1 and 9 each get half the share of the others. For example, Rnd() = 0.95 gives
         ' 8.6, which becomes 9. The lines below work the same way, giving 1 to 50 and 1 to 5.
-        prc8MprcBj = CInt(1 + Rnd() * 8)
-        POh8NPOhlY = CInt(1 + Rnd() * 8)
-        gNX8OgNXiU = CInt(1 + Rnd() * 49)
-        yWq8PyWq1V = CInt(1 + Rnd() * 4)
+        swapDigitA = CInt(1 + Rnd() * 8)
+        swapDigitB = CInt(1 + Rnd() * 8)
+        drawnPuzzle = CInt(1 + Rnd() * 49)
+        drawnTransform = CInt(1 + Rnd() * 4)
 
-        ' This ReDims OXv9UOXvma and mi, so it must run before ne(), which writes into them.
-        wkA5wwkAGm()
+        ' This ReDims cellTexts and problemCells, so it must run before CopyCellValues(), which writes into them.
+        ResetSolverState()
 
-        OIO6VOIO4t()
+        GeneratePuzzle()
 
-        ne()
+        CopyCellValues()
 
-        JSP5yJSPpy()
+        SolvePuzzle()
 
-        IJc5zIJc5D()
+        MaskPuzzle()
 
-        BFc4hBFcWe()
+        RefreshSuDokuApplication()
 
         ' Turn the mouse cursor back 
         System.Windows.Forms.Cursor.Current = Cursors.Default
 
-        GSu8EGSumC = False
+        boardBusy = False
 
         ' Let the subroutines know we wanted a new game 
-        XdJ7vXdJC5 = True
+        gameAvailable = True
     End Sub
 
     ' <summary>
@@ -496,7 +496,7 @@ Inherits System.Windows.Forms.Form
     ' </summary>
     ' =============================================================================
     ' 
-    Private Sub wkA5wwkAGm()
+    Private Sub ResetSolverState()
 
         vE58xvE5UJ = 0
 
@@ -521,7 +521,7 @@ Inherits System.Windows.Forms.Form
 
         QkH9LQkHWv = 0
 
-        k449Mk44F7 = 0
+        loopIndex = 0
 
         yft9NyftPn = 0
 
@@ -535,9 +535,9 @@ Inherits System.Windows.Forms.Form
 
         qwA9SqwA8v = 0
 
-        ReDim OXv9UOXvma(9, 9)
+        ReDim cellTexts(9, 9)
 
-        ReDim mi(9, 9)
+        ReDim problemCells(9, 9)
 
         s579Ws57oT = 0
 
@@ -571,55 +571,55 @@ Inherits System.Windows.Forms.Form
 
         rCh9erChFa = ""
 
-        ' k449Mk44F7 is reset to 0 above and reused here as the loop counter. It ends at 10.
-        k449Mk44F7 = 1
-        Do Until k449Mk44F7 > 9
-            imm8yimm8Z(k449Mk44F7) = _
+        ' loopIndex is reset to 0 above and reused here as the loop counter. It ends at 10.
+        loopIndex = 1
+        Do Until loopIndex > 9
+            imm8yimm8Z(loopIndex) = _
             StringDecoder.TextCodec.Decode( _
             "MQAyADMANAA1ADYANwA4ADkA")
-            k449Mk44F7 = k449Mk44F7 + 1
+            loopIndex = loopIndex + 1
         Loop
 
-        k449Mk44F7 = 1
-        Do Until k449Mk44F7 > 9
-            bEq8zbEqKs(k449Mk44F7) = _
+        loopIndex = 1
+        Do Until loopIndex > 9
+            bEq8zbEqKs(loopIndex) = _
                 StringDecoder.TextCodec.Decode( _
                 "MQAyADMANAA1ADYANwA4ADkA")
-            k449Mk44F7 = k449Mk44F7 + 1
+            loopIndex = loopIndex + 1
         Loop
 
-        k449Mk44F7 = 1
-        Do Until k449Mk44F7 > 9
-            V6g9AV6g2N(k449Mk44F7) = _
+        loopIndex = 1
+        Do Until loopIndex > 9
+            V6g9AV6g2N(loopIndex) = _
             StringDecoder.TextCodec.Decode( _
             "MQAyADMANAA1ADYANwA4ADkA")
-            k449Mk44F7 = k449Mk44F7 + 1
+            loopIndex = loopIndex + 1
         Loop
 
         TDt9ZTDthV = 0
     End Sub
 
     ' Copy the current cell values into the value arrays 
-    Private Sub ne()
+    Private Sub CopyCellValues()
         Dim col As Integer
         Dim row As Integer
         For row = 1 To 9
             For col = 1 To 9
                 ' Set the current value, which may be zero 
-                Select Case lx(row, col)
+                Select Case cellValues(row, col)
                     ' An empty cell is stored as the string below rather than "0".
                     Case 0
-                        OXv9UOXvma(row, col) = _
+                        cellTexts(row, col) = _
                           StringDecoder.TextCodec.Decode( _
                           "LQA=")
                     Case Else
-                        OXv9UOXvma(row, col) = _
-                           CStr(lx(row, col))
+                        cellTexts(row, col) = _
+                           CStr(cellValues(row, col))
                 End Select
 
                 ' Duplicate the current value in the second array 
-                mi(row, col) = _
-                    OXv9UOXvma(row, col)
+                problemCells(row, col) = _
+                    cellTexts(row, col)
             Next
         Next
     End Sub

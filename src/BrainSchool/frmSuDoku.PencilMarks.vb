@@ -18,9 +18,9 @@ Partial Public Class frmSuDoku
     ''' blank. col and row are 1-based and untyped, hence the CInt conversions.
     ''' </summary>
     Private Sub DrawPencilMarks(ByVal col, ByVal row)
-        ' For example, col 3 with cellSize 30 gives 60 before mv(3) is added.
-        cellLeft = ((col - 1) * cellSize) + mv(CInt(col))
-        cellTop = ((row - 1) * cellSize) + mv(CInt(row))
+        ' For example, col 3 with cellSize 30 gives 60 before BoxGapOffset(3) is added.
+        cellLeft = ((col - 1) * cellSize) + BoxGapOffset(CInt(col))
+        cellTop = ((row - 1) * cellSize) + BoxGapOffset(CInt(row))
         brush.Color = Color.Black
 
         ' All three layouts use the same digit order and differ only in mark size, spacing and
