@@ -30,7 +30,7 @@ Public Class KakuroTests
     End Sub
 
     Private Shared Function WhiteCells(ByVal game As frmKakuro) As List(Of Point)
-        Dim flags As Byte(,) = Field(Of Byte(,))(game, "OIPPGOIPOV")
+        Dim flags As Byte(,) = Field(Of Byte(,))(game, "blockedCells")
         Return Enumerable.Range(0, 81).Select(Function(a) New Point(a Mod 9 + 1, a \ 9 + 1)).Where(Function(p) flags(p.X, p.Y) = 0).ToList()
     End Function
 
@@ -39,8 +39,8 @@ Public Class KakuroTests
         Dim form As frmBrainSchool = MainWindow.Open()
         Assert.True(MainWindow.Launch(form, "StartKakuro", 1, GetType(frmKakuro)))
         Dim game As frmKakuro = frmKakuro.DefInstance
-        Dim solution As Byte(,) = Field(Of Byte(,))(game, "lkEPElkELH")
-        Dim totals As frmKakuro.Tot(,) = Field(Of frmKakuro.Tot(,))(game, "voROUvoRYH")
+        Dim solution As Byte(,) = Field(Of Byte(,))(game, "solutionGrid")
+        Dim totals As frmKakuro.Tot(,) = Field(Of frmKakuro.Tot(,))(game, "clueTotals")
         Dim whites As List(Of Point) = WhiteCells(game)
         Assert.Equal(16, whites.Count)
         Assert.Equal(2 * whites.Sum(Function(p) CInt(solution(p.X, p.Y))), Enumerable.Range(0, 100).Sum(Function(a) totals(a Mod 10, a \ 10).Across + totals(a Mod 10, a \ 10).Down))
@@ -69,11 +69,11 @@ Public Class KakuroTests
         Assert.True(MainWindow.Launch(form, "StartKakuro", 3, GetType(frmKakuro)))
         Dim game As frmKakuro = frmKakuro.DefInstance
         For transform As Integer = 1 To 5
-            GetType(frmKakuro).GetField("lj5Qtlj5lL", Flags).SetValue(game, Run(game, "KakuroPattern", 3, transform * 7))
-            GetType(frmKakuro).GetField("h8tP7h8tgv", Flags).SetValue(game, transform)
+            GetType(frmKakuro).GetField("patternText", Flags).SetValue(game, Run(game, "KakuroPattern", 3, transform * 7))
+            GetType(frmKakuro).GetField("drawnTransform", Flags).SetValue(game, transform)
             Run(game, "LoadPuzzle")
-            Dim solution As Byte(,) = Field(Of Byte(,))(game, "lkEPElkELH")
-            Dim totals As frmKakuro.Tot(,) = Field(Of frmKakuro.Tot(,))(game, "voROUvoRYH")
+            Dim solution As Byte(,) = Field(Of Byte(,))(game, "solutionGrid")
+            Dim totals As frmKakuro.Tot(,) = Field(Of frmKakuro.Tot(,))(game, "clueTotals")
             Dim whites As List(Of Point) = WhiteCells(game)
             Assert.Equal(36, whites.Count)
             Assert.All(whites, Sub(p) Assert.True(p.X >= 4 And p.Y >= 4))
@@ -87,8 +87,8 @@ Public Class KakuroTests
             Next
         Next
         MainWindow.Click(game.picSuDokuGrid, 2 * 53 + 40, 5 * 53 + 10)
-        Assert.StartsWith(Field(Of frmKakuro.Tot(,))(game, "voROUvoRYH")(3, 6).Across & " in 6 cells", game.Text)
-        Field(Of ProgramFlags)(game, "RN3QxRN36n").GameFinishedKakuroComplete = True
+        Assert.StartsWith(Field(Of frmKakuro.Tot(,))(game, "clueTotals")(3, 6).Across & " in 6 cells", game.Text)
+        Field(Of ProgramFlags)(game, "gameFlags").GameFinishedKakuroComplete = True
         Assert.Equal(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), MainWindow.MessageCaption(Sub() MainWindow.Click(game.picSuDokuGrid, 6 * 53 + 26, 6 * 53 + 26)))
         game.Close()
         form.Dispose()

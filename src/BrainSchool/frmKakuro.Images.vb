@@ -2,35 +2,35 @@ Namespace BrainSchool
 Partial Public Class frmKakuro
     Inherits GameForm(Of frmKakuro)
 
-    Private EKkOvEKkNH(,) As Image
-    Private VmNQJVmNUf As Image
+    Private keypadDigitImages(,) As Image
+    Private gridBackground As Image
     Private GqaOZGqaVr As Image
     Private cboOYcboiN As Image
-    Private lgIOxlgIrm As Image
+    Private redMarks As Image
 
-    Private fi As Image
-    Private KirO7KirD9 As Image
+    Private boardImage As Image
+    Private modeMark As Image
 
-    Private BKmQKBKmcM As Graphics
+    Private backgroundGraphics As Graphics
 
-    Private vPPOhvPPYG As System.IO.Stream
-    Private cr9Ogcr9Ov As System.Reflection.Assembly
+    Private resourceStream As System.IO.Stream
+    Private resourceAssembly As System.Reflection.Assembly
 
-    Private r0iO0r0igG As SolidBrush
-    Private WSbOaWSbPB As SolidBrush
-    Private ocvO9ocvbh As SolidBrush
-    Private q9wPlq9wXG As Pen
-    Private NtpPmNtpDI As Pen
-    Private yNRPnyNRBa As Pen
-    Private r2SPor2SMu As Pen
+    Private shade5Brush As SolidBrush
+    Private whiteBrush As SolidBrush
+    Private shade2Brush As SolidBrush
+    Private shade4Pen As Pen
+    Private shade3Pen As Pen
+    Private shade2Pen As Pen
+    Private shade1Pen As Pen
 
-    Private h8gPth8g83 As Color
-    Private F2ePvF2eao As Color
-    Private rjJPwrjJBX As Color
-    Private x7SPxx7Smn As Color
-    Private NMDQANMDhf As Color
+    Private shade1 As Color
+    Private shade2 As Color
+    Private shade3 As Color
+    Private shade4 As Color
+    Private shade5 As Color
 
-    Private nD0PInD0j1 As Integer
+    Private digitIndex As Integer
 
     Private Sub LoadBackgroundImages(ByVal d As String)
 
@@ -46,19 +46,19 @@ Partial Public Class frmKakuro
         Try
             imgc = New Bitmap(d)
         Catch ex As Exception
-            vPPOhvPPYG = cr9Ogcr9Ov.GetManifestResourceStream( _
+            resourceStream = resourceAssembly.GetManifestResourceStream( _
             StringDecoder.TextCodec.Decode("QgByAGEAaQBuAFMAYwBoAG8AbwBsAC4AQgBhAGMAawBnAHIAbwB1AG4AZABTAGgAYQBkAGUAcwBPAGYAQgBsAHUAZQAuAGcAaQBmAA=="))
-            imgc = New Bitmap(vPPOhvPPYG)
+            imgc = New Bitmap(resourceStream)
         End Try
 
         ' There are three layouts: QVGA square (167 px board, 19 px tiles), QVGA non-square (237
         ' px board, 27 px tiles) and full size (480 px board, 53 px tiles). The source rectangles
         ' are fixed sheet coordinates, so a replacement sheet must keep this exact arrangement.
-        If ViBQyViBCP.QVGA Then
+        If screenShape.QVGA Then
 
-            If ViBQyViBCP.Square Then
-                fi = New Bitmap(167, 167)
-                g = Graphics.FromImage(fi)
+            If screenShape.Square Then
+                boardImage = New Bitmap(167, 167)
+                g = Graphics.FromImage(boardImage)
                 g.DrawImage(imgc, New Rectangle(0, 0, 167, 167), New Rectangle(490, 247, 167, 167), GraphicsUnit.Pixel)
 
                 GqaOZGqaVr = New Bitmap(19, 19)
@@ -70,8 +70,8 @@ Partial Public Class frmKakuro
                 g.DrawImage(imgc, New Rectangle(0, 0, 19, 19), New Rectangle(657, 519, 19, 19), GraphicsUnit.Pixel)
 
             Else
-                fi = New Bitmap(237, 237)
-                g = Graphics.FromImage(fi)
+                boardImage = New Bitmap(237, 237)
+                g = Graphics.FromImage(boardImage)
                 g.DrawImage(imgc, New Rectangle(0, 0, 237, 237), New Rectangle(490, 0, 237, 237), GraphicsUnit.Pixel)
 
                 GqaOZGqaVr = New Bitmap(27, 27)
@@ -85,8 +85,8 @@ Partial Public Class frmKakuro
             End If
 
         Else
-            fi = New Bitmap(480, 480)
-            g = Graphics.FromImage(fi)
+            boardImage = New Bitmap(480, 480)
+            g = Graphics.FromImage(boardImage)
             g.DrawImage(imgc, New Rectangle(0, 0, 480, 480), New Rectangle(0, 0, 480, 480), GraphicsUnit.Pixel)
 
             GqaOZGqaVr = New Bitmap(53, 53)
@@ -98,7 +98,7 @@ Partial Public Class frmKakuro
             g.DrawImage(imgc, New Rectangle(0, 0, 53, 53), New Rectangle(602, 490, 53, 53), GraphicsUnit.Pixel)
         End If
         imgc.Dispose()
-        If vPPOhvPPYG IsNot Nothing Then vPPOhvPPYG.Close()
+        If resourceStream IsNot Nothing Then resourceStream.Close()
 
         'pre-draw the main background to enable faster repainting during game
         If qoyNIqoym5() = False Then Exit Sub
@@ -106,109 +106,109 @@ Partial Public Class frmKakuro
         ' Each group of colour fields is read straight after its SetPenColors call. Moving a line
         ' across the calls changes which set a pen or brush receives.
         SetPenColors(0)
-        r2SPor2SMu.Color = h8gPth8g83
-        yNRPnyNRBa.Color = F2ePvF2eao
-        NtpPmNtpDI.Color = rjJPwrjJBX
-        q9wPlq9wXG.Color = x7SPxx7Smn
-        ocvO9ocvbh.Color = F2ePvF2eao
+        shade1Pen.Color = shade1
+        shade2Pen.Color = shade2
+        shade3Pen.Color = shade3
+        shade4Pen.Color = shade4
+        shade2Brush.Color = shade2
 
         SetPenColors(10)
-        r0iO0r0igG.Color = NMDQANMDhf
-        WSbOaWSbPB.Color = Color.White
+        shade5Brush.Color = shade5
+        whiteBrush.Color = Color.White
 
         ' The fill covers 240 or 480 px, but in QVGA the board image is only 167 or 237 px. The
         ' uncovered right and bottom area keeps the fill colour.
-        BKmQKBKmcM = Graphics.FromImage(VmNQJVmNUf)
-        If ViBQyViBCP.QVGA Then
-            BKmQKBKmcM.FillRectangle(Imaging.AppState.WhiteBrush, 0, 0, 240, 240)
+        backgroundGraphics = Graphics.FromImage(gridBackground)
+        If screenShape.QVGA Then
+            backgroundGraphics.FillRectangle(Imaging.AppState.WhiteBrush, 0, 0, 240, 240)
         Else
-            BKmQKBKmcM.FillRectangle(Imaging.AppState.WhiteBrush, 0, 0, 480, 480)
+            backgroundGraphics.FillRectangle(Imaging.AppState.WhiteBrush, 0, 0, 480, 480)
         End If
 
-        BKmQKBKmcM.DrawImage(fi, 0, 0)
+        backgroundGraphics.DrawImage(boardImage, 0, 0)
 
     End Sub
 
     ''' <summary>
     ''' In candidate mode only the candidate image is drawn, and its x offset depends on the layout.
-    ''' Otherwise a rectangle marks row fb, which must be 1 to 6; any other value draws nothing.
+    ''' Otherwise a rectangle marks row chosenColour, which must be 1 to 6; any other value draws nothing.
     ''' </summary>
     Private Sub DrawSelectionMarker()
-        If RN3QxRN36n.EditCandidateMode Then
-            If ViBQyViBCP.QVGA Then
-                If ViBQyViBCP.Square Then
-                    hlvOshlvWV.DrawImage(KirO7KirD9, 42, 0)
+        If gameFlags.EditCandidateMode Then
+            If screenShape.QVGA Then
+                If screenShape.Square Then
+                    keypadGraphics.DrawImage(modeMark, 42, 0)
                 Else
-                    hlvOshlvWV.DrawImage(KirO7KirD9, 60, 0)
+                    keypadGraphics.DrawImage(modeMark, 60, 0)
                 End If
             Else
-                hlvOshlvWV.DrawImage(KirO7KirD9, 120, 0)
+                keypadGraphics.DrawImage(modeMark, 120, 0)
             End If
             Exit Sub
         End If
 
-        ' Row pitch is 7, 10 or 20 px per layout. For example, fb = 3 in full size gives y = 2 +
+        ' Row pitch is 7, 10 or 20 px per layout. For example, chosenColour = 3 in full size gives y = 2 +
         ' (3 - 1) * 20 = 42.
-        Select Case fb
+        Select Case chosenColour
             Case 1
-                If ViBQyViBCP.QVGA Then
-                    If ViBQyViBCP.Square Then
-                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 43, 1, 10, 5)
+                If screenShape.QVGA Then
+                    If screenShape.Square Then
+                        keypadGraphics.DrawRectangle(Imaging.AppState.RedPen, 43, 1, 10, 5)
                     Else
-                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 61, 1, 16, 8)
+                        keypadGraphics.DrawRectangle(Imaging.AppState.RedPen, 61, 1, 16, 8)
                     End If
                 Else
-                    hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 122, 2, 32, 17)
+                    keypadGraphics.DrawRectangle(Imaging.AppState.RedPen, 122, 2, 32, 17)
                 End If
             Case 2
-                If ViBQyViBCP.QVGA Then
-                    If ViBQyViBCP.Square Then
-                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 43, 8, 10, 5)
+                If screenShape.QVGA Then
+                    If screenShape.Square Then
+                        keypadGraphics.DrawRectangle(Imaging.AppState.RedPen, 43, 8, 10, 5)
                     Else
-                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 61, 11, 16, 8)
+                        keypadGraphics.DrawRectangle(Imaging.AppState.RedPen, 61, 11, 16, 8)
                     End If
                 Else
-                    hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 122, 22, 32, 17)
+                    keypadGraphics.DrawRectangle(Imaging.AppState.RedPen, 122, 22, 32, 17)
                 End If
             Case 3
-                If ViBQyViBCP.QVGA Then
-                    If ViBQyViBCP.Square Then
-                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 43, 15, 10, 5)
+                If screenShape.QVGA Then
+                    If screenShape.Square Then
+                        keypadGraphics.DrawRectangle(Imaging.AppState.RedPen, 43, 15, 10, 5)
                     Else
-                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 61, 21, 16, 8)
+                        keypadGraphics.DrawRectangle(Imaging.AppState.RedPen, 61, 21, 16, 8)
                     End If
                 Else
-                    hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 122, 42, 32, 17)
+                    keypadGraphics.DrawRectangle(Imaging.AppState.RedPen, 122, 42, 32, 17)
                 End If
             Case 4
-                If ViBQyViBCP.QVGA Then
-                    If ViBQyViBCP.Square Then
-                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 43, 22, 10, 5)
+                If screenShape.QVGA Then
+                    If screenShape.Square Then
+                        keypadGraphics.DrawRectangle(Imaging.AppState.RedPen, 43, 22, 10, 5)
                     Else
-                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 61, 31, 16, 8)
+                        keypadGraphics.DrawRectangle(Imaging.AppState.RedPen, 61, 31, 16, 8)
                     End If
                 Else
-                    hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 122, 62, 32, 17)
+                    keypadGraphics.DrawRectangle(Imaging.AppState.RedPen, 122, 62, 32, 17)
                 End If
             Case 5
-                If ViBQyViBCP.QVGA Then
-                    If ViBQyViBCP.Square Then
-                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 43, 29, 10, 5)
+                If screenShape.QVGA Then
+                    If screenShape.Square Then
+                        keypadGraphics.DrawRectangle(Imaging.AppState.RedPen, 43, 29, 10, 5)
                     Else
-                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 61, 41, 16, 8)
+                        keypadGraphics.DrawRectangle(Imaging.AppState.RedPen, 61, 41, 16, 8)
                     End If
                 Else
-                    hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 122, 82, 32, 17)
+                    keypadGraphics.DrawRectangle(Imaging.AppState.RedPen, 122, 82, 32, 17)
                 End If
             Case 6
-                If ViBQyViBCP.QVGA Then
-                    If ViBQyViBCP.Square Then
-                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 43, 36, 10, 5)
+                If screenShape.QVGA Then
+                    If screenShape.Square Then
+                        keypadGraphics.DrawRectangle(Imaging.AppState.RedPen, 43, 36, 10, 5)
                     Else
-                        hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 61, 51, 16, 8)
+                        keypadGraphics.DrawRectangle(Imaging.AppState.RedPen, 61, 51, 16, 8)
                     End If
                 Else
-                    hlvOshlvWV.DrawRectangle(Imaging.AppState.RedPen, 122, 102, 32, 17)
+                    keypadGraphics.DrawRectangle(Imaging.AppState.RedPen, 122, 102, 32, 17)
                 End If
         End Select
 
@@ -230,153 +230,153 @@ Partial Public Class frmKakuro
         Try
             imgc = New Bitmap(d)
         Catch ex As Exception
-            vPPOhvPPYG = cr9Ogcr9Ov.GetManifestResourceStream( _
+            resourceStream = resourceAssembly.GetManifestResourceStream( _
             StringDecoder.TextCodec.Decode("QgByAGEAaQBuAFMAYwBoAG8AbwBsAC4ARgBvAHIAZQBnAHIAbwB1AG4AZABOAHUAbQBiAGUAcgBzAEEAcgBpAGEAbAAuAGcAaQBmAA=="))
-            imgc = New Bitmap(vPPOhvPPYG)
+            imgc = New Bitmap(resourceStream)
         End Try
 
         ' Pixel (1,1) of the sheet is used as both the low and high key, so only that exact colour
-        ' becomes transparent when drawing with ex. The key is set even if the check below exits
+        ' becomes transparent when drawing with transparentKey. The key is set even if the check below exits
         ' early.
-        ex = New System.Drawing.Imaging.ImageAttributes
-        ex.SetColorKey(imgc.GetPixel(1, 1), imgc.GetPixel(1, 1))
+        transparentKey = New System.Drawing.Imaging.ImageAttributes
+        transparentKey.SetColorKey(imgc.GetPixel(1, 1), imgc.GetPixel(1, 1))
 
 
         If qoyNIqoym5() = False Then Exit Sub
 
-        If ViBQyViBCP.QVGA Then
-            If ViBQyViBCP.Square Then
+        If screenShape.QVGA Then
+            If screenShape.Square Then
 
                 ' The loop counter is a field, so it is left at 10 after the loops. Both tile
                 ' arrays must allow indices up to (9, 6).
-                For nD0PInD0j1 = 1 To 9
+                For digitIndex = 1 To 9
                     For Xxa = 0 To 6
 
                         ' Tiles are 17 px on an 18 px stride, which skips a 1 px grid line. For
                         ' example, digit 3, column 2 is taken from x = 377 + 2 * 18 = 413, y = 307
                         ' + 2 * 18 = 343.
-                        UuBPCUuBPY(nD0PInD0j1, Xxa) = New Bitmap(17, 17)
-                        g = Graphics.FromImage(UuBPCUuBPY(nD0PInD0j1, Xxa))
+                        digitImages(digitIndex, Xxa) = New Bitmap(17, 17)
+                        g = Graphics.FromImage(digitImages(digitIndex, Xxa))
                         g.DrawImage(imgc, New Rectangle(0, 0, 17, 17), _
-                         New Rectangle(377 + Xxa * 18, 307 + (nD0PInD0j1 - 1) * 18, 17, 17), GraphicsUnit.Pixel)
+                         New Rectangle(377 + Xxa * 18, 307 + (digitIndex - 1) * 18, 17, 17), GraphicsUnit.Pixel)
 
                         ' In the square layout both arrays receive identical crops.
-                        EKkOvEKkNH(nD0PInD0j1, Xxa) = New Bitmap(17, 17)
-                        g = Graphics.FromImage(EKkOvEKkNH(nD0PInD0j1, Xxa))
+                        keypadDigitImages(digitIndex, Xxa) = New Bitmap(17, 17)
+                        g = Graphics.FromImage(keypadDigitImages(digitIndex, Xxa))
                         g.DrawImage(imgc, New Rectangle(0, 0, 17, 17), _
-                         New Rectangle(377 + Xxa * 18, 307 + (nD0PInD0j1 - 1) * 18, 17, 17), GraphicsUnit.Pixel)
+                         New Rectangle(377 + Xxa * 18, 307 + (digitIndex - 1) * 18, 17, 17), GraphicsUnit.Pixel)
 
                     Next
                 Next
 
-                vipOwvipuf = New Bitmap(53, 5)
-                g = Graphics.FromImage(vipOwvipuf)
+                blueMarks = New Bitmap(53, 5)
+                g = Graphics.FromImage(blueMarks)
                 g.DrawImage(imgc, New Rectangle(0, 0, 53, 5), New Rectangle(455, 284, 53, 5), GraphicsUnit.Pixel)
 
-                lgIOxlgIrm = New Bitmap(53, 5)
-                g = Graphics.FromImage(lgIOxlgIrm)
+                redMarks = New Bitmap(53, 5)
+                g = Graphics.FromImage(redMarks)
                 g.DrawImage(imgc, New Rectangle(0, 0, 53, 5), New Rectangle(455, 290, 53, 5), GraphicsUnit.Pixel)
 
             Else '"PocketPC (240*320)"
 
-                For nD0PInD0j1 = 1 To 9
+                For digitIndex = 1 To 9
                     For Xxa = 0 To 6
 
                         ' Here the first array gets 25 px tiles on a 26 px stride, while the
                         ' second array keeps the 17 px tiles from the small grid.
-                        UuBPCUuBPY(nD0PInD0j1, Xxa) = New Bitmap(25, 25)
-                        g = Graphics.FromImage(UuBPCUuBPY(nD0PInD0j1, Xxa))
+                        digitImages(digitIndex, Xxa) = New Bitmap(25, 25)
+                        g = Graphics.FromImage(digitImages(digitIndex, Xxa))
                         g.DrawImage(imgc, New Rectangle(0, 0, 25, 25), _
-                         New Rectangle(377 + Xxa * 26, 1 + (nD0PInD0j1 - 1) * 26, 25, 25), GraphicsUnit.Pixel)
+                         New Rectangle(377 + Xxa * 26, 1 + (digitIndex - 1) * 26, 25, 25), GraphicsUnit.Pixel)
 
-                        EKkOvEKkNH(nD0PInD0j1, Xxa) = New Bitmap(17, 17)
-                        g = Graphics.FromImage(EKkOvEKkNH(nD0PInD0j1, Xxa))
+                        keypadDigitImages(digitIndex, Xxa) = New Bitmap(17, 17)
+                        g = Graphics.FromImage(keypadDigitImages(digitIndex, Xxa))
                         g.DrawImage(imgc, New Rectangle(0, 0, 17, 17), _
-                         New Rectangle(377 + Xxa * 18, 307 + (nD0PInD0j1 - 1) * 18, 17, 17), GraphicsUnit.Pixel)
+                         New Rectangle(377 + Xxa * 18, 307 + (digitIndex - 1) * 18, 17, 17), GraphicsUnit.Pixel)
 
                     Next
                 Next
 
-                vipOwvipuf = New Bitmap(71, 7)
-                g = Graphics.FromImage(vipOwvipuf)
+                blueMarks = New Bitmap(71, 7)
+                g = Graphics.FromImage(blueMarks)
                 g.DrawImage(imgc, New Rectangle(0, 0, 71, 7), New Rectangle(377, 284, 71, 7), GraphicsUnit.Pixel)
 
-                lgIOxlgIrm = New Bitmap(71, 7)
-                g = Graphics.FromImage(lgIOxlgIrm)
+                redMarks = New Bitmap(71, 7)
+                g = Graphics.FromImage(redMarks)
                 g.DrawImage(imgc, New Rectangle(0, 0, 71, 7), New Rectangle(377, 292, 71, 7), GraphicsUnit.Pixel)
 
             End If
         Else
 
-            For nD0PInD0j1 = 1 To 9
+            For digitIndex = 1 To 9
                 For Xxa = 0 To 6
 
                     ' At full size both arrays use the 51 px grid on a 52 px stride starting at
                     ' (1,1). For example, digit 9, column 6 comes from (313, 417).
-                    UuBPCUuBPY(nD0PInD0j1, Xxa) = New Bitmap(51, 51)
-                    g = Graphics.FromImage(UuBPCUuBPY(nD0PInD0j1, Xxa))
+                    digitImages(digitIndex, Xxa) = New Bitmap(51, 51)
+                    g = Graphics.FromImage(digitImages(digitIndex, Xxa))
                     g.DrawImage(imgc, New Rectangle(0, 0, 51, 51), _
-                     New Rectangle(1 + Xxa * 52, 1 + (nD0PInD0j1 - 1) * 52, 51, 51), GraphicsUnit.Pixel)
+                     New Rectangle(1 + Xxa * 52, 1 + (digitIndex - 1) * 52, 51, 51), GraphicsUnit.Pixel)
 
-                    EKkOvEKkNH(nD0PInD0j1, Xxa) = New Bitmap(51, 51)
-                    g = Graphics.FromImage(EKkOvEKkNH(nD0PInD0j1, Xxa))
+                    keypadDigitImages(digitIndex, Xxa) = New Bitmap(51, 51)
+                    g = Graphics.FromImage(keypadDigitImages(digitIndex, Xxa))
                     g.DrawImage(imgc, New Rectangle(0, 0, 51, 51), _
-                     New Rectangle(1 + Xxa * 52, 1 + (nD0PInD0j1 - 1) * 52, 51, 51), GraphicsUnit.Pixel)
+                     New Rectangle(1 + Xxa * 52, 1 + (digitIndex - 1) * 52, 51, 51), GraphicsUnit.Pixel)
 
                 Next
             Next
 
-            vipOwvipuf = New Bitmap(116, 12)
-            g = Graphics.FromImage(vipOwvipuf)
+            blueMarks = New Bitmap(116, 12)
+            g = Graphics.FromImage(blueMarks)
             g.DrawImage(imgc, New Rectangle(0, 0, 116, 12), New Rectangle(377, 247, 116, 12), GraphicsUnit.Pixel)
 
 
-            lgIOxlgIrm = New Bitmap(116, 12)
-            g = Graphics.FromImage(lgIOxlgIrm)
+            redMarks = New Bitmap(116, 12)
+            g = Graphics.FromImage(redMarks)
             g.DrawImage(imgc, New Rectangle(0, 0, 116, 12), New Rectangle(377, 260, 116, 12), GraphicsUnit.Pixel)
 
         End If
         imgc.Dispose()
-        If vPPOhvPPYG IsNot Nothing Then vPPOhvPPYG.Close()
+        If resourceStream IsNot Nothing Then resourceStream.Close()
 
     End Sub
 
     ''' <summary>
-    ''' The cell is addressed as (jDdOyjDdXP, LeZOzLeZ3K), first index then second. Swapping them
+    ''' The cell is addressed as (activeCol, activeRow), first index then second. Swapping them
     ''' clears a different cell.
     ''' </summary>
     Private Sub ClearSelectedCell()
 
-        If RN3QxRN36n.EditCandidateMode = False Then
-            AG5MuAG5kV("", _
+        If gameFlags.EditCandidateMode = False Then
+            RecordUndo("", _
              StringDecoder.TextCodec.Decode("UwBUAEEATgBEAEEAUgBEAA=="))
-            ' fn runs before the answer entries are zeroed.
-            fn()
+            ' HideKeypad runs before the answer entries are zeroed.
+            HideKeypad()
             ' In answer mode both the answer value and its companion byte array entry are reset to
             ' 0.
-            Jb0PFJb0Au(jDdOyjDdXP, LeZOzLeZ3K) = 0
-            wVGPBwVGSJ(jDdOyjDdXP, LeZOzLeZ3K) = 0
-            lQPM6lQPWG()
+            cellValues(activeCol, activeRow) = 0
+            cellColours(activeCol, activeRow) = 0
+            RedrawBoard()
         Else
-            AG5MuAG5kV("", _
+            RecordUndo("", _
              StringDecoder.TextCodec.Decode("QwBBAE4ARABJAEQAQQBUAEUA"))
             'Erase User Candidates
-            mrNPDmrNBA(jDdOyjDdXP, LeZOzLeZ3K, 1) = 0
+            candidateMarks(activeCol, activeRow, 1) = 0
             ' Candidate slots 1 to 9 are cleared, and slot 0 is never touched here.
-            mrNPDmrNBA(jDdOyjDdXP, LeZOzLeZ3K, 2) = 0
-            mrNPDmrNBA(jDdOyjDdXP, LeZOzLeZ3K, 3) = 0
-            mrNPDmrNBA(jDdOyjDdXP, LeZOzLeZ3K, 4) = 0
-            mrNPDmrNBA(jDdOyjDdXP, LeZOzLeZ3K, 5) = 0
-            mrNPDmrNBA(jDdOyjDdXP, LeZOzLeZ3K, 6) = 0
-            mrNPDmrNBA(jDdOyjDdXP, LeZOzLeZ3K, 7) = 0
-            mrNPDmrNBA(jDdOyjDdXP, LeZOzLeZ3K, 8) = 0
-            mrNPDmrNBA(jDdOyjDdXP, LeZOzLeZ3K, 9) = 0
-            ' In candidate mode lQPM6lQPWG is followed by three further calls, while answer mode
-            ' calls only lQPM6lQPWG.
-            lQPM6lQPWG()
-            fq()
-            e7CMpe7CJv()
-            fw()
+            candidateMarks(activeCol, activeRow, 2) = 0
+            candidateMarks(activeCol, activeRow, 3) = 0
+            candidateMarks(activeCol, activeRow, 4) = 0
+            candidateMarks(activeCol, activeRow, 5) = 0
+            candidateMarks(activeCol, activeRow, 6) = 0
+            candidateMarks(activeCol, activeRow, 7) = 0
+            candidateMarks(activeCol, activeRow, 8) = 0
+            candidateMarks(activeCol, activeRow, 9) = 0
+            ' In candidate mode RedrawBoard is followed by three further calls, while answer mode
+            ' calls only RedrawBoard.
+            RedrawBoard()
+            PaintKeypad()
+            PresentKeypad()
+            RefreshKeypad()
 
         End If
 

@@ -41,29 +41,29 @@ Partial Public Class frmKakuro
     ''' main window passes in.
     ''' </summary>
     Private Sub frmKakuro_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        VLENmVLEA3()
-        r0iO0r0igG = New SolidBrush(Color.White) : WSbOaWSbPB = New SolidBrush(Color.White) : ocvO9ocvbh = New SolidBrush(Color.White)
-        q9wPlq9wXG = New Pen(Color.Black) : NtpPmNtpDI = New Pen(Color.Black) : yNRPnyNRBa = New Pen(Color.Black) : r2SPor2SMu = New Pen(Color.Black)
-        Of1OfOf1wB = New SolidBrush(Color.LightSteelBlue)
-        m_Brush = Of1OfOf1wB
-        E7NPiE7NhK = New Pen(Color.Red)
-        cr9Ogcr9Ov = Reflection.Assembly.GetExecutingAssembly()
-        RN3QxRN36n = New ProgramFlags With {.KeypadIsDraggable = True, .KeypadIsSticky = True, .AutohideKeypad = True}
-        ViBQyViBCP = New Orient
-        m_Orientation = ViBQyViBCP
+        SizeBoard()
+        shade5Brush = New SolidBrush(Color.White) : whiteBrush = New SolidBrush(Color.White) : shade2Brush = New SolidBrush(Color.White)
+        shade4Pen = New Pen(Color.Black) : shade3Pen = New Pen(Color.Black) : shade2Pen = New Pen(Color.Black) : shade1Pen = New Pen(Color.Black)
+        noteBrush = New SolidBrush(Color.LightSteelBlue)
+        m_Brush = noteBrush
+        selectionPen = New Pen(Color.Red)
+        resourceAssembly = Reflection.Assembly.GetExecutingAssembly()
+        gameFlags = New ProgramFlags With {.KeypadIsDraggable = True, .KeypadIsSticky = True, .AutohideKeypad = True}
+        screenShape = New Orient
+        m_Orientation = screenShape
         AddHandler LocationChanged, AddressOf frmSudoku_LocationChanged
         SetLayout()
         Randomize()
         timRandom_Tick(Nothing, EventArgs.Empty)
         LoadPuzzle()
         _started = Now
-        jaRMqjaRbZ()
+        RefreshKeypad()
     End Sub
 
     Private Sub frmKakuro_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Resize
-        If ViBQyViBCP Is Nothing Then Exit Sub
+        If screenShape Is Nothing Then Exit Sub
         SetLayout()
-        jaRMqjaRbZ()
+        RefreshKeypad()
     End Sub
 
     ''' <summary>
@@ -71,39 +71,39 @@ Partial Public Class frmKakuro
     ''' follow. The sheets are missing art: blank pictures stand in until they are cut.
     ''' </summary>
     Private Sub SetLayout()
-        ViBQyViBCP.QVGA = ClientSize.Width < 480
-        ViBQyViBCP.Square = ViBQyViBCP.QVGA And ClientSize.Height < 300
-        j7MQUj7MFe = If(ViBQyViBCP.Square, 18, If(ViBQyViBCP.QVGA, 26, 53))
-        m_Staffhight = j7MQUj7MFe
-        Dim side As Integer = 9 * j7MQUj7MFe + 4
-        Dim keypad As Integer = If(ViBQyViBCP.Square, 54, If(ViBQyViBCP.QVGA, 80, 160))
+        screenShape.QVGA = ClientSize.Width < 480
+        screenShape.Square = screenShape.QVGA And ClientSize.Height < 300
+        gridCellSize = If(screenShape.Square, 18, If(screenShape.QVGA, 26, 53))
+        m_Staffhight = gridCellSize
+        Dim side As Integer = 9 * gridCellSize + 4
+        Dim keypad As Integer = If(screenShape.Square, 54, If(screenShape.QVGA, 80, 160))
         picSuDokuGrid.Size = New Size(side, side)
         picNewKeypad.Size = New Size(keypad, keypad)
-        dm9QMdm9PI = New Bitmap(side, side)
-        xPHQLxPHoD = Graphics.FromImage(dm9QMdm9PI)
-        m_Graphics = xPHQLxPHoD
-        VmNQJVmNUf = New Bitmap(side, side)
-        Using background As Graphics = Graphics.FromImage(VmNQJVmNUf)
+        gridBuffer = New Bitmap(side, side)
+        gridGraphics = Graphics.FromImage(gridBuffer)
+        m_Graphics = gridGraphics
+        gridBackground = New Bitmap(side, side)
+        Using background As Graphics = Graphics.FromImage(gridBackground)
             background.Clear(Color.White)
         End Using
         keypadImage = New Bitmap(keypad, keypad)
-        hlvOshlvWV = Graphics.FromImage(keypadImage)
-        NxdOjNxdpg = New Bitmap(keypad \ 4, keypad \ 4)
-        KirO7KirD9 = New Bitmap(keypad \ 4, keypad \ 4)
-        Dim digit As Integer = If(ViBQyViBCP.Square, 17, If(ViBQyViBCP.QVGA, 25, 51))
-        UuBPCUuBPY = New Image(9, 6) {}
-        EKkOvEKkNH = New Image(9, 6) {}
+        keypadGraphics = Graphics.FromImage(keypadImage)
+        candidateCentre = New Bitmap(keypad \ 4, keypad \ 4)
+        modeMark = New Bitmap(keypad \ 4, keypad \ 4)
+        Dim digit As Integer = If(screenShape.Square, 17, If(screenShape.QVGA, 25, 51))
+        digitImages = New Image(9, 6) {}
+        keypadDigitImages = New Image(9, 6) {}
         For number As Integer = 1 To 9
             For shade As Integer = 0 To 6
-                UuBPCUuBPY(number, shade) = New Bitmap(digit, digit)
-                EKkOvEKkNH(number, shade) = New Bitmap(digit, digit)
+                digitImages(number, shade) = New Bitmap(digit, digit)
+                keypadDigitImages(number, shade) = New Bitmap(digit, digit)
             Next
         Next
-        vipOwvipuf = New Bitmap(116, 12)
+        blueMarks = New Bitmap(116, 12)
         LoadBackgroundImages("")
         LoadNumberImages("")
-        m_NotesGraphics = vipOwvipuf
-        ClearAttributes = ex
+        m_NotesGraphics = blueMarks
+        ClearAttributes = transparentKey
     End Sub
 
     ''' <summary>
@@ -120,11 +120,11 @@ Partial Public Class frmKakuro
     Private Sub SetPenColors(ByVal intPen As Integer)
         Dim shade As Color = If(intPen = 10, Color.FromArgb(0, 105, 255), Color.FromArgb(130, 130, 130))
         Dim darker = Function(c As Color) Color.FromArgb(Math.Max(c.R - 17, 0), Math.Max(c.G - 17, 0), Math.Max(c.B - 17, 0))
-        h8gPth8g83 = shade
-        F2ePvF2eao = darker(h8gPth8g83)
-        rjJPwrjJBX = darker(F2ePvF2eao)
-        x7SPxx7Smn = darker(rjJPwrjJBX)
-        NMDQANMDhf = darker(x7SPxx7Smn)
+        shade1 = shade
+        shade2 = darker(shade1)
+        shade3 = darker(shade2)
+        shade4 = darker(shade3)
+        shade5 = darker(shade4)
     End Sub
 
     Private Sub picSuDokuGrid_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles picSuDokuGrid.MouseDown
@@ -136,9 +136,9 @@ Partial Public Class frmKakuro
     ''' </summary>
     Private Sub timRandom_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timRandom.Tick
         CountTickAndCollect()
-        h8tP7h8tgv = CInt(1 + Rnd() * 4)
-        _seed = CInt(Rnd() * DY2Q7DY2Uf)
-        lj5Qtlj5lL = KakuroPattern(Imaging.AppState.LayoutInfo.Level, _seed)
+        drawnTransform = CInt(1 + Rnd() * 4)
+        _seed = CInt(Rnd() * SeedRange)
+        patternText = KakuroPattern(Imaging.AppState.LayoutInfo.Level, _seed)
     End Sub
 #End Region
 
@@ -146,14 +146,14 @@ Partial Public Class frmKakuro
     ''' <summary>
     ''' Sizes the board's arrays.
     ''' </summary>
-    Private Sub VLENmVLEA3()
-        Jb0PFJb0Au = New Integer(9, 9) {}
-        OIPPGOIPOV = New Byte(9, 9) {}
-        lkEPElkELH = New Byte(9, 9) {}
-        voROUvoRYH = New Tot(9, 9) {}
-        wVGPBwVGSJ = New Byte(9, 9) {}
-        mrNPDmrNBA = New Byte(9, 9, 9) {}
-        m_Notes = mrNPDmrNBA
+    Private Sub SizeBoard()
+        cellValues = New Integer(9, 9) {}
+        blockedCells = New Byte(9, 9) {}
+        solutionGrid = New Byte(9, 9) {}
+        clueTotals = New Tot(9, 9) {}
+        cellColours = New Byte(9, 9) {}
+        candidateMarks = New Byte(9, 9, 9) {}
+        m_Notes = candidateMarks
     End Sub
 
     ''' <summary>
@@ -196,19 +196,19 @@ Partial Public Class frmKakuro
     ''' The four transforms of the board, digits and flags together: a quarter turn, a mirror across,
     ''' a mirror on the diagonal and a mirror down.
     ''' </summary>
-    Private Sub TBsN6TBsKu(ByVal IsC As Boolean)
+    Private Sub QuarterTurn(ByVal IsC As Boolean)
         Transform(Function(i, j) New Point(j, 10 - i))
     End Sub
 
-    Private Sub DQgN4DQgpL(ByVal IsC As Boolean)
+    Private Sub MirrorAcross(ByVal IsC As Boolean)
         Transform(Function(i, j) New Point(10 - i, j))
     End Sub
 
-    Private Sub g1IN5g1Iau(ByVal IsC As Boolean)
+    Private Sub MirrorDiagonal(ByVal IsC As Boolean)
         Transform(Function(i, j) New Point(j, i))
     End Sub
 
-    Private Sub hLoN3hLoir(ByVal IsC As Boolean)
+    Private Sub MirrorDown(ByVal IsC As Boolean)
         Transform(Function(i, j) New Point(i, 10 - j))
     End Sub
 
@@ -221,31 +221,31 @@ Partial Public Class frmKakuro
         For i As Integer = 1 To 9
             For j As Integer = 1 To 9
                 Dim moved As Point = target(i, j)
-                values(moved.X, moved.Y) = Jb0PFJb0Au(i, j)
-                flags(moved.X, moved.Y) = OIPPGOIPOV(i, j)
+                values(moved.X, moved.Y) = cellValues(i, j)
+                flags(moved.X, moved.Y) = blockedCells(i, j)
             Next
         Next
-        Jb0PFJb0Au = values
-        OIPPGOIPOV = flags
+        cellValues = values
+        blockedCells = flags
     End Sub
 
     ''' <summary>
     ''' The clue totals: each blocked cell gets the sum of the solution's white run to its right
     ''' (Across) and below it (Down).
     ''' </summary>
-    Private Sub dhBN1dhBAI()
+    Private Sub ComputeClueTotals()
         For col As Integer = 1 To 9
             For row As Integer = 1 To 9
-                voROUvoRYH(col, row) = New Tot
-                If OIPPGOIPOV(col, row) = 1 Then
+                clueTotals(col, row) = New Tot
+                If blockedCells(col, row) = 1 Then
                     Dim i As Integer = col + 1
-                    Do While i <= 9 AndAlso OIPPGOIPOV(i, row) = 0
-                        voROUvoRYH(col, row).Across += lkEPElkELH(i, row)
+                    Do While i <= 9 AndAlso blockedCells(i, row) = 0
+                        clueTotals(col, row).Across += solutionGrid(i, row)
                         i += 1
                     Loop
                     i = row + 1
-                    Do While i <= 9 AndAlso OIPPGOIPOV(col, i) = 0
-                        voROUvoRYH(col, row).Down += lkEPElkELH(col, i)
+                    Do While i <= 9 AndAlso blockedCells(col, i) = 0
+                        clueTotals(col, row).Down += solutionGrid(col, i)
                         i += 1
                     Loop
                 End If
@@ -257,13 +257,13 @@ Partial Public Class frmKakuro
     ''' A clue cell's help, in the caption: a tap in its upper right half tells the total across, in
     ''' its lower left half the total down, with the length of the run.
     ''' </summary>
-    Private Sub dUfNldUf6K(ByVal col As Integer, ByVal row As Integer, ByVal offsetX As Integer, ByVal offsetY As Integer)
+    Private Sub ShowClueHelp(ByVal col As Integer, ByVal row As Integer, ByVal offsetX As Integer, ByVal offsetY As Integer)
         Dim across As Boolean = offsetX > offsetY
         Dim length As Integer = 0
-        Do While If(across, col + length + 1, row + length + 1) <= 9 AndAlso If(across, OIPPGOIPOV(col + length + 1, row), OIPPGOIPOV(col, row + length + 1)) = 0
+        Do While If(across, col + length + 1, row + length + 1) <= 9 AndAlso If(across, blockedCells(col + length + 1, row), blockedCells(col, row + length + 1)) = 0
             length += 1
         Loop
-        Text = If(across, voROUvoRYH(col, row).Across, voROUvoRYH(col, row).Down) & " in " & length & " cells " & If(across, "across", "down")
+        Text = If(across, clueTotals(col, row).Across, clueTotals(col, row).Down) & " in " & length & " cells " & If(across, "across", "down")
     End Sub
 
     ''' <summary>
@@ -273,10 +273,10 @@ Partial Public Class frmKakuro
     Private Sub CheckFinished()
         For col As Integer = 1 To 9
             For row As Integer = 1 To 9
-                If OIPPGOIPOV(col, row) = 0 And Jb0PFJb0Au(col, row) <> lkEPElkELH(col, row) Then Exit Sub
+                If blockedCells(col, row) = 0 And cellValues(col, row) <> solutionGrid(col, row) Then Exit Sub
             Next
         Next
-        RN3QxRN36n.GameFinishedKakuroComplete = True
+        gameFlags.GameFinishedKakuroComplete = True
         If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.WinSound)
         End If
@@ -290,85 +290,79 @@ Partial Public Class frmKakuro
     ''' A keypad digit: into the chosen cell in the chosen colour, or, in candidate mode, a note
     ''' turned on or off.
     ''' </summary>
-    Private Sub MN2MkMN20N(ByVal number As Integer)
+    Private Sub EnterDigit(ByVal number As Integer)
         If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
         End If
-        If RN3QxRN36n.EditCandidateMode = False Then
-            AG5MuAG5kV("", StringDecoder.TextCodec.Decode("UwBUAEEATgBEAEEAUgBEAA=="))
-            fn()
-            Jb0PFJb0Au(jDdOyjDdXP, LeZOzLeZ3K) = number
-            wVGPBwVGSJ(jDdOyjDdXP, LeZOzLeZ3K) = CByte(fb)
-            lQPM6lQPWG()
+        If gameFlags.EditCandidateMode = False Then
+            RecordUndo("", StringDecoder.TextCodec.Decode("UwBUAEEATgBEAEEAUgBEAA=="))
+            HideKeypad()
+            cellValues(activeCol, activeRow) = number
+            cellColours(activeCol, activeRow) = CByte(chosenColour)
+            RedrawBoard()
             CheckFinished()
         Else
-            AG5MuAG5kV("", StringDecoder.TextCodec.Decode("QwBBAE4ARABJAEQAQQBUAEUA"))
-            mrNPDmrNBA(jDdOyjDdXP, LeZOzLeZ3K, number) = CByte(If(mrNPDmrNBA(jDdOyjDdXP, LeZOzLeZ3K, number) = 1, 0, 1))
-            lQPM6lQPWG()
+            RecordUndo("", StringDecoder.TextCodec.Decode("QwBBAE4ARABJAEQAQQBUAEUA"))
+            candidateMarks(activeCol, activeRow, number) = CByte(If(candidateMarks(activeCol, activeRow, number) = 1, 0, 1))
+            RedrawBoard()
         End If
     End Sub
 
     ''' <summary>
     ''' Keeps the board as it was before a change: values and colours, or the notes.
     ''' </summary>
-    Private Sub AG5MuAG5kV(ByVal transform As String, ByVal undoType As String)
+    Private Sub RecordUndo(ByVal transform As String, ByVal undoType As String)
         Dim snapshot As New Und With {.uType = undoType, .Transform = transform, .Cells = "", .Colors = "", .Work1 = ""}
         For col As Integer = 1 To 9
             For row As Integer = 1 To 9
-                snapshot.Cells &= CStr(Jb0PFJb0Au(col, row))
-                snapshot.Colors &= CStr(wVGPBwVGSJ(col, row))
+                snapshot.Cells &= CStr(cellValues(col, row))
+                snapshot.Colors &= CStr(cellColours(col, row))
                 For note As Integer = 1 To 9
-                    snapshot.Work1 &= CStr(mrNPDmrNBA(col, row, note))
+                    snapshot.Work1 &= CStr(candidateMarks(col, row, note))
                 Next
             Next
         Next
         _undo.Add(snapshot)
     End Sub
 
-    Private Sub ga()
-        ClearSelectedCell()
-    End Sub
 
     ''' <summary>
     ''' OK: the keypad closes and the board is redrawn.
     ''' </summary>
-    Private Sub qGuMnqGuXr()
+    Private Sub ConfirmCell()
         picNewKeypad.Visible = False
-        lQPM6lQPWG()
+        RedrawBoard()
     End Sub
 
-    Private Sub fn()
-        If RN3QxRN36n.AutohideKeypad Then picNewKeypad.Visible = False
+    Private Sub HideKeypad()
+        If gameFlags.AutohideKeypad Then picNewKeypad.Visible = False
     End Sub
 
     ''' <summary>
     ''' Shows the keypad, drawn for the chosen cell.
     ''' </summary>
-    Private Sub Ox8NKOx8Kk()
-        fq()
-        e7CMpe7CJv()
+    Private Sub ShowKeypad()
+        PaintKeypad()
+        PresentKeypad()
         picNewKeypad.Visible = True
         picNewKeypad.BringToFront()
-        lQPM6lQPWG()
+        RedrawBoard()
     End Sub
 
-    Private Sub jaRMqjaRbZ()
-        lQPM6lQPWG()
-        fq()
-        e7CMpe7CJv()
+    Private Sub RefreshKeypad()
+        RedrawBoard()
+        PaintKeypad()
+        PresentKeypad()
     End Sub
 
-    Private Sub fw()
-        jaRMqjaRbZ()
-    End Sub
 
     ''' <summary>
     ''' The board: its background, the cells and the frame of the chosen one.
     ''' </summary>
-    Private Sub lQPM6lQPWG()
-        xPHQLxPHoD.DrawImage(VmNQJVmNUf, 0, 0)
+    Private Sub RedrawBoard()
+        gridGraphics.DrawImage(gridBackground, 0, 0)
         DrawGridCells()
-        If jDdOyjDdXP > 0 And LeZOzLeZ3K > 0 Then DrawSelectionSquare()
+        If activeCol > 0 And activeRow > 0 Then DrawSelectionSquare()
         picSuDokuGrid.Refresh()
     End Sub
 
@@ -376,20 +370,20 @@ Partial Public Class frmKakuro
     ''' The keypad picture: the mark of the colour or mode, then the notes of the chosen cell in
     ''' candidate mode, or the nine digits in the chosen colour.
     ''' </summary>
-    Private Sub fq()
-        hlvOshlvWV.Clear(Color.White)
+    Private Sub PaintKeypad()
+        keypadGraphics.Clear(Color.White)
         DrawSelectionMarker()
-        If RN3QxRN36n.EditCandidateMode Then
+        If gameFlags.EditCandidateMode Then
             generateEditCellImage()
         Else
             Dim key As Integer = picNewKeypad.Width \ 4
             For number As Integer = 1 To 9
-                hlvOshlvWV.DrawImage(EKkOvEKkNH(number, fb), New Rectangle(((number - 1) Mod 3) * key + 2, ((number - 1) \ 3) * key + 2, key - 4, key - 4))
+                keypadGraphics.DrawImage(keypadDigitImages(number, chosenColour), New Rectangle(((number - 1) Mod 3) * key + 2, ((number - 1) \ 3) * key + 2, key - 4, key - 4))
             Next
         End If
     End Sub
 
-    Private Sub e7CMpe7CJv()
+    Private Sub PresentKeypad()
         picNewKeypad.Image = keypadImage
         picNewKeypad.Refresh()
     End Sub
@@ -397,14 +391,14 @@ Partial Public Class frmKakuro
     ''' <summary>
     ''' A cell with no digit: a clue cell shows its totals, a white cell its notes.
     ''' </summary>
-    Private Sub keYMxkeYib(ByVal col As Integer, ByVal row As Integer)
-        Dim left As Integer = (col - 1) * j7MQUj7MFe, top As Integer = (row - 1) * j7MQUj7MFe
-        If OIPPGOIPOV(col, row) = 1 Then
-            xPHQLxPHoD.FillRectangle(Brushes.DimGray, left, top, j7MQUj7MFe, j7MQUj7MFe)
-            If voROUvoRYH(col, row).Across <> 0 Then xPHQLxPHoD.DrawString(CStr(voROUvoRYH(col, row).Across), Font, Brushes.White, left + j7MQUj7MFe \ 2, top + 2)
-            If voROUvoRYH(col, row).Down <> 0 Then xPHQLxPHoD.DrawString(CStr(voROUvoRYH(col, row).Down), Font, Brushes.White, left + 2, top + j7MQUj7MFe \ 2)
+    Private Sub DrawEmptyCell(ByVal col As Integer, ByVal row As Integer)
+        Dim left As Integer = (col - 1) * gridCellSize, top As Integer = (row - 1) * gridCellSize
+        If blockedCells(col, row) = 1 Then
+            gridGraphics.FillRectangle(Brushes.DimGray, left, top, gridCellSize, gridCellSize)
+            If clueTotals(col, row).Across <> 0 Then gridGraphics.DrawString(CStr(clueTotals(col, row).Across), Font, Brushes.White, left + gridCellSize \ 2, top + 2)
+            If clueTotals(col, row).Down <> 0 Then gridGraphics.DrawString(CStr(clueTotals(col, row).Down), Font, Brushes.White, left + 2, top + gridCellSize \ 2)
         Else
-            xPHQLxPHoD.DrawRectangle(Pens.Gray, left, top, j7MQUj7MFe, j7MQUj7MFe)
+            gridGraphics.DrawRectangle(Pens.Gray, left, top, gridCellSize, gridCellSize)
             DrawNote(col, row)
         End If
     End Sub
@@ -412,8 +406,8 @@ Partial Public Class frmKakuro
     ''' <summary>
     ''' A white cell with a digit: its frame, under the digit.
     ''' </summary>
-    Private Sub byBMibyBKL(ByVal col As Integer, ByVal row As Integer)
-        xPHQLxPHoD.DrawRectangle(Pens.Gray, (col - 1) * j7MQUj7MFe, (row - 1) * j7MQUj7MFe, j7MQUj7MFe, j7MQUj7MFe)
+    Private Sub DrawDigitFrame(ByVal col As Integer, ByVal row As Integer)
+        gridGraphics.DrawRectangle(Pens.Gray, (col - 1) * gridCellSize, (row - 1) * gridCellSize, gridCellSize, gridCellSize)
     End Sub
 #End Region
 

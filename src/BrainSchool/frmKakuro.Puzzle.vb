@@ -4,20 +4,20 @@ Partial Public Class frmKakuro
 
     Friend WithEvents timRandom As System.Windows.Forms.Timer
 
-    Private voROUvoRYH(,) As frmKakuro.Tot
-    Dim ey As Integer
+    Private clueTotals(,) As frmKakuro.Tot
+    Dim keypadBlock As Integer
     ''' <summary>
     ''' Keeps the shifted digits after LoadPuzzle clears the working grid.
     ''' </summary>
-    Dim lkEPElkELH(,) As Byte
+    Dim solutionGrid(,) As Byte
     ''' <summary>
     ''' Per cell: 0 for a cell read as a digit, 1 for any other cell. The shifts fill vacated cells
     ''' with 1.
     ''' </summary>
-    Dim OIPPGOIPOV(,) As Byte
-    Dim h8tP7h8tgv As Integer
+    Dim blockedCells(,) As Byte
+    Dim drawnTransform As Integer
     Dim isUQTisUbM As Boolean
-    Dim lj5Qtlj5lL As String
+    Dim patternText As String
 
     ''' <summary>
     ''' Counts columns (first index) holding at least one nonzero value. Empty columns between used
@@ -30,7 +30,7 @@ Partial Public Class frmKakuro
         For i As Integer = 1 To 9
             columnUsed = False
             For j As Integer = 1 To 9
-                If Jb0PFJb0Au(i, j) <> 0 Then
+                If cellValues(i, j) <> 0 Then
                     columnUsed = True
                 End If
             Next
@@ -50,7 +50,7 @@ Partial Public Class frmKakuro
         For j As Integer = 1 To 9
             rowUsed = False
             For i As Integer = 1 To 9
-                If Jb0PFJb0Au(i, j) <> 0 Then
+                If cellValues(i, j) <> 0 Then
                     rowUsed = True
                 End If
             Next
@@ -67,7 +67,7 @@ Partial Public Class frmKakuro
     Private Function FirstUsedColumn() As Integer
         For r As Integer = 1 To 9
             For s As Integer = 1 To 9
-                If Jb0PFJb0Au(r, s) <> 0 Then
+                If cellValues(r, s) <> 0 Then
                     FirstUsedColumn = r
                     Return FirstUsedColumn
                 End If
@@ -80,7 +80,7 @@ Partial Public Class frmKakuro
     Private Function FirstUsedRow() As Integer
         For s As Integer = 1 To 9
             For r As Integer = 1 To 9
-                If Jb0PFJb0Au(r, s) <> 0 Then
+                If cellValues(r, s) <> 0 Then
                     FirstUsedRow = s
                     Return FirstUsedRow
                 End If
@@ -88,7 +88,7 @@ Partial Public Class frmKakuro
         Next
     End Function
     Private Sub LoadPuzzle()
-        VLENmVLEA3()
+        SizeBoard()
         Dim usedRows As Integer, firstColumn As Integer, rowShift As Integer, columnShift As Integer, usedColumns As Integer, firstRow As Integer
         Dim cellText As String
         Dim col As Integer, row As Integer
@@ -96,34 +96,34 @@ Partial Public Class frmKakuro
             For row = 1 To 9
                 ' The pattern is read row by row, 9 characters per row. Mid is 1-based, so column
                 ' 3 of row 2 is character 3 + 9 = 12.
-                cellText = Mid(lj5Qtlj5lL, col + (row - 1) * 9, 1)
+                cellText = Mid(patternText, col + (row - 1) * 9, 1)
                 If cellText <> StringDecoder.TextCodec.Decode("MAA=") Then
                     ' CInt throws on any character that is neither the compared value nor a
                     ' number, so the pattern may hold only those.
-                    Jb0PFJb0Au(col, row) = CInt(cellText)
-                    OIPPGOIPOV(col, row) = 0
+                    cellValues(col, row) = CInt(cellText)
+                    blockedCells(col, row) = 0
                 Else
-                    Jb0PFJb0Au(col, row) = 0
-                    OIPPGOIPOV(col, row) = 1
+                    cellValues(col, row) = 0
+                    blockedCells(col, row) = 1
                 End If
             Next
         Next
-        ' h8tP7h8tgv picks which of these calls run, and values outside 1 to 5 run none. Cases 1
+        ' drawnTransform picks which of these calls run, and values outside 1 to 5 run none. Cases 1
         ' and 5 make the same calls.
-        Select Case h8tP7h8tgv
+        Select Case drawnTransform
             Case 1
-                TBsN6TBsKu(False)
-                TBsN6TBsKu(False)
+                QuarterTurn(False)
+                QuarterTurn(False)
             Case 2
-                DQgN4DQgpL(False)
+                MirrorAcross(False)
             Case 3
-                g1IN5g1Iau(False)
-                g1IN5g1Iau(False)
+                MirrorDiagonal(False)
+                MirrorDiagonal(False)
             Case 4
-                hLoN3hLoir(False)
+                MirrorDown(False)
             Case 5
-                TBsN6TBsKu(False)
-                TBsN6TBsKu(False)
+                QuarterTurn(False)
+                QuarterTurn(False)
         End Select
         usedColumns = CountUsedColumns()
         usedRows = CountUsedRows()
@@ -176,14 +176,14 @@ Partial Public Class frmKakuro
             For row = 1 To 9
                 ' Each value came from a single character, so it stays within 0 to 9 and fits a
                 ' Byte.
-                lkEPElkELH(col, row) = Jb0PFJb0Au(col, row)
+                solutionGrid(col, row) = cellValues(col, row)
             Next
         Next
         ' Runs before the working grid is cleared below, so it still sees the shifted digits.
-        dhBN1dhBAI()
+        ComputeClueTotals()
         For col = 1 To 9
             For row = 1 To 9
-                Jb0PFJb0Au(col, row) = 0
+                cellValues(col, row) = 0
             Next
         Next
     End Sub
@@ -200,8 +200,8 @@ Partial Public Class frmKakuro
 
         For i As Integer = 1 To 9
             For j As Integer = 1 To 9
-                values(i, j) = Jb0PFJb0Au(i, j)
-                flags(i, j) = OIPPGOIPOV(i, j)
+                values(i, j) = cellValues(i, j)
+                flags(i, j) = blockedCells(i, j)
             Next
         Next
         For i As Integer = 1 To 9
@@ -209,8 +209,8 @@ Partial Public Class frmKakuro
                 ' The snapshot is read, never the array being written, so each column moves
                 ' exactly one step. Column 1 takes index 0 of the snapshot: value 0 with flag 1.
                 ' Column 9's old contents drop off the board.
-                Jb0PFJb0Au(i, j) = values(i - 1, j)
-                OIPPGOIPOV(i, j) = flags(i - 1, j)
+                cellValues(i, j) = values(i - 1, j)
+                blockedCells(i, j) = flags(i - 1, j)
             Next
         Next
     End Sub
@@ -224,16 +224,16 @@ Partial Public Class frmKakuro
         Next
         For i As Integer = 1 To 9
             For j As Integer = 1 To 9
-                values(i, j) = Jb0PFJb0Au(i, j)
-                flags(i, j) = OIPPGOIPOV(i, j)
+                values(i, j) = cellValues(i, j)
+                flags(i, j) = blockedCells(i, j)
             Next
         Next
         For i As Integer = 1 To 9
             For j As Integer = 1 To 9
                 ' Same as ShiftRight but along the row index. Row 1 becomes value 0 with flag 1,
                 ' and row 9's old contents are lost.
-                Jb0PFJb0Au(i, j) = values(i, j - 1)
-                OIPPGOIPOV(i, j) = flags(i, j - 1)
+                cellValues(i, j) = values(i, j - 1)
+                blockedCells(i, j) = flags(i, j - 1)
             Next
         Next
     End Sub
@@ -249,23 +249,23 @@ Partial Public Class frmKakuro
             Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode("bQBzAGcAYgBvAHgA")
             MsgBox(StringDecoder.TextCodec.Decode("WQBvAHUAcgAgAHQAcgBpAGEAbAAgAG8AZgAgAEsAYQBrAHUAcgBvACAAaQBzACAAbwB2AGUAcgAuACAAUABsAGUAYQBzAGUAIAByAGUAZwBpAHMAdABlAHIAIAB0AG8AIABjAG8AbgB0AGkAbgB1AGUAIABwAGwAYQB5AGkAbgBnACEA"), MsgBoxStyle.Information, StringDecoder.TextCodec.Decode("VAByAGkAYQBsACAATwB2AGUAcgA="))
             Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode("dQBuAGsAbgBvAHcAbgA=")
-        ElseIf RN3QxRN36n.GameFinishedKakuroComplete Then
+        ElseIf gameFlags.GameFinishedKakuroComplete Then
             Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode("bQBzAGcAYgBvAHgA")
             MsgBox(StringDecoder.TextCodec.Decode("VABoAGkAcwAgAEsAYQBrAHUAcgBvACAAaQBzACAAbwB2AGUAcgAuACAAUABsAGUAYQBzAGUAIABjAHIAZQBhAHQAZQAgAGEAIABuAGUAdwAgAG8AbgBlAC4A"), MsgBoxStyle.Exclamation, StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"))
             Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode("dQBuAGsAbgBvAHcAbgA=")
         Else
             If picNewKeypad.Visible = True Then
-                lQPM6lQPWG()
+                RedrawBoard()
             End If
 
-            If RN3QxRN36n.GridNeedsARefresh Then
-                RN3QxRN36n.GridNeedsARefresh = False
-                lQPM6lQPWG()
+            If gameFlags.GridNeedsARefresh Then
+                gameFlags.GridNeedsARefresh = False
+                RedrawBoard()
             End If
 
-            If Not PFSPXPFSjq Then
-                PFSPXPFSjq = True
-                fn()
+            If Not gridClickActive Then
+                gridClickActive = True
+                HideKeypad()
 
                 'find the key offset
                 Dim keyX As Integer, keyY As Integer
@@ -275,12 +275,12 @@ Partial Public Class frmKakuro
                         ' multiple of the cell size matches no cell. col then stays 0 and the
                         ' click is dropped below. Example with cell size 24: x = 30 gives keyX 2
                         ' and offsetX 6.
-                        If j > (keyX - 1) * j7MQUj7MFe And j < keyX * j7MQUj7MFe Then
-                            If i > (keyY - 1) * j7MQUj7MFe And i < keyY * j7MQUj7MFe Then
+                        If j > (keyX - 1) * gridCellSize And j < keyX * gridCellSize Then
+                            If i > (keyY - 1) * gridCellSize And i < keyY * gridCellSize Then
                                 col = keyX
                                 row = keyY
-                                offsetX = j - (keyX - 1) * j7MQUj7MFe
-                                offsetY = i - (keyY - 1) * j7MQUj7MFe
+                                offsetX = j - (keyX - 1) * gridCellSize
+                                offsetY = i - (keyY - 1) * gridCellSize
                                 ' Exit For leaves only the inner loop. The outer loop keeps
                                 ' running, but cells do not overlap, so no later match can
                                 ' overwrite col and row.
@@ -293,227 +293,227 @@ Partial Public Class frmKakuro
                 ' Reached for a click outside the 9×9 area or on a cell boundary. The guard is
                 ' released with nothing else done.
                 If col = 0 Or row = 0 Then
-                    PFSPXPFSjq = False
+                    gridClickActive = False
                 Else
                     ' Flag 1 marks a cell that takes no digit. It reacts only when its Tot has a
                     ' nonzero Across or Down, and the offsets tell where inside the cell the click
                     ' fell.
-                    If OIPPGOIPOV(col, row) = 1 Then
-                        If voROUvoRYH(col, row).Across <> 0 Or voROUvoRYH(col, row).Down <> 0 Then
-                            dUfNldUf6K(col, row, offsetX, offsetY)
+                    If blockedCells(col, row) = 1 Then
+                        If clueTotals(col, row).Across <> 0 Or clueTotals(col, row).Down <> 0 Then
+                            ShowClueHelp(col, row, offsetX, offsetY)
                         End If
-                        PFSPXPFSjq = False
+                        gridClickActive = False
                     Else
                         ' Stored before the keypad code runs, and the block choice below reads
                         ' these fields rather than the locals.
-                        jDdOyjDdXP = col
-                        LeZOzLeZ3K = row
+                        activeCol = col
+                        activeRow = row
 
                         'draw the Keypad
-                        Select Case LeZOzLeZ3K
+                        Select Case activeRow
                             Case 1 To 3
-                                Select Case jDdOyjDdXP
+                                Select Case activeCol
                                     Case 1 To 3
-                                        ey = 1
+                                        keypadBlock = 1
                                         ' Square and non-square QVGA place the keypad identically.
-                                        If ViBQyViBCP.QVGA Then
-                                            If ViBQyViBCP.Square Then
-                                                ' A sticky keypad keeps its position, but ey is
-                                                ' still updated and Ox8NKOx8Kk is still called.
-                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                        If screenShape.QVGA Then
+                                            If screenShape.Square Then
+                                                ' A sticky keypad keeps its position, but keypadBlock is
+                                                ' still updated and ShowKeypad is still called.
+                                                If gameFlags.KeypadIsSticky = False Then
                                                     picNewKeypad.Left = 2
                                                     picNewKeypad.Top = 2
                                                 End If
                                             Else
-                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                If gameFlags.KeypadIsSticky = False Then
                                                     picNewKeypad.Left = 2
                                                     picNewKeypad.Top = 2
                                                 End If
                                             End If
                                         Else
-                                            If RN3QxRN36n.KeypadIsSticky = False Then
+                                            If gameFlags.KeypadIsSticky = False Then
                                                 picNewKeypad.Left = 5
                                                 picNewKeypad.Top = 5
                                             End If
                                         End If
-                                        Ox8NKOx8Kk()
+                                        ShowKeypad()
                                     Case 4 To 6
-                                        ey = 2
-                                        If ViBQyViBCP.QVGA Then
-                                            If ViBQyViBCP.Square Then
-                                                If RN3QxRN36n.KeypadIsSticky = False Then
-                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 3
+                                        keypadBlock = 2
+                                        If screenShape.QVGA Then
+                                            If screenShape.Square Then
+                                                If gameFlags.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + gridCellSize * 3
                                                     picNewKeypad.Top = 2
                                                 End If
                                             Else
-                                                If RN3QxRN36n.KeypadIsSticky = False Then
-                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 3
+                                                If gameFlags.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + gridCellSize * 3
                                                     picNewKeypad.Top = 2
                                                 End If
                                             End If
                                         Else
-                                            If RN3QxRN36n.KeypadIsSticky = False Then
-                                                picNewKeypad.Left = 5 + j7MQUj7MFe * 3
+                                            If gameFlags.KeypadIsSticky = False Then
+                                                picNewKeypad.Left = 5 + gridCellSize * 3
                                                 picNewKeypad.Top = 5
                                             End If
                                         End If
-                                        Ox8NKOx8Kk()
+                                        ShowKeypad()
                                     Case 7 To 9
-                                        ey = 3
-                                        If ViBQyViBCP.QVGA Then
-                                            If ViBQyViBCP.Square Then
-                                                If RN3QxRN36n.KeypadIsSticky = False Then
-                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 6
+                                        keypadBlock = 3
+                                        If screenShape.QVGA Then
+                                            If screenShape.Square Then
+                                                If gameFlags.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + gridCellSize * 6
                                                     picNewKeypad.Top = 2
                                                 End If
                                             Else
-                                                If RN3QxRN36n.KeypadIsSticky = False Then
-                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 6
+                                                If gameFlags.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + gridCellSize * 6
                                                     picNewKeypad.Top = 2
                                                 End If
                                             End If
                                         Else
-                                            If RN3QxRN36n.KeypadIsSticky = False Then
-                                                picNewKeypad.Left = 5 + j7MQUj7MFe * 6
+                                            If gameFlags.KeypadIsSticky = False Then
+                                                picNewKeypad.Left = 5 + gridCellSize * 6
                                                 picNewKeypad.Top = 5
                                             End If
                                         End If
-                                        Ox8NKOx8Kk()
+                                        ShowKeypad()
                                 End Select
                             Case 4 To 6
-                                Select Case jDdOyjDdXP
+                                Select Case activeCol
                                     Case 1 To 3
-                                        ey = 4
-                                        If ViBQyViBCP.QVGA Then
-                                            If ViBQyViBCP.Square Then
-                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                        keypadBlock = 4
+                                        If screenShape.QVGA Then
+                                            If screenShape.Square Then
+                                                If gameFlags.KeypadIsSticky = False Then
                                                     picNewKeypad.Left = 2
-                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 3
+                                                    picNewKeypad.Top = 2 + gridCellSize * 3
                                                 End If
                                             Else
-                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                If gameFlags.KeypadIsSticky = False Then
                                                     picNewKeypad.Left = 2
-                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 3
+                                                    picNewKeypad.Top = 2 + gridCellSize * 3
                                                 End If
                                             End If
                                         Else
-                                            If RN3QxRN36n.KeypadIsSticky = False Then
+                                            If gameFlags.KeypadIsSticky = False Then
                                                 picNewKeypad.Left = 5
-                                                picNewKeypad.Top = 5 + j7MQUj7MFe * 3
+                                                picNewKeypad.Top = 5 + gridCellSize * 3
                                             End If
                                         End If
-                                        Ox8NKOx8Kk()
+                                        ShowKeypad()
                                     Case 4 To 6
-                                        ey = 5
-                                        If ViBQyViBCP.QVGA Then
-                                            If ViBQyViBCP.Square Then
-                                                If RN3QxRN36n.KeypadIsSticky = False Then
-                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 3
-                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 3
+                                        keypadBlock = 5
+                                        If screenShape.QVGA Then
+                                            If screenShape.Square Then
+                                                If gameFlags.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + gridCellSize * 3
+                                                    picNewKeypad.Top = 2 + gridCellSize * 3
                                                 End If
                                             Else
-                                                If RN3QxRN36n.KeypadIsSticky = False Then
-                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 3
-                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 3
+                                                If gameFlags.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + gridCellSize * 3
+                                                    picNewKeypad.Top = 2 + gridCellSize * 3
                                                 End If
                                             End If
                                         Else
-                                            If RN3QxRN36n.KeypadIsSticky = False Then
-                                                picNewKeypad.Left = 5 + j7MQUj7MFe * 3
-                                                picNewKeypad.Top = 5 + j7MQUj7MFe * 3
+                                            If gameFlags.KeypadIsSticky = False Then
+                                                picNewKeypad.Left = 5 + gridCellSize * 3
+                                                picNewKeypad.Top = 5 + gridCellSize * 3
                                             End If
                                         End If
-                                        Ox8NKOx8Kk()
+                                        ShowKeypad()
                                     Case 7 To 9
-                                        ey = 6
-                                        If ViBQyViBCP.QVGA Then
-                                            If ViBQyViBCP.Square Then
-                                                If RN3QxRN36n.KeypadIsSticky = False Then
-                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 6
-                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 3
+                                        keypadBlock = 6
+                                        If screenShape.QVGA Then
+                                            If screenShape.Square Then
+                                                If gameFlags.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + gridCellSize * 6
+                                                    picNewKeypad.Top = 2 + gridCellSize * 3
                                                 End If
                                             Else
-                                                If RN3QxRN36n.KeypadIsSticky = False Then
-                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 6
-                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 3
+                                                If gameFlags.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + gridCellSize * 6
+                                                    picNewKeypad.Top = 2 + gridCellSize * 3
                                                 End If
                                             End If
                                         Else
-                                            If RN3QxRN36n.KeypadIsSticky = False Then
-                                                picNewKeypad.Left = 5 + j7MQUj7MFe * 6
-                                                picNewKeypad.Top = 5 + j7MQUj7MFe * 3
+                                            If gameFlags.KeypadIsSticky = False Then
+                                                picNewKeypad.Left = 5 + gridCellSize * 6
+                                                picNewKeypad.Top = 5 + gridCellSize * 3
                                             End If
                                         End If
-                                        Ox8NKOx8Kk()
+                                        ShowKeypad()
                                 End Select
                             Case 7 To 9
-                                Select Case jDdOyjDdXP
+                                Select Case activeCol
                                     Case 1 To 3
-                                        ey = 7
-                                        If ViBQyViBCP.QVGA Then
-                                            If ViBQyViBCP.Square Then
-                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                        keypadBlock = 7
+                                        If screenShape.QVGA Then
+                                            If screenShape.Square Then
+                                                If gameFlags.KeypadIsSticky = False Then
                                                     picNewKeypad.Left = 2
-                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 6
+                                                    picNewKeypad.Top = 2 + gridCellSize * 6
                                                 End If
                                             Else
-                                                If RN3QxRN36n.KeypadIsSticky = False Then
+                                                If gameFlags.KeypadIsSticky = False Then
                                                     picNewKeypad.Left = 2
-                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 6
+                                                    picNewKeypad.Top = 2 + gridCellSize * 6
                                                 End If
                                             End If
                                         Else
-                                            If RN3QxRN36n.KeypadIsSticky = False Then
+                                            If gameFlags.KeypadIsSticky = False Then
                                                 picNewKeypad.Left = 5
-                                                picNewKeypad.Top = 5 + j7MQUj7MFe * 6
+                                                picNewKeypad.Top = 5 + gridCellSize * 6
                                             End If
                                         End If
-                                        Ox8NKOx8Kk()
+                                        ShowKeypad()
                                     Case 4 To 6
-                                        ey = 8
-                                        If ViBQyViBCP.QVGA Then
-                                            If ViBQyViBCP.Square Then
-                                                If RN3QxRN36n.KeypadIsSticky = False Then
-                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 3
-                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 6
+                                        keypadBlock = 8
+                                        If screenShape.QVGA Then
+                                            If screenShape.Square Then
+                                                If gameFlags.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + gridCellSize * 3
+                                                    picNewKeypad.Top = 2 + gridCellSize * 6
                                                 End If
                                             Else
-                                                If RN3QxRN36n.KeypadIsSticky = False Then
-                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 3
-                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 6
+                                                If gameFlags.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + gridCellSize * 3
+                                                    picNewKeypad.Top = 2 + gridCellSize * 6
                                                 End If
                                             End If
                                         Else
-                                            If RN3QxRN36n.KeypadIsSticky = False Then
-                                                picNewKeypad.Left = 5 + j7MQUj7MFe * 3
-                                                picNewKeypad.Top = 5 + j7MQUj7MFe * 6
+                                            If gameFlags.KeypadIsSticky = False Then
+                                                picNewKeypad.Left = 5 + gridCellSize * 3
+                                                picNewKeypad.Top = 5 + gridCellSize * 6
                                             End If
                                         End If
-                                        Ox8NKOx8Kk()
+                                        ShowKeypad()
                                     Case 7 To 9
-                                        ey = 9
-                                        If ViBQyViBCP.QVGA Then
-                                            If ViBQyViBCP.Square Then
-                                                If RN3QxRN36n.KeypadIsSticky = False Then
-                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 6
-                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 6
+                                        keypadBlock = 9
+                                        If screenShape.QVGA Then
+                                            If screenShape.Square Then
+                                                If gameFlags.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + gridCellSize * 6
+                                                    picNewKeypad.Top = 2 + gridCellSize * 6
                                                 End If
                                             Else
-                                                If RN3QxRN36n.KeypadIsSticky = False Then
-                                                    picNewKeypad.Left = 2 + j7MQUj7MFe * 6
-                                                    picNewKeypad.Top = 2 + j7MQUj7MFe * 6
+                                                If gameFlags.KeypadIsSticky = False Then
+                                                    picNewKeypad.Left = 2 + gridCellSize * 6
+                                                    picNewKeypad.Top = 2 + gridCellSize * 6
                                                 End If
                                             End If
                                         Else
-                                            If RN3QxRN36n.KeypadIsSticky = False Then
-                                                picNewKeypad.Left = 5 + j7MQUj7MFe * 6
-                                                picNewKeypad.Top = 5 + j7MQUj7MFe * 6
+                                            If gameFlags.KeypadIsSticky = False Then
+                                                picNewKeypad.Left = 5 + gridCellSize * 6
+                                                picNewKeypad.Top = 5 + gridCellSize * 6
                                             End If
                                         End If
-                                        Ox8NKOx8Kk()
+                                        ShowKeypad()
                                 End Select
                         End Select
-                        PFSPXPFSjq = False
+                        gridClickActive = False
                     End If
                 End If
             End If

@@ -107,11 +107,11 @@ Partial Public Class frmSuDoku
         Dim strip As Size = If(screenShape.Square, New Size(53, 5), If(screenShape.QVGA, New Size(71, 7), New Size(116, 12)))
         sliderImage = New Bitmap(strip.Width, strip.Height)
         sliderThumb = New Bitmap(strip.Width, strip.Height)
-        ls = New ImageAttributes()
+        transparentKey = New ImageAttributes()
         LoadSpriteSheet("")
         markImage = sliderImage : rep = sliderImage : BlueMark = sliderImage
         RedMark = sliderThumb
-        ElementAttributes = ls : _MainImageAdjust = ls
+        ElementAttributes = transparentKey : _MainImageAdjust = transparentKey
     End Sub
 
     Private Shared Function Placeholder(ByVal width As Integer, ByVal height As Integer, ByVal fill As Color) As Image

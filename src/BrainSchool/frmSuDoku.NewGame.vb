@@ -84,11 +84,11 @@ Inherits System.Windows.Forms.Form
         If c636Gc63vI() = False Then Exit Sub
 
         ' used to handle transparency 
-        ls = New System.Drawing.Imaging.ImageAttributes()
-        ' Every pixel matching the colour at (1,1) of the sheet becomes transparent wherever ls is
+        transparentKey = New System.Drawing.Imaging.ImageAttributes()
+        ' Every pixel matching the colour at (1,1) of the sheet becomes transparent wherever transparentKey is
         ' used, so that pixel must hold the background colour. The crops below are copied plainly,
-        ' without ls.
-        ls.SetColorKey(sourceImage.GetPixel(1, 1), _
+        ' without transparentKey.
+        transparentKey.SetColorKey(sourceImage.GetPixel(1, 1), _
             sourceImage.GetPixel(1, 1))
 
         ' Each screen size reads its pictures from its own place on the sheet. In every layout the
