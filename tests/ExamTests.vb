@@ -26,10 +26,10 @@ Public Class ExamTests
         form.timExamMode.Interval = 1
         Assert.True(MainWindow.WaitFor(form, Function() form.mnuMain.Enabled))
         Assert.False(MainWindow.IsOpen(GetType(frmSimpleSums)))
-        Assert.Equal("7", AppState.LanguageTables(1).Counter1Value)
-        Assert.Equal(String.Join(",", Today.Day, Today.Month, Today.Year, 7) & ",", AppState.LanguageTables(1).Counter1Text)
+        Assert.Equal("7", AppState.PupilRecords(1).Counter1Value)
+        Assert.Equal(String.Join(",", Today.Day, Today.Month, Today.Year, 7) & ",", AppState.PupilRecords(1).Counter1Text)
         form = MainWindow.Restart(form)
-        Assert.Equal("7", AppState.LanguageTables(1).Counter1Value)
+        Assert.Equal("7", AppState.PupilRecords(1).Counter1Value)
         form.Dispose()
     End Sub
 
@@ -53,18 +53,18 @@ Public Class ExamTests
     Public Sub AYearOneExamAnsweredToItsEndEndsThereAndKeepsOnlyABetterBest()
         Dim form As frmBrainSchool = MainWindow.Open()
         AnswerYearOneExam(form, Function(question) question = 4)
-        Assert.Equal("9", AppState.LanguageTables(1).Counter1Value)
-        Assert.EndsWith(",9,", AppState.LanguageTables(1).Counter1Text)
+        Assert.Equal("9", AppState.PupilRecords(1).Counter1Value)
+        Assert.EndsWith(",9,", AppState.PupilRecords(1).Counter1Text)
         AnswerYearOneExam(form, Function(question) True)
-        Assert.Equal("9", AppState.LanguageTables(1).Counter1Value)
-        Assert.EndsWith(",0,", AppState.LanguageTables(1).Counter1Text)
+        Assert.Equal("9", AppState.PupilRecords(1).Counter1Value)
+        Assert.EndsWith(",0,", AppState.PupilRecords(1).Counter1Text)
         form.Dispose()
     End Sub
 
     <Fact>
     Public Sub AGraphShowsTheRecordedResultsAndItsButtonsChangeScaleAndPage()
         Dim form As frmBrainSchool = MainWindow.Open()
-        AppState.LanguageTables(1).Counter1Text = "1,3,2026,4,20,3,2026,8,"
+        AppState.PupilRecords(1).Counter1Text = "1,3,2026,4,20,3,2026,8,"
         form.mnuYear1Graph.PerformClick()
         Dim graph As ChartControls.TimelineControl = form.Controls.OfType(Of ChartControls.TimelineControl)().Single()
         Assert.True(graph.Visible)

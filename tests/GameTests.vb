@@ -87,11 +87,11 @@ Public Class GameTests
     Public Sub AFullScoreShowsTheScoreUnlocksTheNextLevelAndIsKept()
         Dim form As frmBrainSchool = MainWindow.Open()
         MainWindow.PlayHeaviest(form, 10)
-        Assert.True(AppState.LanguageTables(1).Exercise02Completed(1))
-        Assert.True(AppState.LanguageTables(1).Exercise02Unlocked(2))
+        Assert.True(AppState.PupilRecords(1).Exercise02Completed(1))
+        Assert.True(AppState.PupilRecords(1).Exercise02Unlocked(2))
         form = MainWindow.Restart(form)
-        Assert.True(AppState.LanguageTables(1).Exercise02Unlocked(2))
-        Assert.Equal("1", AppState.LanguageTables(1).Exercise02Score1(1))
+        Assert.True(AppState.PupilRecords(1).Exercise02Unlocked(2))
+        Assert.Equal("1", AppState.PupilRecords(1).Exercise02Score1(1))
         form.Dispose()
     End Sub
 
@@ -99,8 +99,8 @@ Public Class GameTests
     Public Sub APartScoreUnlocksNothing()
         Dim form As frmBrainSchool = MainWindow.Open()
         MainWindow.PlayHeaviest(form, 7)
-        Assert.False(AppState.LanguageTables(1).Exercise02Completed(1))
-        Assert.False(AppState.LanguageTables(1).Exercise02Unlocked(2))
+        Assert.False(AppState.PupilRecords(1).Exercise02Completed(1))
+        Assert.False(AppState.PupilRecords(1).Exercise02Unlocked(2))
         form.Dispose()
     End Sub
 

@@ -41,7 +41,7 @@ Public Module MainWindow
     ''' </summary>
     Public Function Restart(ByVal form As frmBrainSchool) As frmBrainSchool
         form.Dispose()
-        AppState.RowCount = 0
+        AppState.CurrentPupil = 0
         Return Show()
     End Function
 

@@ -138,7 +138,7 @@ Public Class PanelTests
         Assert.Equal(16, AppState.LayoutInfo.QuestionCount)
         Assert.True(MainWindow.ShowsResult(form, "1"))
         ' The best word count is kept, and the reports count the round's grade, the lowest.
-        Assert.Equal("1", AppState.LanguageTables(1).Exercise08Score3(1))
+        Assert.Equal("1", AppState.PupilRecords(1).Exercise08Score3(1))
         Assert.Equal(99 * AppState.CellBounds.GrandMasterTime + AppState.CellBounds.MasterTime, form.PupilTotal(1))
         form.Dispose()
     End Sub

@@ -39,7 +39,7 @@ Public Class PatternTests
         Assert.True(game.IsDisposed)
         Assert.Equal(10, AppState.LayoutInfo.QuestionCount)
         Assert.True(MainWindow.ShowsResult(form, "9"))
-        Assert.Equal("5", AppState.LanguageTables(1).Exercise14Score1(5))
+        Assert.Equal("5", AppState.PupilRecords(1).Exercise14Score1(5))
         form.Dispose()
     End Sub
 
@@ -59,7 +59,7 @@ Public Class PatternTests
         form.timExamMode.Interval = 1
         Assert.True(MainWindow.WaitFor(form, Function() form.mnuMain.Enabled))
         Assert.True(game.IsDisposed)
-        Assert.Equal("1", AppState.LanguageTables(1).Counter3Value)
+        Assert.Equal("1", AppState.PupilRecords(1).Counter3Value)
         form.Dispose()
     End Sub
 
@@ -81,7 +81,7 @@ Public Class PatternTests
         Loop
         Assert.True(form.timHideExpertMessage.Enabled)
         Assert.False(form.timHideProgressMessage.Enabled)
-        Assert.True(AppState.LanguageTables(1).Exercise14Completed(5))
+        Assert.True(AppState.PupilRecords(1).Exercise14Completed(5))
         form.Dispose()
     End Sub
 

@@ -7,7 +7,7 @@ Public Class ReportTests
     <Fact>
     Public Sub EachProgressItemShowsTheCurrentPupilsProgress()
         Dim form As frmBrainSchool = MainWindow.Open()
-        AppState.LanguageTables(1).Exercise07Completed(1) = True
+        AppState.PupilRecords(1).Exercise07Completed(1) = True
         form.mnuProgressYear2.PerformClick()
         Assert.Equal(1, form.LevelsCompleted(2))
         Assert.Equal(0, form.LevelsCompleted(1))
@@ -30,8 +30,8 @@ Public Class ReportTests
         form.RecordGrade(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), 1, 3)
         Assert.Equal(99 * AppState.CellBounds.GrandMasterTime + AppState.CellBounds.BeginnerTime, form.PupilTotal(1))
         ' The time bonus of the sixth game counts each level, not the first five times.
-        AppState.LanguageTables(1).eKow8BSl9B(2) = True
-        AppState.LanguageTables(1).s5rwS1K4pH(2) = AppState.FifthGrid.QuizLength(2) / 2
+        AppState.PupilRecords(1).eKow8BSl9B(2) = True
+        AppState.PupilRecords(1).s5rwS1K4pH(2) = AppState.FifthGrid.QuizLength(2) / 2
         Assert.Equal(99 * AppState.CellBounds.GrandMasterTime + AppState.CellBounds.BeginnerTime * 1.5, form.PupilTotal(1))
         form.Dispose()
     End Sub
@@ -39,7 +39,7 @@ Public Class ReportTests
     <Fact>
     Public Sub TheClassReportsListTheTenPupilsAndTheViewsSwitch()
         Dim form As frmBrainSchool = MainWindow.Open()
-        AppState.LanguageTables(4).Counter2Value = "9"
+        AppState.PupilRecords(4).Counter2Value = "9"
         Dim views As New System.Collections.Generic.List(Of String)
         For Each item As MenuItem In {form.mnuDisplayClassTopScores, form.mnuDisplayClassTopExamResults, form.mnuByGrade, form.mnuByLevel}
             item.PerformClick()

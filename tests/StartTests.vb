@@ -29,25 +29,25 @@ Public Class StartTests
             form.LoadProfile()
             form.LoadGameData()
             Assert.True(System.IO.File.Exists(frmBrainSchool.DataFilePath()))
-            Dim firstName As String = AppState.LanguageTables(3).Caption
+            Dim firstName As String = AppState.PupilRecords(3).Caption
             Assert.False(String.IsNullOrEmpty(firstName))
 
-            AppState.LanguageTables(3).Caption = "Ann"
-            AppState.LanguageTables(3).Exercise05Completed(2) = True
-            AppState.RowCount = 3
+            AppState.PupilRecords(3).Caption = "Ann"
+            AppState.PupilRecords(3).Exercise05Completed(2) = True
+            AppState.CurrentPupil = 3
             AppState.CurrentRecord.SoundsEnabled = "0"
             frmBrainSchool.SaveRecords()
 
-            AppState.LanguageTables(3).Caption = firstName
-            AppState.LanguageTables(3).Exercise05Completed(2) = False
-            AppState.RowCount = 1
+            AppState.PupilRecords(3).Caption = firstName
+            AppState.PupilRecords(3).Exercise05Completed(2) = False
+            AppState.CurrentPupil = 1
             form.LoadSettings()
             form.LoadProfile()
             form.LoadGameData()
-            Assert.Equal("Ann", AppState.LanguageTables(3).Caption)
-            Assert.True(AppState.LanguageTables(3).Exercise05Completed(2))
-            Assert.False(AppState.LanguageTables(4).Exercise05Completed(2))
-            Assert.Equal(3, AppState.RowCount)
+            Assert.Equal("Ann", AppState.PupilRecords(3).Caption)
+            Assert.True(AppState.PupilRecords(3).Exercise05Completed(2))
+            Assert.False(AppState.PupilRecords(4).Exercise05Completed(2))
+            Assert.Equal(3, AppState.CurrentPupil)
             Assert.Equal("0", AppState.CurrentRecord.SoundsEnabled)
         End Using
     End Sub
@@ -60,7 +60,7 @@ Public Class StartTests
             Application.DoEvents()
             Assert.False(form.picSplash.Visible)
             Assert.True(form.mnuMain.Enabled)
-            Assert.Equal(AppState.LanguageTables(AppState.RowCount).Caption, form.Text)
+            Assert.Equal(AppState.PupilRecords(AppState.CurrentPupil).Caption, form.Text)
             Assert.True(form.mnuPlayer01.Checked)
             Assert.NotNull(form.picGameDisplay.Image)
             Assert.True(AppState.ActiveFlags.LargeScreen)

@@ -49,11 +49,11 @@ Partial Public Class frmBrainSchool
 				' The best score is kept as a string, so CDbl must be able to read it. A score
 				' only counts as a new record when it is strictly higher, so equalling the best
 				' saves nothing.
-				If Exam.Score > CDbl(Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Counter1Value) Then
+				If Exam.Score > CDbl(Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Counter1Value) Then
 					If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") Then
 						Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
 					End If
-					Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Counter1Value = CStr(Exam.Score)
+					Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Counter1Value = CStr(Exam.Score)
 					Imaging.AppState.LayoutInfo.NewRecord = True
 					' The new best is written straight away, not when the results close.
 					Call SaveRecords()
@@ -65,11 +65,11 @@ Partial Public Class frmBrainSchool
 				bYpos.Caption = StringDecoder.Decode("WQBlAGEAcgAgADIA")
 				bXPosTarget.Caption = CStr(Exam.Score)
 				bYPosTarget.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
-				If Exam.Score > CDbl(Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Counter2Value) Then
+				If Exam.Score > CDbl(Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Counter2Value) Then
 					If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") Then
 						Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
 					End If
-					Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Counter2Value = CStr(Exam.Score)
+					Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Counter2Value = CStr(Exam.Score)
 					Imaging.AppState.LayoutInfo.NewRecord = True
 					Call SaveRecords()
 				End If
@@ -80,11 +80,11 @@ Partial Public Class frmBrainSchool
 				bYpos.Caption = StringDecoder.Decode("WQBlAGEAcgAgADMA")
 				bXPosTarget.Caption = CStr(Exam.Score)
 				bYPosTarget.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
-				If Exam.Score > CDbl(Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Counter3Value) Then
+				If Exam.Score > CDbl(Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Counter3Value) Then
 					If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") Then
 						Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
 					End If
-					Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Counter3Value = CStr(Exam.Score)
+					Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Counter3Value = CStr(Exam.Score)
 					Imaging.AppState.LayoutInfo.NewRecord = True
 					Call SaveRecords()
 				End If
@@ -95,11 +95,11 @@ Partial Public Class frmBrainSchool
 				bYpos.Caption = StringDecoder.Decode("WQBlAGEAcgAgADQAIABGAGkAbgBhAGwAcwA=")
 				bXPosTarget.Caption = CStr(Exam.Score)
 				bYPosTarget.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
-				If Exam.Score > CDbl(Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Counter4Value) Then
+				If Exam.Score > CDbl(Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Counter4Value) Then
 					If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") Then
 						Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
 					End If
-					Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Counter4Value = CStr(Exam.Score)
+					Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Counter4Value = CStr(Exam.Score)
 					Imaging.AppState.LayoutInfo.NewRecord = True
 					Call SaveRecords()
 				End If
@@ -138,7 +138,7 @@ Partial Public Class frmBrainSchool
 	Private Function bTestAnswer_1() As Boolean
 		
 		' This returns the opposite of element 1, so it is True when that answer is not set.
-		If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise01Completed(1) Then
+		If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise01Completed(1) Then
 			bTestAnswer_1 = True
 		Else
 			bTestAnswer_1 = False
@@ -148,7 +148,7 @@ Partial Public Class frmBrainSchool
 	
 	Private Function bTestAnswer_2() As Boolean
 		
-		If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise02Completed(1) Then
+		If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise02Completed(1) Then
 			bTestAnswer_2 = True
 		Else
 			bTestAnswer_2 = False
@@ -158,7 +158,7 @@ Partial Public Class frmBrainSchool
 	
 	Private Function bTestAnswer_3() As Boolean
 		
-		If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise03Completed(1) Then
+		If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise03Completed(1) Then
 			bTestAnswer_3 = True
 		Else
 			bTestAnswer_3 = False

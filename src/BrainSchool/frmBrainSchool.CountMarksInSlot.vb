@@ -19,26 +19,26 @@ Partial Public Class frmBrainSchool
         Dim count As Integer
         ' Each line compares position 3 of one list with the decoded marker text. With VB string
         ' equality, an entry that is Nothing compares as an empty string rather than throwing.
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise01Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise02Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise03Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise04Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise05Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise06Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise07Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise08Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise09Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise10Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise11Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise12Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise13Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise14Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise15Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise16Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise17Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise18Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise19Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise20Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise01Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise02Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise03Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise04Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise05Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise06Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise07Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise08Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise09Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise10Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise11Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise12Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise13Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise14Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise15Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise16Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise17Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise18Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise19Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise20Grade(3) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
         ' Adding a twenty-first list means adding a line here and in both sibling functions, or
         ' the three slot counts stop covering the same lists.
         Return count
@@ -52,26 +52,26 @@ Partial Public Class frmBrainSchool
         Dim count As Integer
         ' Position 4 must stay the same on all twenty lines, or the count mixes categories from
         ' different slots.
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise01Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise02Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise03Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise04Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise05Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise06Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise07Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise08Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise09Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise10Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise11Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise12Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise13Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise14Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise15Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise16Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise17Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise18Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise19Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise20Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise01Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise02Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise03Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise04Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise05Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise06Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise07Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise08Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise09Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise10Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise11Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise12Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise13Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise14Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise15Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise16Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise17Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise18Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise19Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise20Grade(4) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
         ' The result ranges from 0 to 20, for example 7 when seven of the twenty lists carry the
         ' marker at position 4.
         Return count
@@ -85,26 +85,26 @@ Partial Public Class frmBrainSchool
         Dim count As Integer
         ' Position 5 must stay the same on all twenty lines, for the same reason as in the other
         ' two slots.
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise01Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise02Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise03Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise04Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise05Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise06Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise07Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise08Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise09Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise10Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise11Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise12Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise13Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise14Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise15Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise16Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise17Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise18Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise19Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
-        If Global.Imaging.AppState.LanguageTables(CInt(index)).Exercise20Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise01Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise02Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise03Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise04Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise05Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise06Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise07Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise08Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise09Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise10Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise11Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise12Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise13Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise14Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise15Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise16Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise17Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise18Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise19Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
+        If Global.Imaging.AppState.PupilRecords(CInt(index)).Exercise20Grade(5) = StringDecoder.TextCodec.Decode("MQA=") Then count += 1
         Return count
     End Function
 

@@ -17,64 +17,64 @@ Partial Public Class frmBrainSchool
 
         ' Only an exact "-" counts; a blank, a space or any other value here leaves the count
         ' unchanged. For example, dashes in Column03 and Column17 only give 2.
-        If AppState.LanguageTables(tableIndex).Exercise01Grade(1) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise01Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise02Grade(1) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise02Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise03Grade(1) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise03Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise04Grade(1) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise04Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise05Grade(1) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise05Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise06Grade(1) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise06Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise07Grade(1) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise07Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise08Grade(1) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise08Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise09Grade(1) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise09Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise10Grade(1) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise10Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise11Grade(1) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise11Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise12Grade(1) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise12Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise13Grade(1) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise13Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise14Grade(1) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise14Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise15Grade(1) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise15Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise16Grade(1) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise16Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise17Grade(1) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise17Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise18Grade(1) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise18Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise19Grade(1) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise19Grade(1) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise20Grade(1) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise20Grade(1) = "-" Then
             count = count + 1
         End If
 
@@ -90,64 +90,64 @@ Partial Public Class frmBrainSchool
         Dim count As Integer
 
 
-        If AppState.LanguageTables(tableIndex).Exercise01Grade(2) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise01Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise02Grade(2) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise02Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise03Grade(2) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise03Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise04Grade(2) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise04Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise05Grade(2) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise05Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise06Grade(2) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise06Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise07Grade(2) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise07Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise08Grade(2) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise08Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise09Grade(2) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise09Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise10Grade(2) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise10Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise11Grade(2) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise11Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise12Grade(2) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise12Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise13Grade(2) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise13Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise14Grade(2) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise14Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise15Grade(2) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise15Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise16Grade(2) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise16Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise17Grade(2) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise17Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise18Grade(2) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise18Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise19Grade(2) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise19Grade(2) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise20Grade(2) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise20Grade(2) = "-" Then
             count = count + 1
         End If
 
@@ -161,64 +161,64 @@ Partial Public Class frmBrainSchool
         Dim count As Integer
 
 
-        If AppState.LanguageTables(tableIndex).Exercise01Grade(3) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise01Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise02Grade(3) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise02Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise03Grade(3) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise03Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise04Grade(3) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise04Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise05Grade(3) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise05Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise06Grade(3) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise06Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise07Grade(3) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise07Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise08Grade(3) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise08Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise09Grade(3) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise09Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise10Grade(3) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise10Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise11Grade(3) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise11Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise12Grade(3) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise12Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise13Grade(3) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise13Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise14Grade(3) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise14Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise15Grade(3) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise15Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise16Grade(3) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise16Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise17Grade(3) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise17Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise18Grade(3) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise18Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise19Grade(3) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise19Grade(3) = "-" Then
             count = count + 1
         End If
-        If AppState.LanguageTables(tableIndex).Exercise20Grade(3) = "-" Then
+        If AppState.PupilRecords(tableIndex).Exercise20Grade(3) = "-" Then
             count = count + 1
         End If
 

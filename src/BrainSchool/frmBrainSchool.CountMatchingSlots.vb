@@ -14,26 +14,26 @@ Partial Public Class frmBrainSchool
         ' calls. The checks are independent of each other, so their order does not change the
         ' result. Any new slot needs its own line here and in the two sibling functions, or the
         ' counts will disagree.
-        If Imaging.AppState.LanguageTables(index).Exercise01Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise02Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise03Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise04Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise05Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise06Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise07Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise08Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise09Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise10Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise11Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise12Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise13Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise14Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise15Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise16Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise17Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise18Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise19Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise20Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise01Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise02Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise03Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise04Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise05Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise06Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise07Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise08Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise09Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise10Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise11Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise12Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise13Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise14Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise15Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise16Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise17Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise18Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise19Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise20Grade(2) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
         ' Assigning to the function name sets the return value. This count of 0 to 20 is what
         ' callers receive.
         CountMatchingSlotsAt2 = count
@@ -45,26 +45,26 @@ Partial Public Class frmBrainSchool
     ''' </summary>
     Private Function CountMatchingSlotsAt3(ByVal index As Object) As Integer
         Dim count As Integer
-        If Imaging.AppState.LanguageTables(index).Exercise01Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise02Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise03Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise04Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise05Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise06Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise07Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise08Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise09Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise10Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise11Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise12Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise13Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise14Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise15Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise16Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise17Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise18Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise19Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise20Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise01Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise02Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise03Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise04Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise05Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise06Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise07Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise08Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise09Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise10Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise11Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise12Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise13Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise14Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise15Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise16Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise17Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise18Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise19Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise20Grade(3) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
         CountMatchingSlotsAt3 = count
     End Function
 
@@ -76,26 +76,26 @@ Partial Public Class frmBrainSchool
         Dim count As Integer
         ' Every slot here is read at element 4. A line that reads a different element would still
         ' compile but would make this count differ from the other two.
-        If Imaging.AppState.LanguageTables(index).Exercise01Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise02Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise03Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise04Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise05Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise06Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise07Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise08Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise09Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise10Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise11Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise12Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise13Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise14Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise15Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise16Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise17Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise18Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise19Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
-        If Imaging.AppState.LanguageTables(index).Exercise20Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise01Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise02Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise03Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise04Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise05Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise06Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise07Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise08Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise09Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise10Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise11Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise12Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise13Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise14Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise15Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise16Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise17Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise18Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise19Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
+        If Imaging.AppState.PupilRecords(index).Exercise20Grade(4) = StringDecoder.TextCodec.Decode("MAA=") Then count += 1
         CountMatchingSlotsAt4 = count
     End Function
 

@@ -15,64 +15,64 @@ Partial Public Class frmBrainSchool
         ' CInt runs on every comparison, so a tableIndex that cannot convert to Integer throws
         ' InvalidCastException here, before anything is counted. A fractional value is rounded to
         ' the nearest even integer, so 2.5 reads table 2 and 3.5 reads table 4.
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise01Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise01Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise02Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise02Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise03Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise03Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise04Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise04Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise05Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise05Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise06Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise06Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise07Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise07Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise08Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise08Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise09Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise09Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise10Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise10Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise11Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise11Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise12Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise12Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise13Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise13Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise14Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise14Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise15Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise15Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise16Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise16Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise17Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise17Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise18Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise18Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise19Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise19Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise20Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise20Grade(2) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
         ' The result depends only on index 2, so a match at index 3 or 4 of the same entry is not
@@ -88,64 +88,64 @@ Partial Public Class frmBrainSchool
         ' The marker is decoded again for each comparison, so all sixty checks across the three
         ' functions compare against the same decoded value only as long as the Decode call returns
         ' the same result for the same input.
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise01Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise01Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise02Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise02Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise03Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise03Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise04Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise04Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise05Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise05Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise06Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise06Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise07Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise07Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise08Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise08Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise09Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise09Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise10Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise10Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise11Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise11Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise12Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise12Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise13Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise13Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise14Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise14Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise15Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise15Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise16Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise16Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise17Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise17Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise18Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise18Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise19Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise19Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise20Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise20Grade(3) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
         Return count
@@ -159,64 +159,64 @@ Partial Public Class frmBrainSchool
         Dim count As Integer
         ' Changing the index here changes only this function's count. Keep it in step with the
         ' position the screen's results expect for this count.
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise01Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise01Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise02Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise02Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise03Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise03Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise04Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise04Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise05Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise05Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise06Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise06Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise07Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise07Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise08Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise08Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise09Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise09Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise10Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise10Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise11Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise11Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise12Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise12Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise13Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise13Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise14Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise14Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise15Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise15Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise16Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise16Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise17Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise17Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise18Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise18Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise19Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise19Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
-        If (Global.Imaging.AppState.LanguageTables(CInt(tableIndex)).Exercise20Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
+        If (Global.Imaging.AppState.PupilRecords(CInt(tableIndex)).Exercise20Grade(4) = StringDecoder.TextCodec.Decode("MwA=")) Then
             count = count + 1
         End If
         ' Returns the number of entries with the marker at index 4, in the range 0 to 20.

@@ -14,64 +14,64 @@ Partial Public Class frmBrainSchool
         ' CInt on an Object argument: Nothing becomes 0, a numeric string is parsed, and a
         ' fractional value is rounded to the nearest even integer (2.5 gives 2, 3.5 gives 4). Text
         ' that is not a number throws InvalidCastException before any slot is read.
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise01Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise01Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise02Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise02Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise03Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise03Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise04Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise04Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise05Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise05Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise06Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise06Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise07Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise07Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise08Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise08Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise09Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise09Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise10Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise10Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise11Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise11Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise12Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise12Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise13Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise13Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise14Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise14Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise15Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise15Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise16Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise16Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise17Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise17Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise18Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise18Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise19Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise19Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise20Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise20Grade(3) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
         ' Each check is a separate If, not an ElseIf, so every slot is tested even after a match.
@@ -85,64 +85,64 @@ Partial Public Class frmBrainSchool
     ''' </summary>
     Private Function CountSlotsAt4(ByVal ABC As Object) As Integer
         Dim ret As Integer
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise01Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise01Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise02Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise02Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise03Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise03Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise04Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise04Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise05Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise05Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise06Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise06Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise07Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise07Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise08Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise08Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise09Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise09Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise10Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise10Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise11Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise11Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise12Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise12Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise13Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise13Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise14Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise14Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise15Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise15Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise16Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise16Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise17Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise17Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise18Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise18Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise19Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise19Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise20Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise20Grade(4) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
         Return ret
@@ -152,64 +152,64 @@ Partial Public Class frmBrainSchool
     ''' </summary>
     Private Function CountSlotsAt5(ByVal ABC As Object) As Integer
         Dim ret As Integer
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise01Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise01Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise02Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise02Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise03Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise03Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise04Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise04Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise05Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise05Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise06Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise06Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise07Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise07Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise08Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise08Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise09Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise09Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise10Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise10Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise11Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise11Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise12Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise12Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise13Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise13Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise14Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise14Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise15Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise15Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise16Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise16Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise17Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise17Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise18Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise18Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise19Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise19Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
-        If Global.Imaging.AppState.LanguageTables(CInt(ABC)).Exercise20Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
+        If Global.Imaging.AppState.PupilRecords(CInt(ABC)).Exercise20Grade(5) = Global.StringDecoder.TextCodec.Decode("NAA=") Then
             ret += 1
         End If
         ' The checks run from Slot01 to Slot20, but their order does not change the count.

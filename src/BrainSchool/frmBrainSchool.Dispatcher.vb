@@ -31,7 +31,7 @@ Partial Public Class frmBrainSchool
     ''' <summary>
     ''' Starts the requested game at the requested level, or routes to a refusal. Every case runs
     ''' the same steps in the same order: the per-game unlock check for the current pupil's entry of
-    ''' LanguageTables, then the tk test, then the optional start sound, then the game's own launch
+    ''' PupilRecords, then the tk test, then the optional start sound, then the game's own launch
     ''' method. A gameName that matches no case leaves only the two assignments below as effects.
     ''' </summary>
     Private Sub ChooseGame(ByVal gameName As String, ByVal level As Integer)
@@ -52,7 +52,7 @@ Partial Public Class frmBrainSchool
 
                 ' The unlock check comes first. A level that fails it goes to ShowLevelLocked even when
                 ' tk is False, so di is reached only for levels that are already unlocked.
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise01Unlocked(chosenLevel) Then
+                If Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise01Unlocked(chosenLevel) Then
 
                     ' In this case and the next four, levels of 1 or less skip the tk test and
                     ' launch after the unlock check alone. That includes 0 and negative values,
@@ -86,7 +86,7 @@ Partial Public Class frmBrainSchool
 
             Case StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA==")
 
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise02Unlocked(chosenLevel) Then
+                If Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise02Unlocked(chosenLevel) Then
 
                     If chosenLevel > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -108,7 +108,7 @@ Partial Public Class frmBrainSchool
 
             Case StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA=")
 
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise05Unlocked(chosenLevel) Then
+                If Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise05Unlocked(chosenLevel) Then
 
                     If chosenLevel > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -130,7 +130,7 @@ Partial Public Class frmBrainSchool
 
 
             Case StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA=")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise04Unlocked(chosenLevel) Then
+                If Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise04Unlocked(chosenLevel) Then
 
                     If chosenLevel > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -151,7 +151,7 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA=")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise03Unlocked(chosenLevel) Then
+                If Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise03Unlocked(chosenLevel) Then
 
                     If chosenLevel > 1 And Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -172,7 +172,7 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise07Unlocked(chosenLevel) Then
+                If Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise07Unlocked(chosenLevel) Then
 
                     ' From this case on, the tk test has no level condition. A False tk sends
                     ' every level, level 1 included, to di. The first five cases are the only ones
@@ -198,7 +198,7 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise18Unlocked(chosenLevel) Then
+                If Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise18Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -219,7 +219,7 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise20Unlocked(chosenLevel) Then
+                If Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise20Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -240,7 +240,7 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA==")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise14Unlocked(chosenLevel) Then
+                If Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise14Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -261,7 +261,7 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA==")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise09Unlocked(chosenLevel) Then
+                If Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise09Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -282,7 +282,7 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA==")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise10Unlocked(chosenLevel) Then
+                If Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise10Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -303,7 +303,7 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise17Unlocked(chosenLevel) Then
+                If Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise17Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -324,7 +324,7 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA=")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise11Unlocked(chosenLevel) Then
+                If Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise11Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -345,7 +345,7 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise16Unlocked(chosenLevel) Then
+                If Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise16Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -366,7 +366,7 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise19Unlocked(chosenLevel) Then
+                If Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise19Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -387,7 +387,7 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA=")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise06Unlocked(chosenLevel) Then
+                If Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise06Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -408,7 +408,7 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA=")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise08Unlocked(chosenLevel) Then
+                If Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise08Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -429,7 +429,7 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA=")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise15Unlocked(chosenLevel) Then
+                If Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise15Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -450,7 +450,7 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA")
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise13Unlocked(chosenLevel) Then
+                If Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise13Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 
@@ -471,11 +471,11 @@ Partial Public Class frmBrainSchool
                 End If
 
             Case StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA")
-                ' Each case calls its own unlock array on the same LanguageTables entry. Adding a
+                ' Each case calls its own unlock array on the same PupilRecords entry. Adding a
                 ' game means adding a case with its own check and launch method, and choosing
                 ' between the level-limited tk rule of the first five cases and the all-levels
                 ' rule used here.
-                If Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise12Unlocked(chosenLevel) Then
+                If Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise12Unlocked(chosenLevel) Then
 
                     If Not LYMDvtoCLYMDvtYahaX.DSwuDqoBDSwuDqTNX9i.tk Then
 

@@ -221,7 +221,7 @@ Partial Public Class frmBrainSchool
     ''' </summary>
     Friend Sub LoadProfile()
         Dim entries = ReadDataFile()
-        Imaging.AppState.RowCount = If(entries.ContainsKey("Pupil"), CInt(entries("Pupil")(0)), 1)
+        Imaging.AppState.CurrentPupil = If(entries.ContainsKey("Pupil"), CInt(entries("Pupil")(0)), 1)
     End Sub
 
     ''' <summary>
@@ -232,9 +232,9 @@ Partial Public Class frmBrainSchool
         Dim existed As Boolean = System.IO.File.Exists(DataFilePath())
         Dim entries = ReadDataFile()
         For pupil As Integer = 0 To 10
-            Imaging.AppState.LanguageTables(pupil) = CType(Imaging.AppState.NewSizedRecord(GetType(Imaging.AppState.LanguageTable)), Imaging.AppState.LanguageTable)
+            Imaging.AppState.PupilRecords(pupil) = CType(Imaging.AppState.NewSizedRecord(GetType(Imaging.AppState.PupilRecord)), Imaging.AppState.PupilRecord)
             If pupil > 0 Then InitializeLevel(pupil)
-            Dim record As ValueType = Imaging.AppState.LanguageTables(pupil)
+            Dim record As ValueType = Imaging.AppState.PupilRecords(pupil)
             For Each field As System.Reflection.FieldInfo In record.GetType().GetFields()
                 Dim key As String = pupil & "." & field.Name
                 If Not entries.ContainsKey(key) Then Continue For
@@ -247,7 +247,7 @@ Partial Public Class frmBrainSchool
                     field.SetValue(record, Convert.ChangeType(entries(key)(0), field.FieldType))
                 End If
             Next
-            Imaging.AppState.LanguageTables(pupil) = CType(record, Imaging.AppState.LanguageTable)
+            Imaging.AppState.PupilRecords(pupil) = CType(record, Imaging.AppState.PupilRecord)
         Next
         If Not existed Then SaveRecords()
     End Sub
@@ -257,9 +257,9 @@ Partial Public Class frmBrainSchool
         lines.Add("SoundsEnabled" & ControlChars.Tab & Imaging.AppState.CurrentRecord.SoundsEnabled)
         lines.Add("PianoEnabled" & ControlChars.Tab & Imaging.AppState.CurrentRecord.PianoEnabled)
         lines.Add("QuitRequested" & ControlChars.Tab & Imaging.AppState.CurrentRecord.QuitRequested)
-        lines.Add("Pupil" & ControlChars.Tab & Imaging.AppState.RowCount)
+        lines.Add("Pupil" & ControlChars.Tab & Imaging.AppState.CurrentPupil)
         For pupil As Integer = 1 To 10
-            Dim record As Object = Imaging.AppState.LanguageTables(pupil)
+            Dim record As Object = Imaging.AppState.PupilRecords(pupil)
             For Each field As System.Reflection.FieldInfo In record.GetType().GetFields()
                 Dim value As Object = field.GetValue(record)
                 If value Is Nothing Then Continue For
@@ -283,8 +283,8 @@ Partial Public Class frmBrainSchool
     Private Sub ApplySettings()
         Dim items() As MenuItem = {mnuPlayer01, mnuPlayer02, mnuPlayer03, mnuPlayer04, mnuPlayer05, mnuPlayer06, mnuPlayer07, mnuPlayer08, mnuPlayer09, mnuPlayer10}
         For pupil As Integer = 1 To 10
-            items(pupil - 1).Text = Imaging.AppState.LanguageTables(pupil).Caption
-            items(pupil - 1).Checked = pupil = Imaging.AppState.RowCount
+            items(pupil - 1).Text = Imaging.AppState.PupilRecords(pupil).Caption
+            items(pupil - 1).Checked = pupil = Imaging.AppState.CurrentPupil
         Next
     End Sub
 #End Region

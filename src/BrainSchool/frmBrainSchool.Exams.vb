@@ -43,10 +43,10 @@ Partial Public Class frmBrainSchool
         GameState.Exam.Running = False
         GameState.Exam.Finished = Not timedOut
         GameState.Exam.Score = Imaging.AppState.LayoutInfo.CorrectCount
-        Dim record As ValueType = Imaging.AppState.LanguageTables(Imaging.AppState.RowCount)
+        Dim record As ValueType = Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil)
         Dim history As Reflection.FieldInfo = record.GetType().GetField("Counter" & GameState.Exam.Kind & "Text")
         history.SetValue(record, history.GetValue(record) & String.Join(",", Today.Day, Today.Month, Today.Year, GameState.Exam.Score) & ",")
-        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount) = CType(record, Imaging.AppState.LanguageTable)
+        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil) = CType(record, Imaging.AppState.PupilRecord)
         SaveRecords()
         For Each game As Form In Application.OpenForms.Cast(Of Form)().ToArray()
             If game IsNot Me Then game.Close()
@@ -100,7 +100,7 @@ Partial Public Class frmBrainSchool
     ''' A pupil's exam results: the best score of each year's exam added up.
     ''' </summary>
     Friend Function PupilExamTotal(ByVal index As Integer) As Double
-        Dim record As Imaging.AppState.LanguageTable = Imaging.AppState.LanguageTables(index)
+        Dim record As Imaging.AppState.PupilRecord = Imaging.AppState.PupilRecords(index)
         Return Val(record.Counter1Value) + Val(record.Counter2Value) + Val(record.Counter3Value) + Val(record.Counter4Value)
     End Function
 
@@ -122,7 +122,7 @@ Partial Public Class frmBrainSchool
         _graphics.DrawString(title, Imaging.AppState.BoldText14Font, _textBrush, 10, 6)
         Dim pupils = Enumerable.Range(1, 10).OrderByDescending(Function(pupil) total(pupil)).ToArray()
         For place As Integer = 0 To 9
-            _graphics.DrawString((place + 1) & ". " & Imaging.AppState.LanguageTables(pupils(place)).Caption & "   " & FormatScore(total(pupils(place))), Imaging.AppState.Text12Font, _textBrush, 10, 36 + place * 22)
+            _graphics.DrawString((place + 1) & ". " & Imaging.AppState.PupilRecords(pupils(place)).Caption & "   " & FormatScore(total(pupils(place))), Imaging.AppState.Text12Font, _textBrush, 10, 36 + place * 22)
         Next
         picGameDisplay.Image = _backBuffer
         picGameDisplay.Refresh()
@@ -161,7 +161,7 @@ Partial Public Class frmBrainSchool
             Controls.Add(_graph)
         End If
         Dim colours() As Color = {Color.Blue, Color.Red, Color.Green, Color.Orange}
-        Dim record As Imaging.AppState.LanguageTable = Imaging.AppState.LanguageTables(Imaging.AppState.RowCount)
+        Dim record As Imaging.AppState.PupilRecord = Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil)
         Dim histories() As String = {record.Counter1Text, record.Counter2Text, record.Counter3Text, record.Counter4Text}
         _graph.SetButtonImages(_markerImages(1), _markerImages(2), _markerImages(3), _bonusImages(1))
         _graph.SetTrackCount(years.Length)
@@ -170,7 +170,7 @@ Partial Public Class frmBrainSchool
             _graph.SetGridStyle(track, Color.LightGray, 5)
             _graph.LoadEntries(track, histories(years(track) - 1))
         Next
-        _graph.Text = Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Caption & ": " & title
+        _graph.Text = Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Caption & ": " & title
         _graph.SetSelectedDate(Date.MinValue)
         _graph.SetBounds(0, 0, ClientSize.Width, ClientSize.Height)
         _graph.Visible = True

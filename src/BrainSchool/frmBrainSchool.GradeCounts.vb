@@ -54,7 +54,7 @@ Partial Public Class frmBrainSchool
     End Function
 
     Private Function CountGrades(ByVal index As Object, ByVal position As Integer, ByVal grade As String) As Integer
-        Dim record As ValueType = Imaging.AppState.LanguageTables(CInt(index))
+        Dim record As ValueType = Imaging.AppState.PupilRecords(CInt(index))
         For game As Integer = 1 To 20
             Dim grades() As String = CType(record.GetType().GetField("Exercise" & game.ToString("00") & "Grade").GetValue(record), String())
             If grades(position) = grade Then CountGrades += 1

@@ -153,7 +153,7 @@ Partial Public Class frmBrainSchool
     ''' levels completed on each page for the overall view.
     ''' </summary>
     Private Sub ShowProgress()
-        Dim pupil As String = Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Caption
+        Dim pupil As String = Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Caption
         If mProgressVars.ShowLevel2 Then
             DrawMenuPage()
             _state.ShowScore = True
@@ -180,7 +180,7 @@ Partial Public Class frmBrainSchool
     ''' The levels the current pupil has completed in the five games of a year's page.
     ''' </summary>
     Friend Function LevelsCompleted(ByVal year As Integer) As Integer
-        Dim record As ValueType = Imaging.AppState.LanguageTables(Imaging.AppState.RowCount)
+        Dim record As ValueType = Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil)
         For game As Integer = year * 5 - 4 To year * 5
             Dim completed() As Boolean = CType(record.GetType().GetField("Exercise" & game.ToString("00") & "Completed").GetValue(record), Boolean())
             For level As Integer = 1 To 5

@@ -4,7 +4,7 @@ Partial Public Class frmBrainSchool
 
 #Region "Pupils"
     Private Sub mnuPlayer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPlayer01.Click, mnuPlayer02.Click, mnuPlayer03.Click, mnuPlayer04.Click, mnuPlayer05.Click, mnuPlayer06.Click, mnuPlayer07.Click, mnuPlayer08.Click, mnuPlayer09.Click, mnuPlayer10.Click
-        Imaging.AppState.RowCount = CType(sender, MenuItem).Index + 1
+        Imaging.AppState.CurrentPupil = CType(sender, MenuItem).Index + 1
         ShowPupil()
     End Sub
 
@@ -13,13 +13,13 @@ Partial Public Class frmBrainSchool
     ''' </summary>
     Private Sub ShowPupil()
         ApplySettings()
-        Text = Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Caption
+        Text = Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Caption
         SaveRecords()
         DrawMenuPage()
     End Sub
 
     Private Sub mnuEditPlayerName_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuEditPlayerName.Click
-        txtPupilName.Text = Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Caption
+        txtPupilName.Text = Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Caption
         fraEditPupilsName.Visible = True
         fraEditPupilsName.BringToFront()
         txtPupilName.Focus()
@@ -28,13 +28,13 @@ Partial Public Class frmBrainSchool
     Private Sub txtPupilName_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtPupilName.KeyDown
         If e.KeyCode <> Keys.Enter Then Exit Sub
         e.SuppressKeyPress = True
-        If txtPupilName.Text.Trim() <> "" Then Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Caption = txtPupilName.Text.Trim()
+        If txtPupilName.Text.Trim() <> "" Then Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Caption = txtPupilName.Text.Trim()
         fraEditPupilsName.Visible = False
         ShowPupil()
     End Sub
 
     Private Sub mnuResetCurrentPupilResults_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuResetCurrentPupilResults.Click
-        ResetResults(Imaging.AppState.RowCount)
+        ResetResults(Imaging.AppState.CurrentPupil)
         ShowPupil()
     End Sub
 
@@ -49,9 +49,9 @@ Partial Public Class frmBrainSchool
     ''' A pupil's results start again as InitializeLevel starts them; the pupil keeps the name.
     ''' </summary>
     Private Sub ResetResults(ByVal pupil As Integer)
-        Dim name As String = Imaging.AppState.LanguageTables(pupil).Caption
+        Dim name As String = Imaging.AppState.PupilRecords(pupil).Caption
         InitializeLevel(pupil)
-        Imaging.AppState.LanguageTables(pupil).Caption = name
+        Imaging.AppState.PupilRecords(pupil).Caption = name
     End Sub
 #End Region
 

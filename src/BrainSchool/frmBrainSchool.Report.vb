@@ -71,14 +71,14 @@ Partial Public Class frmBrainSchool
             Cursor.Current = Cursors.WaitCursor
 
             ' Each row's count is reset and then built as the sum of five per-position counts, all
-            ' taken over AppState.RowCount.
+            ' taken over AppState.CurrentPupil.
             rowCount = 0
 
-            rowCount += CountMatchingSlotsAt5(AppState.RowCount)
-            rowCount += CountMatchingSlotsAt4(AppState.RowCount)
-            rowCount += CountMatchingSlotsAt3(AppState.RowCount)
-            rowCount += CountMatchingSlotsAt2(AppState.RowCount)
-            rowCount += CountMatchingSlotsAt1(AppState.RowCount)
+            rowCount += CountMatchingSlotsAt5(AppState.CurrentPupil)
+            rowCount += CountMatchingSlotsAt4(AppState.CurrentPupil)
+            rowCount += CountMatchingSlotsAt3(AppState.CurrentPupil)
+            rowCount += CountMatchingSlotsAt2(AppState.CurrentPupil)
+            rowCount += CountMatchingSlotsAt1(AppState.CurrentPupil)
 
             ' A row's score is its match count times that row's point value. For example, 3
             ' matches × 50 points gives 150.
@@ -120,11 +120,11 @@ Partial Public Class frmBrainSchool
             rowTop = rowTop + rowHeight
 
             rowCount = 0
-            rowCount += CountMarksInSlot5(AppState.RowCount)
-            rowCount += CountMarksInSlot4(AppState.RowCount)
-            rowCount += CountMarksInSlot3(AppState.RowCount)
-            rowCount += CountMarksInSlot2(AppState.RowCount)
-            rowCount += CountMarksInSlot1(AppState.RowCount)
+            rowCount += CountMarksInSlot5(AppState.CurrentPupil)
+            rowCount += CountMarksInSlot4(AppState.CurrentPupil)
+            rowCount += CountMarksInSlot3(AppState.CurrentPupil)
+            rowCount += CountMarksInSlot2(AppState.CurrentPupil)
+            rowCount += CountMarksInSlot1(AppState.CurrentPupil)
 
             rowScore = CDbl(rowCount) * AppState.CellBounds.IntermediateTime
 
@@ -152,11 +152,11 @@ Partial Public Class frmBrainSchool
             rowTop = rowTop + rowHeight
 
             rowCount = 0
-            rowCount += CountMatchesInPosition5(AppState.RowCount)
-            rowCount += CountMatchesAtIndex4(AppState.RowCount)
-            rowCount += CountMatchesInPosition3(AppState.RowCount)
-            rowCount += CountMatchesInPosition2(AppState.RowCount)
-            rowCount += CountMatchesInPosition1(AppState.RowCount)
+            rowCount += CountMatchesInPosition5(AppState.CurrentPupil)
+            rowCount += CountMatchesAtIndex4(AppState.CurrentPupil)
+            rowCount += CountMatchesInPosition3(AppState.CurrentPupil)
+            rowCount += CountMatchesInPosition2(AppState.CurrentPupil)
+            rowCount += CountMatchesInPosition1(AppState.CurrentPupil)
 
             rowScore = CDbl(rowCount) * AppState.CellBounds.AdvancedTime
 
@@ -184,11 +184,11 @@ Partial Public Class frmBrainSchool
             rowTop = rowTop + rowHeight
 
             rowCount = 0
-            rowCount += CountMatchesInSlot5(AppState.RowCount)
-            rowCount += CountSlotFourMatches(AppState.RowCount)
-            rowCount += CountSlotThreeMatches(AppState.RowCount)
-            rowCount += CountSlotTwoMatches(AppState.RowCount)
-            rowCount += CountMatchesAtIndex1(AppState.RowCount)
+            rowCount += CountMatchesInSlot5(AppState.CurrentPupil)
+            rowCount += CountSlotFourMatches(AppState.CurrentPupil)
+            rowCount += CountSlotThreeMatches(AppState.CurrentPupil)
+            rowCount += CountSlotTwoMatches(AppState.CurrentPupil)
+            rowCount += CountMatchesAtIndex1(AppState.CurrentPupil)
 
             rowScore = CDbl(rowCount) * AppState.CellBounds.ExpertTime
 
@@ -216,11 +216,11 @@ Partial Public Class frmBrainSchool
             rowTop = rowTop + rowHeight
 
             rowCount = 0
-            rowCount += CountSlotsAt5(AppState.RowCount)
-            rowCount += CountSlotsAt4(AppState.RowCount)
-            rowCount += CountSlotsAt3(AppState.RowCount)
-            rowCount += CountMatchesInSlot2(AppState.RowCount)
-            rowCount += CountMatchesInSlot1(AppState.RowCount)
+            rowCount += CountSlotsAt5(AppState.CurrentPupil)
+            rowCount += CountSlotsAt4(AppState.CurrentPupil)
+            rowCount += CountSlotsAt3(AppState.CurrentPupil)
+            rowCount += CountMatchesInSlot2(AppState.CurrentPupil)
+            rowCount += CountMatchesInSlot1(AppState.CurrentPupil)
 
             rowScore = CDbl(rowCount) * AppState.CellBounds.MasterTime
 
@@ -248,11 +248,11 @@ Partial Public Class frmBrainSchool
             rowTop = rowTop + rowHeight
 
             rowCount = 0
-            rowCount += CountSixthRowSlot5(AppState.RowCount)
-            rowCount += CountSixthRowSlot4(AppState.RowCount)
-            rowCount += CountMatchesAtIndex3(AppState.RowCount)
-            rowCount += CountMatchesAtIndex2(AppState.RowCount)
-            rowCount += CountMatchesAtIndex12(AppState.RowCount)
+            rowCount += CountSixthRowSlot5(AppState.CurrentPupil)
+            rowCount += CountSixthRowSlot4(AppState.CurrentPupil)
+            rowCount += CountMatchesAtIndex3(AppState.CurrentPupil)
+            rowCount += CountMatchesAtIndex2(AppState.CurrentPupil)
+            rowCount += CountMatchesAtIndex12(AppState.CurrentPupil)
 
             rowScore = CDbl(rowCount) * AppState.CellBounds.GrandMasterTime
 
@@ -282,7 +282,7 @@ Partial Public Class frmBrainSchool
             Cursor.Current = Cursors.Default
 
             ' The time bonus is added after the row scores, so the grand total includes it.
-            timeBonus = CalculateTotal(AppState.RowCount)
+            timeBonus = CalculateTotal(AppState.CurrentPupil)
             totalScore += timeBonus
 
             bonusText = StringDecoder.TextCodec.Decode("KwAgAA==") & timeBonus & StringDecoder.TextCodec.Decode("IABUAGkAbQBlACAAQgBvAG4AdQBzAA==")

@@ -61,7 +61,7 @@ Partial Public Class frmBrainSchool
     Friend Sub RecordGrade(ByVal gameName As String, ByVal level As Integer, ByVal grade As Integer)
         Dim game As Integer = Array.IndexOf(New String() {gszMagicHat, gszHeaviest, gszSimpleSums, gszPlasticPuzzle, gszShapeMaths, gszTables, gszBlocks, gszClassRegister, gszTwins, gszPaperPuzzle, gszSchoolTrip, gszSchoolBus, gszSyllables, gszNumberPatterns, gszWordsworth, gszRomanHistory, gszMusicLessons, gszKakuro, gszSuDoku, gszMaze}, gameName) + 1
         If game = 0 Or level < 1 Or level > 5 Then Exit Sub
-        Dim record As ValueType = Imaging.AppState.LanguageTables(Imaging.AppState.RowCount)
+        Dim record As ValueType = Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil)
         Dim grades() As String = CType(record.GetType().GetField("Exercise" & game.ToString("00") & "Grade").GetValue(record), String())
         If Not IsNumeric(grades(level)) OrElse CInt(grades(level)) > grade Then grades(level) = CStr(grade)
     End Sub

@@ -87,12 +87,12 @@ Partial Public Class frmBrainSchool
             '========================================================================================================
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
             '=== Calculate and Display Score Data Section ===
-            count1 = CountMatchingSlotsAt1(AppState.RowCount)
-            count2 = CountMarksInSlot1(AppState.RowCount)
-            count3 = CountMatchesInPosition1(AppState.RowCount)
-            count4 = CountMatchesAtIndex1(AppState.RowCount)
-            count5 = CountMatchesInSlot1(AppState.RowCount)
-            count6 = CountMatchesAtIndex12(AppState.RowCount)
+            count1 = CountMatchingSlotsAt1(AppState.CurrentPupil)
+            count2 = CountMarksInSlot1(AppState.CurrentPupil)
+            count3 = CountMatchesInPosition1(AppState.CurrentPupil)
+            count4 = CountMatchesAtIndex1(AppState.CurrentPupil)
+            count5 = CountMatchesInSlot1(AppState.CurrentPupil)
+            count6 = CountMatchesAtIndex12(AppState.CurrentPupil)
             ' The six counts line up with Weight1 to Weight6 and with Icon1 to Icon6 by position,
             ' so reordering any one of these breaks the pairing. For example, a count1 of 3 with
             ' Weight1 of 10 and a count2 of 1 with Weight2 of 5 (all other counts zero) gives a
@@ -161,12 +161,12 @@ Partial Public Class frmBrainSchool
 
             ' Each level has its own set of count functions, but the slots keep the same order as
             ' level 1, so the icons and weights still match.
-            count1 = CountMatchingSlotsAt2(AppState.RowCount)
-            count2 = CountMarksInSlot2(AppState.RowCount)
-            count3 = CountMatchesInPosition2(AppState.RowCount)
-            count4 = CountSlotTwoMatches(AppState.RowCount)
-            count5 = CountMatchesInSlot2(AppState.RowCount)
-            count6 = CountMatchesAtIndex2(AppState.RowCount)
+            count1 = CountMatchingSlotsAt2(AppState.CurrentPupil)
+            count2 = CountMarksInSlot2(AppState.CurrentPupil)
+            count3 = CountMatchesInPosition2(AppState.CurrentPupil)
+            count4 = CountSlotTwoMatches(AppState.CurrentPupil)
+            count5 = CountMatchesInSlot2(AppState.CurrentPupil)
+            count6 = CountMatchesAtIndex2(AppState.CurrentPupil)
             levelScore = count1 * AppState.CellBounds.BeginnerTime + count2 * AppState.CellBounds.IntermediateTime + count3 * _
                          AppState.CellBounds.AdvancedTime + count4 * AppState.CellBounds.ExpertTime + count5 * AppState.CellBounds.MasterTime + count6 * _
                          AppState.CellBounds.GrandMasterTime
@@ -221,12 +221,12 @@ Partial Public Class frmBrainSchool
             '------------------------------------------------------------------------ layer 3
             x = columnStart
 
-            count1 = CountMatchingSlotsAt3(AppState.RowCount)
-            count2 = CountMarksInSlot3(AppState.RowCount)
-            count3 = CountMatchesInPosition3(AppState.RowCount)
-            count4 = CountSlotThreeMatches(AppState.RowCount)
-            count5 = CountSlotsAt3(AppState.RowCount)
-            count6 = CountMatchesAtIndex3(AppState.RowCount)
+            count1 = CountMatchingSlotsAt3(AppState.CurrentPupil)
+            count2 = CountMarksInSlot3(AppState.CurrentPupil)
+            count3 = CountMatchesInPosition3(AppState.CurrentPupil)
+            count4 = CountSlotThreeMatches(AppState.CurrentPupil)
+            count5 = CountSlotsAt3(AppState.CurrentPupil)
+            count6 = CountMatchesAtIndex3(AppState.CurrentPupil)
             levelScore = count1 * AppState.CellBounds.BeginnerTime + count2 * AppState.CellBounds.IntermediateTime + count3 * _
                          AppState.CellBounds.AdvancedTime + count4 * AppState.CellBounds.ExpertTime + count5 * AppState.CellBounds.MasterTime + count6 * _
                          AppState.CellBounds.GrandMasterTime
@@ -276,12 +276,12 @@ Partial Public Class frmBrainSchool
             '------------------------------------------------------------------------ layer 4
             x = columnStart
 
-            count1 = CountMatchingSlotsAt4(AppState.RowCount)
-            count2 = CountMarksInSlot4(AppState.RowCount)
-            count3 = CountMatchesAtIndex4(AppState.RowCount)
-            count4 = CountSlotFourMatches(AppState.RowCount)
-            count5 = CountSlotsAt4(AppState.RowCount)
-            count6 = CountSixthRowSlot4(AppState.RowCount)
+            count1 = CountMatchingSlotsAt4(AppState.CurrentPupil)
+            count2 = CountMarksInSlot4(AppState.CurrentPupil)
+            count3 = CountMatchesAtIndex4(AppState.CurrentPupil)
+            count4 = CountSlotFourMatches(AppState.CurrentPupil)
+            count5 = CountSlotsAt4(AppState.CurrentPupil)
+            count6 = CountSixthRowSlot4(AppState.CurrentPupil)
             levelScore = count1 * AppState.CellBounds.BeginnerTime + count2 * AppState.CellBounds.IntermediateTime + count3 * _
                          AppState.CellBounds.AdvancedTime + count4 * AppState.CellBounds.ExpertTime + count5 * AppState.CellBounds.MasterTime + count6 * _
                          AppState.CellBounds.GrandMasterTime
@@ -331,12 +331,12 @@ Partial Public Class frmBrainSchool
             '------------------------------------------------------------------------ layer 5
             x = columnStart
 
-            count1 = CountMatchingSlotsAt5(AppState.RowCount)
-            count2 = CountMarksInSlot5(AppState.RowCount)
-            count3 = CountMatchesInPosition5(AppState.RowCount)
-            count4 = CountMatchesInSlot5(AppState.RowCount)
-            count5 = CountSlotsAt5(AppState.RowCount)
-            count6 = CountSixthRowSlot5(AppState.RowCount)
+            count1 = CountMatchingSlotsAt5(AppState.CurrentPupil)
+            count2 = CountMarksInSlot5(AppState.CurrentPupil)
+            count3 = CountMatchesInPosition5(AppState.CurrentPupil)
+            count4 = CountMatchesInSlot5(AppState.CurrentPupil)
+            count5 = CountSlotsAt5(AppState.CurrentPupil)
+            count6 = CountSixthRowSlot5(AppState.CurrentPupil)
             levelScore = count1 * AppState.CellBounds.BeginnerTime + count2 * AppState.CellBounds.IntermediateTime + count3 * _
                          AppState.CellBounds.AdvancedTime + count4 * AppState.CellBounds.ExpertTime + count5 * AppState.CellBounds.MasterTime + count6 * _
                          AppState.CellBounds.GrandMasterTime
@@ -387,7 +387,7 @@ Partial Public Class frmBrainSchool
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
             ' The time bonus is worked out after the five levels and added once. It is not part of
             ' any level score.
-            timeBonus = CalculateTotal(AppState.RowCount)
+            timeBonus = CalculateTotal(AppState.CurrentPupil)
             totalScore = totalScore + timeBonus
             '============================================================================================================
             ' Player Score Total

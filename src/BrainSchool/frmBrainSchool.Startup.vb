@@ -230,7 +230,7 @@ Partial Public Class frmBrainSchool
 		PrepareTargets()
 		PrepareLevel()
 
-		Text = AppState.LanguageTables(AppState.RowCount).Caption
+		Text = AppState.PupilRecords(AppState.CurrentPupil).Caption
 
 		UpdateYearMenuChecks()
 

@@ -5,11 +5,11 @@ Partial Public Class frmBrainSchool
 	Inherits System.Windows.Forms.Form
 
 	''' <summary>
-	''' Sums whole-number points for the learner at position index in AppState.LanguageTables, over
+	''' Sums whole-number points for the learner at position index in AppState.PupilRecords, over
 	''' twelve sections. Every section has the same shape. A flag array can select full credit.
 	''' Otherwise a level array selects one of five weights from AppState.CellBounds. The chosen
 	''' weight is scaled by one minus the measured value over the section's reference in the
-	''' matching grid's QuizLength. index must be valid for LanguageTables, and every array read must cover
+	''' matching grid's QuizLength. index must be valid for PupilRecords, and every array read must cover
 	''' the entries used. The reads in the If and Select Case lines sit outside any Try, so an
 	''' out-of-range read goes to the caller.
 	''' </summary>
@@ -23,13 +23,13 @@ Partial Public Class frmBrainSchool
 		For i = 1 To 5
 			' A True flag gives the answer the BeginnerTime weight, and its level in euVwI0g3vB is
 			' not read.
-			If AppState.LanguageTables(index).ambwwfhJf3(i) = True Then
+			If AppState.PupilRecords(index).ambwwfhJf3(i) = True Then
 				Try
 					' ratio is 1 when the measured value is 0 and 0 when it equals the reference.
 					' It turns negative when the measured value is above the reference, so an
 					' answer can lower the total. For example, measured 1 against reference 4
 					' gives 0.75, and measured 6 against reference 4 gives -0.5.
-					ratio = 1 - AppState.LanguageTables(index).lUTwpsiCq6(i) / AppState.SeventhGrid.QuizLength(i)
+					ratio = 1 - AppState.PupilRecords(index).lUTwpsiCq6(i) / AppState.SeventhGrid.QuizLength(i)
 				Catch ex As Exception
 					' If reading or dividing throws anything, the answer scores 0 points and the
 					' total carries on.
@@ -42,10 +42,10 @@ Partial Public Class frmBrainSchool
 				total = total + points
 			Else
 				' A level outside 1 to 5 matches no case, and that answer adds nothing.
-				Select Case AppState.LanguageTables(index).euVwI0g3vB(i)
+				Select Case AppState.PupilRecords(index).euVwI0g3vB(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).lUTwpsiCq6(i) / AppState.SeventhGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).lUTwpsiCq6(i) / AppState.SeventhGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -58,7 +58,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).lUTwpsiCq6(i) / AppState.SeventhGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).lUTwpsiCq6(i) / AppState.SeventhGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -66,7 +66,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).lUTwpsiCq6(i) / AppState.SeventhGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).lUTwpsiCq6(i) / AppState.SeventhGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -75,7 +75,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).lUTwpsiCq6(i) / AppState.SeventhGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).lUTwpsiCq6(i) / AppState.SeventhGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -83,7 +83,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).lUTwpsiCq6(i) / AppState.SeventhGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).lUTwpsiCq6(i) / AppState.SeventhGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -96,19 +96,19 @@ Partial Public Class frmBrainSchool
 		' AppState.FirstGrid.QuizLength. The weight and rounding for each level match the first section,
 		' and the same holds for every section after it.
 		For i = 1 To 5
-			If AppState.LanguageTables(index).DMX3icif26(i) = True Then
+			If AppState.PupilRecords(index).DMX3icif26(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).b7A3dVts3u(i) / AppState.FirstGrid.QuizLength(i)
+					ratio = 1 - AppState.PupilRecords(index).b7A3dVts3u(i) / AppState.FirstGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
 				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
-				Select Case AppState.LanguageTables(index).hu(i)
+				Select Case AppState.PupilRecords(index).hu(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).b7A3dVts3u(i) / AppState.FirstGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).b7A3dVts3u(i) / AppState.FirstGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -116,7 +116,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).b7A3dVts3u(i) / AppState.FirstGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).b7A3dVts3u(i) / AppState.FirstGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -124,7 +124,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).b7A3dVts3u(i) / AppState.FirstGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).b7A3dVts3u(i) / AppState.FirstGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -132,7 +132,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).b7A3dVts3u(i) / AppState.FirstGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).b7A3dVts3u(i) / AppState.FirstGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -140,7 +140,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).b7A3dVts3u(i) / AppState.FirstGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).b7A3dVts3u(i) / AppState.FirstGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -152,19 +152,19 @@ Partial Public Class frmBrainSchool
 		' Third section: flag ftNKyDPL04, level X0lKhZ8IHi, measured FclKEsMXOK, reference
 		' AppState.ThirteenthGrid.QuizLength.
 		For i = 1 To 5
-			If AppState.LanguageTables(index).ftNKyDPL04(i) = True Then
+			If AppState.PupilRecords(index).ftNKyDPL04(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.QuizLength(i)
+					ratio = 1 - AppState.PupilRecords(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
 				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
-				Select Case AppState.LanguageTables(index).X0lKhZ8IHi(i)
+				Select Case AppState.PupilRecords(index).X0lKhZ8IHi(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -172,7 +172,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -180,7 +180,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -188,7 +188,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -196,7 +196,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).FclKEsMXOK(i) / AppState.ThirteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -208,19 +208,19 @@ Partial Public Class frmBrainSchool
 		' Fourth section: flag nZ53MR9ToG, level vGkw0BH5tr, measured ESAwe313ui, reference
 		' AppState.SecondGrid.QuizLength.
 		For i = 1 To 5
-			If AppState.LanguageTables(index).nZ53MR9ToG(i) = True Then
+			If AppState.PupilRecords(index).nZ53MR9ToG(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).ESAwe313ui(i) / AppState.SecondGrid.QuizLength(i)
+					ratio = 1 - AppState.PupilRecords(index).ESAwe313ui(i) / AppState.SecondGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
 				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
-				Select Case AppState.LanguageTables(index).vGkw0BH5tr(i)
+				Select Case AppState.PupilRecords(index).vGkw0BH5tr(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).ESAwe313ui(i) / AppState.SecondGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).ESAwe313ui(i) / AppState.SecondGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -228,7 +228,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).ESAwe313ui(i) / AppState.SecondGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).ESAwe313ui(i) / AppState.SecondGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -236,7 +236,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).ESAwe313ui(i) / AppState.SecondGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).ESAwe313ui(i) / AppState.SecondGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -244,7 +244,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).ESAwe313ui(i) / AppState.SecondGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).ESAwe313ui(i) / AppState.SecondGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -252,7 +252,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).ESAwe313ui(i) / AppState.SecondGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).ESAwe313ui(i) / AppState.SecondGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -264,19 +264,19 @@ Partial Public Class frmBrainSchool
 		' Fifth section: flag RLOwnZKN5f, level OaFwkvYQMM, measured hw, reference
 		' AppState.ThirdGrid.QuizLength.
 		For i = 1 To 5
-			If AppState.LanguageTables(index).RLOwnZKN5f(i) = True Then
+			If AppState.PupilRecords(index).RLOwnZKN5f(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).hw(i) / AppState.ThirdGrid.QuizLength(i)
+					ratio = 1 - AppState.PupilRecords(index).hw(i) / AppState.ThirdGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
 				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
-				Select Case AppState.LanguageTables(index).OaFwkvYQMM(i)
+				Select Case AppState.PupilRecords(index).OaFwkvYQMM(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).hw(i) / AppState.ThirdGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).hw(i) / AppState.ThirdGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -284,7 +284,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).hw(i) / AppState.ThirdGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).hw(i) / AppState.ThirdGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -292,7 +292,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).hw(i) / AppState.ThirdGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).hw(i) / AppState.ThirdGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -300,7 +300,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).hw(i) / AppState.ThirdGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).hw(i) / AppState.ThirdGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -308,7 +308,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).hw(i) / AppState.ThirdGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).hw(i) / AppState.ThirdGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -320,19 +320,19 @@ Partial Public Class frmBrainSchool
 		' Sixth section: flag eKow8BSl9B, level SUPw6A9vLH, measured s5rwS1K4pH, reference
 		' AppState.FifthGrid.QuizLength.
 		For i = 1 To 5
-			If AppState.LanguageTables(index).eKow8BSl9B(i) = True Then
+			If AppState.PupilRecords(index).eKow8BSl9B(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.QuizLength(i)
+					ratio = 1 - AppState.PupilRecords(index).s5rwS1K4pH(i) / AppState.FifthGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
 				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
-				Select Case AppState.LanguageTables(index).SUPw6A9vLH(i)
+				Select Case AppState.PupilRecords(index).SUPw6A9vLH(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).s5rwS1K4pH(i) / AppState.FifthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -340,7 +340,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).s5rwS1K4pH(i) / AppState.FifthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -348,7 +348,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).s5rwS1K4pH(i) / AppState.FifthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -356,7 +356,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).s5rwS1K4pH(i) / AppState.FifthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -364,7 +364,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).s5rwS1K4pH(i) / AppState.FifthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).s5rwS1K4pH(i) / AppState.FifthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -376,19 +376,19 @@ Partial Public Class frmBrainSchool
 		' Seventh section: flag ia, level XBiw27175H, measured Af3wDwH7wl, reference
 		' AppState.TenthGrid.QuizLength.
 		For i = 1 To 5
-			If AppState.LanguageTables(index).ia(i) = True Then
+			If AppState.PupilRecords(index).ia(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).Af3wDwH7wl(i) / AppState.TenthGrid.QuizLength(i)
+					ratio = 1 - AppState.PupilRecords(index).Af3wDwH7wl(i) / AppState.TenthGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
 				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
-				Select Case AppState.LanguageTables(index).XBiw27175H(i)
+				Select Case AppState.PupilRecords(index).XBiw27175H(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).Af3wDwH7wl(i) / AppState.TenthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).Af3wDwH7wl(i) / AppState.TenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -396,7 +396,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).Af3wDwH7wl(i) / AppState.TenthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).Af3wDwH7wl(i) / AppState.TenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -404,7 +404,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).Af3wDwH7wl(i) / AppState.TenthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).Af3wDwH7wl(i) / AppState.TenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -412,7 +412,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).Af3wDwH7wl(i) / AppState.TenthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).Af3wDwH7wl(i) / AppState.TenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -420,7 +420,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).Af3wDwH7wl(i) / AppState.TenthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).Af3wDwH7wl(i) / AppState.TenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -432,19 +432,19 @@ Partial Public Class frmBrainSchool
 		' Eighth section: flag Ap4wL0aQhy, level mkYwoJh7Wv, measured k4JwYHx0ft, reference
 		' AppState.EighthGrid.QuizLength.
 		For i = 1 To 5
-			If AppState.LanguageTables(index).Ap4wL0aQhy(i) = True Then
+			If AppState.PupilRecords(index).Ap4wL0aQhy(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).k4JwYHx0ft(i) / AppState.EighthGrid.QuizLength(i)
+					ratio = 1 - AppState.PupilRecords(index).k4JwYHx0ft(i) / AppState.EighthGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
 				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
-				Select Case AppState.LanguageTables(index).mkYwoJh7Wv(i)
+				Select Case AppState.PupilRecords(index).mkYwoJh7Wv(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).k4JwYHx0ft(i) / AppState.EighthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).k4JwYHx0ft(i) / AppState.EighthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -452,7 +452,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).k4JwYHx0ft(i) / AppState.EighthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).k4JwYHx0ft(i) / AppState.EighthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -460,7 +460,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).k4JwYHx0ft(i) / AppState.EighthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).k4JwYHx0ft(i) / AppState.EighthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -468,7 +468,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).k4JwYHx0ft(i) / AppState.EighthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).k4JwYHx0ft(i) / AppState.EighthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -476,7 +476,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).k4JwYHx0ft(i) / AppState.EighthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).k4JwYHx0ft(i) / AppState.EighthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -488,19 +488,19 @@ Partial Public Class frmBrainSchool
 		' Ninth section: flag pj3wCciHLM, level uB7wv8Br8P, measured QwvwOakcbC, reference
 		' AppState.NinthGrid.QuizLength.
 		For i = 1 To 5
-			If AppState.LanguageTables(index).pj3wCciHLM(i) = True Then
+			If AppState.PupilRecords(index).pj3wCciHLM(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).QwvwOakcbC(i) / AppState.NinthGrid.QuizLength(i)
+					ratio = 1 - AppState.PupilRecords(index).QwvwOakcbC(i) / AppState.NinthGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
 				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
-				Select Case AppState.LanguageTables(index).uB7wv8Br8P(i)
+				Select Case AppState.PupilRecords(index).uB7wv8Br8P(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).QwvwOakcbC(i) / AppState.NinthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).QwvwOakcbC(i) / AppState.NinthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -508,7 +508,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).QwvwOakcbC(i) / AppState.NinthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).QwvwOakcbC(i) / AppState.NinthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -516,7 +516,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).QwvwOakcbC(i) / AppState.NinthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).QwvwOakcbC(i) / AppState.NinthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -524,7 +524,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).QwvwOakcbC(i) / AppState.NinthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).QwvwOakcbC(i) / AppState.NinthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -532,7 +532,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).QwvwOakcbC(i) / AppState.NinthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).QwvwOakcbC(i) / AppState.NinthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -544,19 +544,19 @@ Partial Public Class frmBrainSchool
 		' Tenth section: flag TU4wFQVL3P, level jupKe3FcQQ, measured KmawzosRRR, reference
 		' AppState.TwelfthGrid.QuizLength.
 		For i = 1 To 5
-			If AppState.LanguageTables(index).TU4wFQVL3P(i) = True Then
+			If AppState.PupilRecords(index).TU4wFQVL3P(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).KmawzosRRR(i) / AppState.TwelfthGrid.QuizLength(i)
+					ratio = 1 - AppState.PupilRecords(index).KmawzosRRR(i) / AppState.TwelfthGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
 				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
-				Select Case AppState.LanguageTables(index).jupKe3FcQQ(i)
+				Select Case AppState.PupilRecords(index).jupKe3FcQQ(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).KmawzosRRR(i) / AppState.TwelfthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).KmawzosRRR(i) / AppState.TwelfthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -564,7 +564,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).KmawzosRRR(i) / AppState.TwelfthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).KmawzosRRR(i) / AppState.TwelfthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -572,7 +572,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).KmawzosRRR(i) / AppState.TwelfthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).KmawzosRRR(i) / AppState.TwelfthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -580,7 +580,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).KmawzosRRR(i) / AppState.TwelfthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).KmawzosRRR(i) / AppState.TwelfthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -588,7 +588,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).KmawzosRRR(i) / AppState.TwelfthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).KmawzosRRR(i) / AppState.TwelfthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -600,19 +600,19 @@ Partial Public Class frmBrainSchool
 		' Eleventh section: flag mGAKcKlox7, level rYvKS6jDIE, measured ie, reference
 		' AppState.FourteenthGrid.QuizLength.
 		For i = 1 To 5
-			If AppState.LanguageTables(index).mGAKcKlox7(i) = True Then
+			If AppState.PupilRecords(index).mGAKcKlox7(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).ie(i) / AppState.FourteenthGrid.QuizLength(i)
+					ratio = 1 - AppState.PupilRecords(index).ie(i) / AppState.FourteenthGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
 				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
-				Select Case AppState.LanguageTables(index).rYvKS6jDIE(i)
+				Select Case AppState.PupilRecords(index).rYvKS6jDIE(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).ie(i) / AppState.FourteenthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).ie(i) / AppState.FourteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -620,7 +620,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).ie(i) / AppState.FourteenthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).ie(i) / AppState.FourteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -628,7 +628,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).ie(i) / AppState.FourteenthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).ie(i) / AppState.FourteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -636,7 +636,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).ie(i) / AppState.FourteenthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).ie(i) / AppState.FourteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -644,7 +644,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).ie(i) / AppState.FourteenthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).ie(i) / AppState.FourteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -656,19 +656,19 @@ Partial Public Class frmBrainSchool
 		' Twelfth section: flag FZnKqAaBxd, level CdlKOtvjAL, measured GfJKUxqapo, reference
 		' AppState.FifteenthGrid.QuizLength.
 		For i = 1 To 5
-			If AppState.LanguageTables(index).FZnKqAaBxd(i) = True Then
+			If AppState.PupilRecords(index).FZnKqAaBxd(i) = True Then
 				Try
-					ratio = 1 - AppState.LanguageTables(index).GfJKUxqapo(i) / AppState.FifteenthGrid.QuizLength(i)
+					ratio = 1 - AppState.PupilRecords(index).GfJKUxqapo(i) / AppState.FifteenthGrid.QuizLength(i)
 				Catch ex As Exception
 					ratio = 0
 				End Try
 				points = Int(Int(ratio * AppState.CellBounds.BeginnerTime))
 				total = total + points
 			Else
-				Select Case AppState.LanguageTables(index).CdlKOtvjAL(i)
+				Select Case AppState.PupilRecords(index).CdlKOtvjAL(i)
 					Case 1
 						Try
-							ratio = 1 - AppState.LanguageTables(index).GfJKUxqapo(i) / AppState.FifteenthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).GfJKUxqapo(i) / AppState.FifteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -676,7 +676,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 2
 						Try
-							ratio = 1 - AppState.LanguageTables(index).GfJKUxqapo(i) / AppState.FifteenthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).GfJKUxqapo(i) / AppState.FifteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -684,7 +684,7 @@ Partial Public Class frmBrainSchool
 						total = Int(total + points)
 					Case 3
 						Try
-							ratio = 1 - AppState.LanguageTables(index).GfJKUxqapo(i) / AppState.FifteenthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).GfJKUxqapo(i) / AppState.FifteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -692,7 +692,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 4
 						Try
-							ratio = 1 - AppState.LanguageTables(index).GfJKUxqapo(i) / AppState.FifteenthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).GfJKUxqapo(i) / AppState.FifteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try
@@ -700,7 +700,7 @@ Partial Public Class frmBrainSchool
 						total = total + points
 					Case 5
 						Try
-							ratio = 1 - AppState.LanguageTables(index).GfJKUxqapo(i) / AppState.FifteenthGrid.QuizLength(i)
+							ratio = 1 - AppState.PupilRecords(index).GfJKUxqapo(i) / AppState.FifteenthGrid.QuizLength(i)
 						Catch ex As Exception
 							ratio = 0
 						End Try

@@ -3,7 +3,7 @@ Partial Public Class frmBrainSchool
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Records the finished level of the current activity in the entry LanguageTables(RowCount). It
+    ''' Records the finished level of the current activity in the entry PupilRecords(CurrentPupil). It
     ''' marks that level completed, unlocks the next level for levels 1 to 4, sets the two result
     ''' flags in LayoutInfo, and then refreshes the menu. Each activity reads its own
     ''' ActivityNLevel, so the level for the activity being played must be set before this runs.
@@ -36,22 +36,22 @@ Partial Public Class frmBrainSchool
                         ' The test must come before the write on the next lines. If the order were
                         ' reversed, the level would always look already completed and
                         ' NewlyCompleted would never be set.
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise03Completed(Imaging.AppState.LayoutInfo.Level) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise03Completed(Imaging.AppState.LayoutInfo.Level) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise03Completed(Imaging.AppState.LayoutInfo.Level) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise03Completed(Imaging.AppState.LayoutInfo.Level) = True
                         End If
 
                         ' Unlocking runs even when the level was completed earlier, so replaying a
                         ' level sets the next unlock again. Example: finishing level 2 sets
                         ' Activity1Unlocked(3), and finishing level 4 sets Activity1Unlocked(5),
                         ' so Unlocked needs indexes 2 to 5.
-                        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise03Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
+                        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise03Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
                     ' Level 5 is the last level. Nothing past it is unlocked, so no index 6 is
                     ' ever touched.
                     Case 5
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise03Completed(5) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise03Completed(5) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise03Completed(5) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise03Completed(5) = True
                             ' FinalLevelCompleted is set only inside the first-time branch, so
                             ' replaying level 5 after it is done leaves the flag False. It is
                             ' never set for levels 1 to 4.
@@ -67,17 +67,17 @@ Partial Public Class frmBrainSchool
                 Select Case Imaging.AppState.LayoutInfo.Level
                     Case 1, 2, 3, 4
 
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise05Completed(Imaging.AppState.LayoutInfo.Level) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise05Completed(Imaging.AppState.LayoutInfo.Level) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise05Completed(Imaging.AppState.LayoutInfo.Level) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise05Completed(Imaging.AppState.LayoutInfo.Level) = True
                         End If
 
                         ' Example: finishing level 1 sets Activity2Unlocked(2).
-                        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise05Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
+                        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise05Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
                     Case 5
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise05Completed(5) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise05Completed(5) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise05Completed(5) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise05Completed(5) = True
                             Imaging.AppState.LayoutInfo.FinalLevelCompleted = True
                         End If
                 End Select
@@ -86,17 +86,17 @@ Partial Public Class frmBrainSchool
                 Select Case Imaging.AppState.LayoutInfo.Level
                     Case 1, 2, 3, 4
 
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise02Completed(Imaging.AppState.LayoutInfo.Level) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise02Completed(Imaging.AppState.LayoutInfo.Level) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise02Completed(Imaging.AppState.LayoutInfo.Level) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise02Completed(Imaging.AppState.LayoutInfo.Level) = True
                         End If
 
                         ' Example: finishing level 3 sets Activity3Unlocked(4).
-                        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise02Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
+                        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise02Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
                     Case 5
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise02Completed(5) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise02Completed(5) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise02Completed(5) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise02Completed(5) = True
                             Imaging.AppState.LayoutInfo.FinalLevelCompleted = True
                         End If
                 End Select
@@ -105,18 +105,18 @@ Partial Public Class frmBrainSchool
                 Select Case Imaging.AppState.LayoutInfo.Level
                     Case 1, 2, 3, 4
 
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise04Completed(Imaging.AppState.LayoutInfo.Level) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise04Completed(Imaging.AppState.LayoutInfo.Level) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise04Completed(Imaging.AppState.LayoutInfo.Level) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise04Completed(Imaging.AppState.LayoutInfo.Level) = True
                         End If
 
                         ' Example: finishing level 4 sets Activity4Unlocked(5), the highest index
                         ' unlocked.
-                        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise04Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
+                        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise04Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
                     Case 5
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise04Completed(5) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise04Completed(5) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise04Completed(5) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise04Completed(5) = True
                             Imaging.AppState.LayoutInfo.FinalLevelCompleted = True
                         End If
                 End Select
@@ -125,18 +125,18 @@ Partial Public Class frmBrainSchool
                 Select Case Imaging.AppState.LayoutInfo.Level
                     Case 1, 2, 3, 4
 
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise01Completed(Imaging.AppState.LayoutInfo.Level) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise01Completed(Imaging.AppState.LayoutInfo.Level) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise01Completed(Imaging.AppState.LayoutInfo.Level) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise01Completed(Imaging.AppState.LayoutInfo.Level) = True
                         End If
 
                         ' Runs on replays too, so Activity5Unlocked(Level + 1) is True after any
                         ' finish of levels 1 to 4.
-                        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise01Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
+                        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise01Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
                     Case 5
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise01Completed(5) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise01Completed(5) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise01Completed(5) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise01Completed(5) = True
                             Imaging.AppState.LayoutInfo.FinalLevelCompleted = True
                         End If
                 End Select
@@ -145,17 +145,17 @@ Partial Public Class frmBrainSchool
                 Select Case Imaging.AppState.LayoutInfo.Level
                     Case 1, 2, 3, 4
 
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise09Completed(Imaging.AppState.LayoutInfo.Level) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise09Completed(Imaging.AppState.LayoutInfo.Level) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise09Completed(Imaging.AppState.LayoutInfo.Level) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise09Completed(Imaging.AppState.LayoutInfo.Level) = True
                         End If
 
                         ' Example: finishing level 2 sets Activity6Unlocked(3).
-                        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise09Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
+                        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise09Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
                     Case 5
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise09Completed(5) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise09Completed(5) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise09Completed(5) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise09Completed(5) = True
                             Imaging.AppState.LayoutInfo.FinalLevelCompleted = True
                         End If
                 End Select
@@ -164,17 +164,17 @@ Partial Public Class frmBrainSchool
                 Select Case Imaging.AppState.LayoutInfo.Level
                     Case 1, 2, 3, 4
 
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise06Completed(Imaging.AppState.LayoutInfo.Level) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise06Completed(Imaging.AppState.LayoutInfo.Level) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise06Completed(Imaging.AppState.LayoutInfo.Level) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise06Completed(Imaging.AppState.LayoutInfo.Level) = True
                         End If
 
                         ' Example: finishing level 1 sets Activity7Unlocked(2).
-                        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise06Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
+                        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise06Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
                     Case 5
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise06Completed(5) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise06Completed(5) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise06Completed(5) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise06Completed(5) = True
                             Imaging.AppState.LayoutInfo.FinalLevelCompleted = True
                         End If
                 End Select
@@ -183,17 +183,17 @@ Partial Public Class frmBrainSchool
                 Select Case Imaging.AppState.LayoutInfo.Level
                     Case 1, 2, 3, 4
 
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise07Completed(Imaging.AppState.LayoutInfo.Level) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise07Completed(Imaging.AppState.LayoutInfo.Level) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise07Completed(Imaging.AppState.LayoutInfo.Level) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise07Completed(Imaging.AppState.LayoutInfo.Level) = True
                         End If
 
                         ' Example: finishing level 3 sets Activity8Unlocked(4).
-                        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise07Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
+                        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise07Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
                     Case 5
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise07Completed(5) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise07Completed(5) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise07Completed(5) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise07Completed(5) = True
                             Imaging.AppState.LayoutInfo.FinalLevelCompleted = True
                         End If
                 End Select
@@ -202,17 +202,17 @@ Partial Public Class frmBrainSchool
                 Select Case Imaging.AppState.LayoutInfo.Level
                     Case 1, 2, 3, 4
 
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise20Completed(Imaging.AppState.LayoutInfo.Level) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise20Completed(Imaging.AppState.LayoutInfo.Level) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise20Completed(Imaging.AppState.LayoutInfo.Level) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise20Completed(Imaging.AppState.LayoutInfo.Level) = True
                         End If
 
                         ' Example: finishing level 4 sets Activity9Unlocked(5).
-                        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise20Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
+                        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise20Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
                     Case 5
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise20Completed(5) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise20Completed(5) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise20Completed(5) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise20Completed(5) = True
                             Imaging.AppState.LayoutInfo.FinalLevelCompleted = True
                         End If
                 End Select
@@ -221,17 +221,17 @@ Partial Public Class frmBrainSchool
                 Select Case Imaging.AppState.LayoutInfo.Level
                     Case 1, 2, 3, 4
 
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise15Completed(Imaging.AppState.LayoutInfo.Level) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise15Completed(Imaging.AppState.LayoutInfo.Level) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise15Completed(Imaging.AppState.LayoutInfo.Level) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise15Completed(Imaging.AppState.LayoutInfo.Level) = True
                         End If
 
                         ' Example: finishing level 2 sets Activity10Unlocked(3).
-                        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise15Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
+                        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise15Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
                     Case 5
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise15Completed(5) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise15Completed(5) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise15Completed(5) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise15Completed(5) = True
                             Imaging.AppState.LayoutInfo.FinalLevelCompleted = True
                         End If
                 End Select
@@ -240,17 +240,17 @@ Partial Public Class frmBrainSchool
                 Select Case Imaging.AppState.LayoutInfo.Level
                     Case 1, 2, 3, 4
 
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise14Completed(Imaging.AppState.LayoutInfo.Level) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise14Completed(Imaging.AppState.LayoutInfo.Level) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise14Completed(Imaging.AppState.LayoutInfo.Level) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise14Completed(Imaging.AppState.LayoutInfo.Level) = True
                         End If
 
                         ' Example: finishing level 1 sets Activity11Unlocked(2).
-                        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise14Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
+                        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise14Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
                     Case 5
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise14Completed(5) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise14Completed(5) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise14Completed(5) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise14Completed(5) = True
                             Imaging.AppState.LayoutInfo.FinalLevelCompleted = True
                         End If
                 End Select
@@ -259,17 +259,17 @@ Partial Public Class frmBrainSchool
                 Select Case Imaging.AppState.LayoutInfo.Level
                     Case 1, 2, 3, 4
 
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise18Completed(Imaging.AppState.LayoutInfo.Level) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise18Completed(Imaging.AppState.LayoutInfo.Level) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise18Completed(Imaging.AppState.LayoutInfo.Level) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise18Completed(Imaging.AppState.LayoutInfo.Level) = True
                         End If
 
                         ' Example: finishing level 3 sets Activity12Unlocked(4).
-                        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise18Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
+                        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise18Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
                     Case 5
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise18Completed(5) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise18Completed(5) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise18Completed(5) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise18Completed(5) = True
                             Imaging.AppState.LayoutInfo.FinalLevelCompleted = True
                         End If
                 End Select
@@ -278,17 +278,17 @@ Partial Public Class frmBrainSchool
                 Select Case Imaging.AppState.LayoutInfo.Level
                     Case 1, 2, 3, 4
 
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise19Completed(Imaging.AppState.LayoutInfo.Level) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise19Completed(Imaging.AppState.LayoutInfo.Level) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise19Completed(Imaging.AppState.LayoutInfo.Level) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise19Completed(Imaging.AppState.LayoutInfo.Level) = True
                         End If
 
                         ' Example: finishing level 4 sets Activity13Unlocked(5).
-                        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise19Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
+                        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise19Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
                     Case 5
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise19Completed(5) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise19Completed(5) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise19Completed(5) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise19Completed(5) = True
                             Imaging.AppState.LayoutInfo.FinalLevelCompleted = True
                         End If
                 End Select
@@ -297,17 +297,17 @@ Partial Public Class frmBrainSchool
                 Select Case Imaging.AppState.LayoutInfo.Level
                     Case 1, 2, 3, 4
 
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise10Completed(Imaging.AppState.LayoutInfo.Level) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise10Completed(Imaging.AppState.LayoutInfo.Level) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise10Completed(Imaging.AppState.LayoutInfo.Level) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise10Completed(Imaging.AppState.LayoutInfo.Level) = True
                         End If
 
                         ' Example: finishing level 2 sets Activity14Unlocked(3).
-                        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise10Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
+                        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise10Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
                     Case 5
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise10Completed(5) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise10Completed(5) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise10Completed(5) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise10Completed(5) = True
                             Imaging.AppState.LayoutInfo.FinalLevelCompleted = True
                         End If
                 End Select
@@ -316,17 +316,17 @@ Partial Public Class frmBrainSchool
                 Select Case Imaging.AppState.LayoutInfo.Level
                     Case 1, 2, 3, 4
 
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise16Completed(Imaging.AppState.LayoutInfo.Level) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise16Completed(Imaging.AppState.LayoutInfo.Level) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise16Completed(Imaging.AppState.LayoutInfo.Level) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise16Completed(Imaging.AppState.LayoutInfo.Level) = True
                         End If
 
                         ' Example: finishing level 1 sets Activity15Unlocked(2).
-                        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise16Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
+                        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise16Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
                     Case 5
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise16Completed(5) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise16Completed(5) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise16Completed(5) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise16Completed(5) = True
                             Imaging.AppState.LayoutInfo.FinalLevelCompleted = True
                         End If
                 End Select
@@ -335,17 +335,17 @@ Partial Public Class frmBrainSchool
                 Select Case Imaging.AppState.LayoutInfo.Level
                     Case 1, 2, 3, 4
 
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise08Completed(Imaging.AppState.LayoutInfo.Level) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise08Completed(Imaging.AppState.LayoutInfo.Level) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise08Completed(Imaging.AppState.LayoutInfo.Level) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise08Completed(Imaging.AppState.LayoutInfo.Level) = True
                         End If
 
                         ' Example: finishing level 3 sets Activity16Unlocked(4).
-                        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise08Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
+                        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise08Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
                     Case 5
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise08Completed(5) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise08Completed(5) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise08Completed(5) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise08Completed(5) = True
                             Imaging.AppState.LayoutInfo.FinalLevelCompleted = True
                         End If
                 End Select
@@ -354,17 +354,17 @@ Partial Public Class frmBrainSchool
                 Select Case Imaging.AppState.LayoutInfo.Level
                     Case 1, 2, 3, 4
 
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise11Completed(Imaging.AppState.LayoutInfo.Level) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise11Completed(Imaging.AppState.LayoutInfo.Level) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise11Completed(Imaging.AppState.LayoutInfo.Level) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise11Completed(Imaging.AppState.LayoutInfo.Level) = True
                         End If
 
                         ' Example: finishing level 4 sets Activity17Unlocked(5).
-                        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise11Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
+                        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise11Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
                     Case 5
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise11Completed(5) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise11Completed(5) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise11Completed(5) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise11Completed(5) = True
                             Imaging.AppState.LayoutInfo.FinalLevelCompleted = True
                         End If
                 End Select
@@ -373,17 +373,17 @@ Partial Public Class frmBrainSchool
                 Select Case Imaging.AppState.LayoutInfo.Level
                     Case 1, 2, 3, 4
 
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise17Completed(Imaging.AppState.LayoutInfo.Level) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise17Completed(Imaging.AppState.LayoutInfo.Level) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise17Completed(Imaging.AppState.LayoutInfo.Level) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise17Completed(Imaging.AppState.LayoutInfo.Level) = True
                         End If
 
                         ' Example: finishing level 2 sets Activity18Unlocked(3).
-                        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise17Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
+                        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise17Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
                     Case 5
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise17Completed(5) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise17Completed(5) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise17Completed(5) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise17Completed(5) = True
                             Imaging.AppState.LayoutInfo.FinalLevelCompleted = True
                         End If
                 End Select
@@ -392,17 +392,17 @@ Partial Public Class frmBrainSchool
                 Select Case Imaging.AppState.LayoutInfo.Level
                     Case 1, 2, 3, 4
 
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise13Completed(Imaging.AppState.LayoutInfo.Level) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise13Completed(Imaging.AppState.LayoutInfo.Level) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise13Completed(Imaging.AppState.LayoutInfo.Level) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise13Completed(Imaging.AppState.LayoutInfo.Level) = True
                         End If
 
                         ' Example: finishing level 1 sets Activity19Unlocked(2).
-                        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise13Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
+                        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise13Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
                     Case 5
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise13Completed(5) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise13Completed(5) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise13Completed(5) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise13Completed(5) = True
                             Imaging.AppState.LayoutInfo.FinalLevelCompleted = True
                         End If
                 End Select
@@ -411,17 +411,17 @@ Partial Public Class frmBrainSchool
                 Select Case Imaging.AppState.LayoutInfo.Level
                     Case 1, 2, 3, 4
 
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise12Completed(Imaging.AppState.LayoutInfo.Level) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise12Completed(Imaging.AppState.LayoutInfo.Level) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise12Completed(Imaging.AppState.LayoutInfo.Level) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise12Completed(Imaging.AppState.LayoutInfo.Level) = True
                         End If
 
                         ' Example: finishing level 3 sets Activity20Unlocked(4).
-                        Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise12Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
+                        Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise12Unlocked(Imaging.AppState.LayoutInfo.Level + 1) = True
                     Case 5
-                        If Not Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise12Completed(5) Then
+                        If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise12Completed(5) Then
                             Imaging.AppState.LayoutInfo.NewlyCompleted = True
-                            Imaging.AppState.LanguageTables(Imaging.AppState.RowCount).Exercise12Completed(5) = True
+                            Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise12Completed(5) = True
                             Imaging.AppState.LayoutInfo.FinalLevelCompleted = True
                         End If
 

@@ -322,16 +322,15 @@ Module AppState
         Public Category As String
     End Structure
     ''' <summary>
-    ''' The upper bound is 10, so there are 11 tables, indexes 0 to 10. Each table's arrays start as
-    ''' Nothing and must be sized before any element is read or written.
+    ''' The upper bound is 10, so there are 11 records: pupils 1 to 10 and index 0. Each record's
+    ''' arrays start as Nothing and must be sized before any element is read or written.
     ''' </summary>
-    Public LanguageTables(10) As LanguageTable
+    Public PupilRecords(10) As PupilRecord
     ''' <summary>
-    ''' Copying a table copies its strings and flags but shares its arrays. Editing a local copy of
-    ''' LanguageTables(i) changes the array contents seen through the table, but not fields such as
-    ''' IsLoaded or Caption.
+    ''' Copying a record copies its strings and flags but shares its arrays. Editing a local copy of
+    ''' PupilRecords(i) changes the array contents seen through the record, but not its Caption.
     ''' </summary>
-    Public Structure LanguageTable
+    Public Structure PupilRecord
         Public Caption As String
         Public Exercise01Unlocked() As Boolean
         Public Exercise01Completed() As Boolean
@@ -544,7 +543,7 @@ Module AppState
         ''' </summary>
         Public SmallLetters As Boolean
     End Structure
-    Public RowCount As Integer
+    Public CurrentPupil As Integer
     Public AngleDegrees As Double
     Public CurrentScale As ScaleValue
     ''' <summary>
