@@ -39,7 +39,7 @@ Public Class ExamTests
     Private Shared Sub AnswerYearOneExam(ByVal form As frmBrainSchool, ByVal wrong As Func(Of Integer, Boolean))
         Assert.True(StartYearOneExam(form))
         Dim game As frmSimpleSums = frmSimpleSums.DefInstance
-        Assert.Equal(3, AppState.LayoutInfo.Level)
+        Assert.Equal(3, AppState.RoundState.Level)
         For question As Integer = 1 To 10
             MainWindow.AnswerSum(game, Not wrong(question))
         Next

@@ -16,7 +16,7 @@ Public Class GameTests
             MainWindow.ClickGame(form, row, 1)
             Assert.False(form.mnuMain.Enabled)
             Assert.True(MainWindow.WaitFor(form, Function() MainWindow.IsOpen(game)))
-            Assert.Equal(1, AppState.LayoutInfo.Level)
+            Assert.Equal(1, AppState.RoundState.Level)
             Dim shown As Form = Application.OpenForms.Cast(Of Form)().First(Function(open) open.GetType() Is game)
             Assert.Equal(form.Location, shown.Location)
             shown.Close()
@@ -55,8 +55,8 @@ Public Class GameTests
         Assert.NotEqual(Color.Magenta.ToArgb(), MainWindow.Shot(keypad).GetPixel(5, 5).ToArgb())
         Dim total As Integer = MainWindow.AnswerSum(game, False)
         Assert.Contains(game.Controls.OfType(Of Label)(), Function(line) line.Text = "Wrong: it was " & total)
-        Assert.Equal(0, AppState.LayoutInfo.CorrectCount)
-        Assert.Equal(1, AppState.LayoutInfo.QuestionCount)
+        Assert.Equal(0, AppState.RoundState.CorrectCount)
+        Assert.Equal(1, AppState.RoundState.QuestionCount)
         For question As Integer = 2 To 10
             Assert.InRange(MainWindow.AnswerSum(game, True), 2, 20)
         Next

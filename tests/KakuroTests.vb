@@ -47,11 +47,11 @@ Public Class KakuroTests
         For Each cell As Point In whites
             If cell = whites.Last() Then
                 Enter(game, cell.X, cell.Y, solution(cell.X, cell.Y) Mod 9 + 1)
-                Assert.False(game.IsDisposed Or AppState.LayoutInfo.Completed)
+                Assert.False(game.IsDisposed Or AppState.RoundState.Completed)
             End If
             Enter(game, cell.X, cell.Y, solution(cell.X, cell.Y))
         Next
-        Assert.True(AppState.LayoutInfo.Completed)
+        Assert.True(AppState.RoundState.Completed)
         Assert.Contains(AppState.WinSound, AppState.LeftSpeaker.Played)
         game.Close()
         Assert.True(MainWindow.ShowsTime(form))

@@ -27,9 +27,9 @@ Public Module MainWindow
         For Each open As Form In Application.OpenForms.Cast(Of Form)().ToArray()
             open.Close()
         Next
-        AppState.LayoutInfo.GameName = ""
-        AppState.LayoutInfo.Completed = False
-        AppState.LayoutInfo.Aborted = False
+        AppState.RoundState.GameName = ""
+        AppState.RoundState.Completed = False
+        AppState.RoundState.Aborted = False
         _last = New frmBrainSchool()
         _last.Show()
         Application.DoEvents()
@@ -186,7 +186,7 @@ Public Module MainWindow
     Public Function ShowsTime(ByVal form As frmBrainSchool) As Boolean
         form.timDisplayResultsForAMoment.Interval = 60000
         form.Activate()
-        Dim shown As String = FormatNumber(AppState.LayoutInfo.SecondsTaken, 2, TriState.True, TriState.False, TriState.False)
+        Dim shown As String = FormatNumber(AppState.RoundState.SecondsTaken, 2, TriState.True, TriState.False, TriState.False)
         Return WaitFor(form, Function() form.Controls.OfType(Of Label)().Any(Function(line) line.Visible And line.Text.StartsWith(shown)))
     End Function
 
@@ -197,10 +197,10 @@ Public Module MainWindow
     Public Sub PlayHeaviest(ByVal form As frmBrainSchool, ByVal correct As Integer)
         ClickGame(form, 1, 1)
         Assert.True(WaitFor(form, Function() IsOpen(GetType(frmHeaviest))))
-        AppState.LayoutInfo.CorrectCount = correct
-        AppState.LayoutInfo.QuestionCount = 10
-        AppState.LayoutInfo.SecondsTaken = 42
-        AppState.LayoutInfo.Completed = True
+        AppState.RoundState.CorrectCount = correct
+        AppState.RoundState.QuestionCount = 10
+        AppState.RoundState.SecondsTaken = 42
+        AppState.RoundState.Completed = True
         frmHeaviest.DefInstance.Close()
         Assert.True(ShowsResult(form, correct.ToString()))
         Assert.True(WaitFor(form, Function() form.mnuMain.Enabled))

@@ -23,7 +23,7 @@ Public Class PanelTests
         Do Until game.IsDisposed
             Dim asked As Integer = stage
             answer(stage <> 2)
-            Assert.True(MainWindow.WaitFor(form, Function() game.IsDisposed OrElse AppState.LayoutInfo.QuestionCount = asked))
+            Assert.True(MainWindow.WaitFor(form, Function() game.IsDisposed OrElse AppState.RoundState.QuestionCount = asked))
             If Not game.IsDisposed Then Assert.StartsWith(If(stage <> 2, "Right!", "Wrong"), Status(game))
             stage += 1
         Loop
@@ -43,7 +43,7 @@ Public Class PanelTests
                                       MainWindow.PressKey(keypad, key)
                                   Next
                               End Sub)
-        Assert.Equal(15, AppState.LayoutInfo.QuestionCount)
+        Assert.Equal(15, AppState.RoundState.QuestionCount)
         form.Dispose()
     End Sub
 
@@ -51,9 +51,9 @@ Public Class PanelTests
     Public Sub ShapeMathsTakesTheTileThatCompletesTheSum()
         Dim form As frmBrainSchool = MainWindow.Open()
         ' A Blocks game played before leaves its target; Shape Maths has none.
-        AppState.LayoutInfo.BlocksTarget = 15
+        AppState.RoundState.BlocksTarget = 15
         Assert.True(MainWindow.Launch(form, "StartShapeMaths", 1, GetType(frmShapeMaths)))
-        Assert.Equal(0, AppState.LayoutInfo.BlocksTarget + AppState.LayoutInfo.TrackTarget)
+        Assert.Equal(0, AppState.RoundState.BlocksTarget + AppState.RoundState.TrackTarget)
         Dim game As frmShapeMaths = frmShapeMaths.DefInstance
         Dim board As MathShapesPanel = game.Controls.OfType(Of MathShapesPanel)().Single()
         PlayRound(form, game, Sub(right)
@@ -135,11 +135,11 @@ Public Class PanelTests
         Assert.Same(Field(register, "m_imgResultError"), Field(register, "imgCurrentResult"))
         game.Menu.MenuItems(0).PerformClick()
         Assert.True(MainWindow.WaitFor(form, Function() game.IsDisposed))
-        Assert.Equal(16, AppState.LayoutInfo.QuestionCount)
+        Assert.Equal(16, AppState.RoundState.QuestionCount)
         Assert.True(MainWindow.ShowsResult(form, "1"))
         ' The best word count is kept, and the reports count the round's grade, the lowest.
         Assert.Equal("1", AppState.PupilRecords(1).Exercise08Score3(1))
-        Assert.Equal(99 * AppState.CellBounds.GrandMasterTime + AppState.CellBounds.MasterTime, form.PupilTotal(1))
+        Assert.Equal(99 * AppState.PointValues.GrandMasterTime + AppState.PointValues.MasterTime, form.PupilTotal(1))
         form.Dispose()
     End Sub
 
@@ -148,7 +148,7 @@ Public Class PanelTests
     ''' </summary>
     <Fact>
     Public Sub BlocksFindsARoomForEveryCountItAsksFor()
-        AppState.LayoutInfo.Level = 3
+        AppState.RoundState.Level = 3
         Using room As New BlocksPanel()
             Dim search As Task = Task.Run(Sub()
                                               For draw As Integer = 1 To 300

@@ -37,7 +37,7 @@ Public Class PatternTests
             MainWindow.Answer(game, Pattern(game, pos, "patternanswer"))
         Next
         Assert.True(game.IsDisposed)
-        Assert.Equal(10, AppState.LayoutInfo.QuestionCount)
+        Assert.Equal(10, AppState.RoundState.QuestionCount)
         Assert.True(MainWindow.ShowsResult(form, "9"))
         Assert.Equal("5", AppState.PupilRecords(1).Exercise14Score1(5))
         form.Dispose()
@@ -94,7 +94,7 @@ Public Class PatternTests
         Using game As New frmNumberPatterns()
             Dim generate As Reflection.MethodInfo = GetType(frmNumberPatterns).GetMethod("GenerateNumberPattern2", Flags)
             For level As Integer = 1 To 5
-                AppState.LayoutInfo.Level = level
+                AppState.RoundState.Level = level
                 For draw As Integer = 1 To 500
                     generate.Invoke(game, {0})
                     Dim terms() As String = Pattern(game, 0, "patternquestion").Split(New String() {", "}, StringSplitOptions.RemoveEmptyEntries)
@@ -104,7 +104,7 @@ Public Class PatternTests
                 Next
             Next
             Dim kept As String = Pattern(game, 0, "patternquestion")
-            AppState.LayoutInfo.Level = 6
+            AppState.RoundState.Level = 6
             generate.Invoke(game, {0})
             Assert.Equal(kept, Pattern(game, 0, "patternquestion"))
         End Using

@@ -24,15 +24,15 @@ Public Class ReportTests
     Public Sub TheGradeTotalCountsEachGradeAtItsPointsAndTheTimeBonus()
         Dim form As frmBrainSchool = MainWindow.Open()
         ' Every level unplayed: a hundred levels at the lowest points.
-        Assert.Equal(100 * AppState.CellBounds.GrandMasterTime, form.PupilTotal(1))
+        Assert.Equal(100 * AppState.PointValues.GrandMasterTime, form.PupilTotal(1))
         ' The best grade at one level moves it to the top row, and a grade is kept only when it is better.
         form.RecordGrade(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), 1, 0)
         form.RecordGrade(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="), 1, 3)
-        Assert.Equal(99 * AppState.CellBounds.GrandMasterTime + AppState.CellBounds.BeginnerTime, form.PupilTotal(1))
+        Assert.Equal(99 * AppState.PointValues.GrandMasterTime + AppState.PointValues.BeginnerTime, form.PupilTotal(1))
         ' The time bonus of the sixth game counts each level, not the first five times.
         AppState.PupilRecords(1).eKow8BSl9B(2) = True
-        AppState.PupilRecords(1).s5rwS1K4pH(2) = AppState.FifthGrid.QuizLength(2) / 2
-        Assert.Equal(99 * AppState.CellBounds.GrandMasterTime + AppState.CellBounds.BeginnerTime * 1.5, form.PupilTotal(1))
+        AppState.PupilRecords(1).s5rwS1K4pH(2) = AppState.FifthGame.QuizLength(2) / 2
+        Assert.Equal(99 * AppState.PointValues.GrandMasterTime + AppState.PointValues.BeginnerTime * 1.5, form.PupilTotal(1))
         form.Dispose()
     End Sub
 

@@ -16,9 +16,9 @@ Public Class StartTests
     <Fact>
     Public Sub LoadDefaultsSizesAndFillsTheGrids()
         GameConfig.DefaultsLoader.LoadDefaults()
-        Assert.Equal(15, AppState.FirstGrid.MaxNumber(1))
-        Assert.Equal(1000.0, AppState.CellBounds.BeginnerTime)
-        Assert.Equal(6, AppState.TwentiethGrid.QuizLength.Length)
+        Assert.Equal(15, AppState.FirstGame.MaxNumber(1))
+        Assert.Equal(1000.0, AppState.PointValues.BeginnerTime)
+        Assert.Equal(6, AppState.TwentiethGame.QuizLength.Length)
     End Sub
 
     <Fact>
@@ -35,7 +35,7 @@ Public Class StartTests
             AppState.PupilRecords(3).Caption = "Ann"
             AppState.PupilRecords(3).Exercise05Completed(2) = True
             AppState.CurrentPupil = 3
-            AppState.CurrentRecord.SoundsEnabled = "0"
+            AppState.ProgramOptions.SoundsEnabled = "0"
             frmBrainSchool.SaveRecords()
 
             AppState.PupilRecords(3).Caption = firstName
@@ -48,7 +48,7 @@ Public Class StartTests
             Assert.True(AppState.PupilRecords(3).Exercise05Completed(2))
             Assert.False(AppState.PupilRecords(4).Exercise05Completed(2))
             Assert.Equal(3, AppState.CurrentPupil)
-            Assert.Equal("0", AppState.CurrentRecord.SoundsEnabled)
+            Assert.Equal("0", AppState.ProgramOptions.SoundsEnabled)
         End Using
     End Sub
 
@@ -63,11 +63,11 @@ Public Class StartTests
             Assert.Equal(AppState.PupilRecords(AppState.CurrentPupil).Caption, form.Text)
             Assert.True(form.mnuPlayer01.Checked)
             Assert.NotNull(form.picGameDisplay.Image)
-            Assert.True(AppState.ActiveFlags.LargeScreen)
+            Assert.True(AppState.ScreenLayout.LargeScreen)
 
             form.ClientSize = New Size(240, 320)
             Application.DoEvents()
-            Assert.True(AppState.ActiveFlags.SmallScreen And AppState.ActiveFlags.SmallScreenDetailed)
+            Assert.True(AppState.ScreenLayout.SmallScreen And AppState.ScreenLayout.SmallScreenDetailed)
             Assert.Equal(form.Width, form.picGameDisplay.Image.Width)
         End Using
     End Sub

@@ -24,7 +24,7 @@ Namespace BrainSchool
         End Sub
 
         Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
-            If Not Imaging.AppState.LayoutInfo.Completed Then Imaging.AppState.LayoutInfo.Aborted = True
+            If Not Imaging.AppState.RoundState.Completed Then Imaging.AppState.RoundState.Aborted = True
             MyBase.OnFormClosed(e)
         End Sub
     End Class

@@ -44,8 +44,8 @@ Namespace BrainSchool
         End Sub
 
         Private Sub KeypadRoundForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-            Imaging.AppState.LayoutInfo.CorrectCount = 0
-            Imaging.AppState.LayoutInfo.QuestionCount = 0
+            Imaging.AppState.RoundState.CorrectCount = 0
+            Imaging.AppState.RoundState.QuestionCount = 0
             _started = Now
             MakeRound()
             ShowPattern(0)
@@ -89,19 +89,19 @@ Namespace BrainSchool
         Private Sub CheckAnswer()
             If _typed = "" Then Exit Sub
             If _typed = Answer(_current) Then
-                Imaging.AppState.LayoutInfo.CorrectCount += 1
+                Imaging.AppState.RoundState.CorrectCount += 1
                 lblMark.ForeColor = Color.Green
                 lblMark.Text = "Right!"
             Else
                 lblMark.ForeColor = Color.Red
                 lblMark.Text = "Wrong: it was " & Answer(_current)
             End If
-            Imaging.AppState.LayoutInfo.QuestionCount = _current + 1
+            Imaging.AppState.RoundState.QuestionCount = _current + 1
             If _current < PatternCount - 1 Then
                 ShowPattern(_current + 1)
             Else
-                Imaging.AppState.LayoutInfo.SecondsTaken = (Now - _started).TotalSeconds
-                Imaging.AppState.LayoutInfo.Completed = True
+                Imaging.AppState.RoundState.SecondsTaken = (Now - _started).TotalSeconds
+                Imaging.AppState.RoundState.Completed = True
                 Close()
             End If
         End Sub

@@ -44,8 +44,8 @@ Namespace BrainSchool
             Stages = count
             Stage = 0
             _started = Now
-            Imaging.AppState.LayoutInfo.CorrectCount = 0
-            Imaging.AppState.LayoutInfo.QuestionCount = 0
+            Imaging.AppState.RoundState.CorrectCount = 0
+            Imaging.AppState.RoundState.QuestionCount = 0
             lblStatus.Text = ""
             NextStage()
         End Sub
@@ -62,8 +62,8 @@ Namespace BrainSchool
         ''' A checked answer: counted and marked, then the next stage, or the end after the last.
         ''' </summary>
         Protected Sub Mark(ByVal correct As Boolean)
-            If correct Then Imaging.AppState.LayoutInfo.CorrectCount += 1
-            Imaging.AppState.LayoutInfo.QuestionCount = Stage
+            If correct Then Imaging.AppState.RoundState.CorrectCount += 1
+            Imaging.AppState.RoundState.QuestionCount = Stage
             lblStatus.Text = If(correct, "Right!", "Wrong")
             If Stage < Stages Then
                 NextStage()
@@ -73,8 +73,8 @@ Namespace BrainSchool
         End Sub
 
         Protected Sub Finish()
-            Imaging.AppState.LayoutInfo.SecondsTaken = (Now - _started).TotalSeconds
-            Imaging.AppState.LayoutInfo.Completed = True
+            Imaging.AppState.RoundState.SecondsTaken = (Now - _started).TotalSeconds
+            Imaging.AppState.RoundState.Completed = True
             Close()
         End Sub
     End Class
@@ -93,7 +93,7 @@ Namespace BrainSchool
             Host(Room)
             Room.SetImages(BlankImage(), BlankImage(), BlankImage())
             Room.ClearHistory()
-            StartRound(If(Imaging.AppState.LayoutInfo.BlocksTarget > 0, Imaging.AppState.LayoutInfo.BlocksTarget, 10))
+            StartRound(If(Imaging.AppState.RoundState.BlocksTarget > 0, Imaging.AppState.RoundState.BlocksTarget, 10))
         End Sub
 
         Protected Overrides Sub ShowStage(ByVal stage As Integer)
@@ -128,7 +128,7 @@ Namespace BrainSchool
         End Sub
 
         Protected Overrides Sub ShowStage(ByVal stage As Integer)
-            Dim level As Integer = Imaging.AppState.LayoutInfo.Level
+            Dim level As Integer = Imaging.AppState.RoundState.Level
             Board.SetButtons(3 + level \ 2, 3)
             Board.SetQuestion(Board.Generate(1 + (level + 1) \ 2))
         End Sub
@@ -156,7 +156,7 @@ Namespace BrainSchool
         End Sub
 
         Protected Overrides Sub ShowStage(ByVal stage As Integer)
-            Dim level As Integer = Imaging.AppState.LayoutInfo.Level
+            Dim level As Integer = Imaging.AppState.RoundState.Level
             Dim figure As Integer = _random.Next(Math.Min(level, PaperPuzzlePanel.FIGURE_MAX) + 1)
             Puzzle.SetSolution(Puzzle.Generate(figure, Math.Min(level + 1, PaperPuzzlePanel.MAX_BUTTONS), level <= 2))
         End Sub
@@ -199,7 +199,7 @@ Namespace BrainSchool
 
         Protected Overrides Sub ShowStage(ByVal stage As Integer)
             GameCommon.gameover = False
-            Register.StartGame(Imaging.AppState.LayoutInfo.Level)
+            Register.StartGame(Imaging.AppState.RoundState.Level)
         End Sub
 
         Private Sub mnuReady_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuReady.Click
@@ -214,8 +214,8 @@ Namespace BrainSchool
         End Sub
 
         Private Sub Register_NextRound(ByVal nCorrectCount As Integer, ByVal nTotalCount As Integer) Handles Register.NextRound
-            Imaging.AppState.LayoutInfo.CorrectCount = nCorrectCount
-            Imaging.AppState.LayoutInfo.QuestionCount = nTotalCount
+            Imaging.AppState.RoundState.CorrectCount = nCorrectCount
+            Imaging.AppState.RoundState.QuestionCount = nTotalCount
             Finish()
         End Sub
 

@@ -6,13 +6,13 @@ Module GlobalData
     Public Class Display
         Public Shared ReadOnly Property IsVga() As Boolean
             Get
-                Return Imaging.AppState.ActiveFlags.LargeScreen
+                Return Imaging.AppState.ScreenLayout.LargeScreen
             End Get
         End Property
 
         Public Shared ReadOnly Property IsQvga() As Boolean
             Get
-                Return Imaging.AppState.ActiveFlags.SmallScreen
+                Return Imaging.AppState.ScreenLayout.SmallScreen
             End Get
         End Property
     End Class
@@ -20,7 +20,7 @@ Module GlobalData
     Public Class Settings
         Public Shared ReadOnly Property SoundOn() As String
             Get
-                Return Imaging.AppState.CurrentRecord.SoundsEnabled
+                Return Imaging.AppState.ProgramOptions.SoundsEnabled
             End Get
         End Property
     End Class
@@ -28,7 +28,7 @@ Module GlobalData
     Public Class Game
         Public Shared ReadOnly Property Level() As Integer
             Get
-                Return Imaging.AppState.LayoutInfo.Level
+                Return Imaging.AppState.RoundState.Level
             End Get
         End Property
     End Class
@@ -76,13 +76,13 @@ Module Session
     Public Class Team1
         Public Shared ReadOnly Property basic() As Boolean
             Get
-                Return Imaging.AppState.ActiveFlags.LargeScreen
+                Return Imaging.AppState.ScreenLayout.LargeScreen
             End Get
         End Property
 
         Public Shared ReadOnly Property advanced() As Boolean
             Get
-                Return Imaging.AppState.ActiveFlags.SmallScreen
+                Return Imaging.AppState.ScreenLayout.SmallScreen
             End Get
         End Property
     End Class
@@ -90,7 +90,7 @@ Module Session
     Public Class Game
         Public Shared ReadOnly Property Sound() As String
             Get
-                Return Imaging.AppState.CurrentRecord.SoundsEnabled
+                Return Imaging.AppState.ProgramOptions.SoundsEnabled
             End Get
         End Property
     End Class
@@ -110,7 +110,7 @@ Module Globals
     Public Class Config
         Public Shared ReadOnly Property sSound() As String
             Get
-                Return Imaging.AppState.CurrentRecord.SoundsEnabled
+                Return Imaging.AppState.ProgramOptions.SoundsEnabled
             End Get
         End Property
     End Class
@@ -118,13 +118,13 @@ Module Globals
     Public Class ScreenMode
         Public Shared ReadOnly Property bLarge() As Boolean
             Get
-                Return Imaging.AppState.ActiveFlags.LargeScreen
+                Return Imaging.AppState.ScreenLayout.LargeScreen
             End Get
         End Property
 
         Public Shared ReadOnly Property bSmall() As Boolean
             Get
-                Return Imaging.AppState.ActiveFlags.SmallScreen
+                Return Imaging.AppState.ScreenLayout.SmallScreen
             End Get
         End Property
     End Class
@@ -185,7 +185,7 @@ Namespace GameCommon
         Public Class gameSettings
             Public Shared ReadOnly Property SoundSwitch() As String
                 Get
-                    Return Imaging.AppState.CurrentRecord.SoundsEnabled
+                    Return Imaging.AppState.ProgramOptions.SoundsEnabled
                 End Get
             End Property
         End Class

@@ -50,11 +50,11 @@ Partial Public Class frmBrainSchool
 				' only counts as a new record when it is strictly higher, so equalling the best
 				' saves nothing.
 				If Exam.Score > CDbl(Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Counter1Value) Then
-					If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") Then
+					If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.Decode("MQA=") Then
 						Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
 					End If
 					Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Counter1Value = CStr(Exam.Score)
-					Imaging.AppState.LayoutInfo.NewRecord = True
+					Imaging.AppState.RoundState.NewRecord = True
 					' The new best is written straight away, not when the results close.
 					Call SaveRecords()
 				End If
@@ -66,11 +66,11 @@ Partial Public Class frmBrainSchool
 				bXPosTarget.Caption = CStr(Exam.Score)
 				bYPosTarget.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
 				If Exam.Score > CDbl(Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Counter2Value) Then
-					If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") Then
+					If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.Decode("MQA=") Then
 						Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
 					End If
 					Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Counter2Value = CStr(Exam.Score)
-					Imaging.AppState.LayoutInfo.NewRecord = True
+					Imaging.AppState.RoundState.NewRecord = True
 					Call SaveRecords()
 				End If
 				CursorPosition = -1
@@ -81,11 +81,11 @@ Partial Public Class frmBrainSchool
 				bXPosTarget.Caption = CStr(Exam.Score)
 				bYPosTarget.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
 				If Exam.Score > CDbl(Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Counter3Value) Then
-					If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") Then
+					If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.Decode("MQA=") Then
 						Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
 					End If
 					Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Counter3Value = CStr(Exam.Score)
-					Imaging.AppState.LayoutInfo.NewRecord = True
+					Imaging.AppState.RoundState.NewRecord = True
 					Call SaveRecords()
 				End If
 				CursorPosition = -1
@@ -96,11 +96,11 @@ Partial Public Class frmBrainSchool
 				bXPosTarget.Caption = CStr(Exam.Score)
 				bYPosTarget.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
 				If Exam.Score > CDbl(Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Counter4Value) Then
-					If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") Then
+					If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.Decode("MQA=") Then
 						Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
 					End If
 					Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Counter4Value = CStr(Exam.Score)
-					Imaging.AppState.LayoutInfo.NewRecord = True
+					Imaging.AppState.RoundState.NewRecord = True
 					Call SaveRecords()
 				End If
 				CursorPosition = -1
@@ -192,7 +192,7 @@ Partial Public Class frmBrainSchool
 		formState.MenuShown = False
 		
 		
-		If Imaging.AppState.LayoutInfo.GameName = StringDecoder.Decode("RQB4AGEAbQA=") Then
+		If Imaging.AppState.RoundState.GameName = StringDecoder.Decode("RQB4AGEAbQA=") Then
 			' A pass leaves Iscash and QuestionFieldM untouched because this exits before they are
 			' reset.
 			If PassedExam() Then
@@ -211,23 +211,23 @@ Partial Public Class frmBrainSchool
 		End If
 		
 		
-		If (Imaging.AppState.LayoutInfo.FinalLevelCompleted = True) Then
+		If (Imaging.AppState.RoundState.FinalLevelCompleted = True) Then
 			thisExercise.CashSetPointsReached = True
 			Me.timHideExpertMessage.Enabled = True
 			
 			Call timCRaster()
-			If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") Then
+			If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.Decode("MQA=") Then
 				Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.SuccessSound)
 			End If
 			
 			' Both flags are reset in either branch, so the next result starts clean.
-			Imaging.AppState.LayoutInfo.IsTestMode = False
-			Imaging.AppState.LayoutInfo.FinalLevelCompleted = False
+			Imaging.AppState.RoundState.IsTestMode = False
+			Imaging.AppState.RoundState.FinalLevelCompleted = False
 		Else
-			Imaging.AppState.LayoutInfo.IsTestMode = False
-			Imaging.AppState.LayoutInfo.FinalLevelCompleted = False
+			Imaging.AppState.RoundState.IsTestMode = False
+			Imaging.AppState.RoundState.FinalLevelCompleted = False
 			
-			If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") And Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") Then
+			If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.Decode("MQA=") And Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.Decode("MQA=") Then
 				
 				' Any sound still playing is stopped first so the wrong-answer sound is heard on
 				' its own.
@@ -244,18 +244,18 @@ Partial Public Class frmBrainSchool
 	
 	Private Sub Exercise1AnswerDone()
 		
-		bXPos.Caption = StringDecoder.Decode("WQBvAHUAIABhAG4AcwB3AGUAcgBlAGQAIAA=") & CStr(Imaging.AppState.LayoutInfo.CorrectCount)
-		bYpos.Caption = StringDecoder.Decode("bwB1AHQAIABvAGYAIAA=") & CStr(Imaging.AppState.LayoutInfo.QuestionCount) & StringDecoder.Decode("IABxAHUAZQBzAHQAaQBvAG4AcwA=")
+		bXPos.Caption = StringDecoder.Decode("WQBvAHUAIABhAG4AcwB3AGUAcgBlAGQAIAA=") & CStr(Imaging.AppState.RoundState.CorrectCount)
+		bYpos.Caption = StringDecoder.Decode("bwB1AHQAIABvAGYAIAA=") & CStr(Imaging.AppState.RoundState.QuestionCount) & StringDecoder.Decode("IABxAHUAZQBzAHQAaQBvAG4AcwA=")
 		bXPosTarget.Caption = StringDecoder.Decode("YwBvAHIAcgBlAGMAdABsAHkALgA=")
-		bYPosTarget.Caption = StringDecoder.Decode("PQAgAA==") & FormatNumber(CDbl(Imaging.AppState.LayoutInfo.CorrectCount) / CDbl(Imaging.AppState.LayoutInfo.QuestionCount) * 100, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("JQA=")
+		bYPosTarget.Caption = StringDecoder.Decode("PQAgAA==") & FormatNumber(CDbl(Imaging.AppState.RoundState.CorrectCount) / CDbl(Imaging.AppState.RoundState.QuestionCount) * 100, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("JQA=")
 		bc.Caption = StringDecoder.Decode("VABpAG0AZQAgAHQAYQBrAGUAbgA6AA==")
-		bd.Caption = FormatNumber(Imaging.AppState.LayoutInfo.SecondsTaken, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("cwAuAA==")
+		bd.Caption = FormatNumber(Imaging.AppState.RoundState.SecondsTaken, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("cwAuAA==")
 		
 		Dim iPercent As Double
 		' The percentage is truncated, not rounded. For example, 7 of 8 is 87.5, which becomes 87
 		' and position 2, and 99.9 never counts as 100. If N0TestQuestions is 0, or the score is
 		' above it, no case matches and CursorPosition keeps its earlier value.
-		iPercent = (CDbl(Imaging.AppState.LayoutInfo.CorrectCount) / CDbl(Imaging.AppState.LayoutInfo.QuestionCount)) * 100
+		iPercent = (CDbl(Imaging.AppState.RoundState.CorrectCount) / CDbl(Imaging.AppState.RoundState.QuestionCount)) * 100
 		iPercent = Int(iPercent)
 		
 		Call playButtonSound()
@@ -265,7 +265,7 @@ Partial Public Class frmBrainSchool
 			Case Is = 100
 				CursorPosition = 0
 				Call ApplyUnlockSelection()
-				If Imaging.AppState.LayoutInfo.IsTestMode Then
+				If Imaging.AppState.RoundState.IsTestMode Then
 					Call lookAtTheScore()
 				End If
 			Case 90 To 99
@@ -286,7 +286,7 @@ Partial Public Class frmBrainSchool
 		End Select
 		
 		' This must come after the Select Case, which sets the grade position used here.
-		Call showProgressMark(CursorPosition, StringDecoder.Decode("UwB5AGwAbABhAGIAbABlAHMA"), Imaging.AppState.LayoutInfo.Level)
+		Call showProgressMark(CursorPosition, StringDecoder.Decode("UwB5AGwAbABhAGIAbABlAHMA"), Imaging.AppState.RoundState.Level)
 		
 		bXPos.Enabled = True
 		bYpos.Enabled = True
@@ -307,10 +307,10 @@ Partial Public Class frmBrainSchool
 		Call timCRaster()
 		
 		
-		If Imaging.AppState.LayoutInfo.NewRecord Then
+		If Imaging.AppState.RoundState.NewRecord Then
 			' The record sound is held back while QuestionFieldM is set, but the records are still
 			' saved.
-			If Not Imaging.AppState.LayoutInfo.IsTestMode AndAlso Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") Then
+			If Not Imaging.AppState.RoundState.IsTestMode AndAlso Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.Decode("MQA=") Then
 				Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
 			End If
 			Call SaveRecords()
@@ -322,16 +322,16 @@ Partial Public Class frmBrainSchool
 	
 	Private Sub Exercise2AnswerDone()
 		
-		bXPos.Caption = StringDecoder.Decode("WQBvAHUAIABhAG4AcwB3AGUAcgBlAGQAIAA=") & CStr(Imaging.AppState.LayoutInfo.CorrectCount)
-		bYpos.Caption = StringDecoder.Decode("bwB1AHQAIABvAGYAIAA=") & CStr(Imaging.AppState.LayoutInfo.QuestionCount) & StringDecoder.Decode("IABxAHUAZQBzAHQAaQBvAG4AcwA=")
+		bXPos.Caption = StringDecoder.Decode("WQBvAHUAIABhAG4AcwB3AGUAcgBlAGQAIAA=") & CStr(Imaging.AppState.RoundState.CorrectCount)
+		bYpos.Caption = StringDecoder.Decode("bwB1AHQAIABvAGYAIAA=") & CStr(Imaging.AppState.RoundState.QuestionCount) & StringDecoder.Decode("IABxAHUAZQBzAHQAaQBvAG4AcwA=")
 		bXPosTarget.Caption = StringDecoder.Decode("YwBvAHIAcgBlAGMAdABsAHkALgA=")
-		bYPosTarget.Caption = StringDecoder.Decode("PQAgAA==") & FormatNumber(CDbl(Imaging.AppState.LayoutInfo.CorrectCount) / CDbl(Imaging.AppState.LayoutInfo.QuestionCount) * 100, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("JQA=")
+		bYPosTarget.Caption = StringDecoder.Decode("PQAgAA==") & FormatNumber(CDbl(Imaging.AppState.RoundState.CorrectCount) / CDbl(Imaging.AppState.RoundState.QuestionCount) * 100, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("JQA=")
 		' This result has no time taken, so the last two lines are blanked but left enabled.
 		bc.Caption = ""
 		bd.Caption = ""
 		
 		Dim iPercent As Double
-		iPercent = (CDbl(Imaging.AppState.LayoutInfo.CorrectCount) / CDbl(Imaging.AppState.LayoutInfo.QuestionCount)) * 100
+		iPercent = (CDbl(Imaging.AppState.RoundState.CorrectCount) / CDbl(Imaging.AppState.RoundState.QuestionCount)) * 100
 		iPercent = Int(iPercent)
 		
 		Call playButtonSound()
@@ -340,7 +340,7 @@ Partial Public Class frmBrainSchool
 				CursorPosition = 0
 				' Full marks here run the same routine as in Exercise1AnswerDone.
 				Call ApplyUnlockSelection()
-				If Imaging.AppState.LayoutInfo.IsTestMode Then
+				If Imaging.AppState.RoundState.IsTestMode Then
 					Call lookAtTheScore()
 				End If
 			Case 90 To 99
@@ -360,7 +360,7 @@ Partial Public Class frmBrainSchool
 				
 		End Select
 		
-		Call showProgressMark(CursorPosition, StringDecoder.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), Imaging.AppState.LayoutInfo.Level)
+		Call showProgressMark(CursorPosition, StringDecoder.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), Imaging.AppState.RoundState.Level)
 		
 		bXPos.Enabled = True
 		bYpos.Enabled = True
@@ -381,8 +381,8 @@ Partial Public Class frmBrainSchool
 		Call timCRaster()
 		
 		
-		If Imaging.AppState.LayoutInfo.NewRecord Then
-			If Not Imaging.AppState.LayoutInfo.IsTestMode AndAlso Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.Decode("MQA=") Then
+		If Imaging.AppState.RoundState.NewRecord Then
+			If Not Imaging.AppState.RoundState.IsTestMode AndAlso Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.Decode("MQA=") Then
 				Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
 			End If
 			Call SaveRecords()

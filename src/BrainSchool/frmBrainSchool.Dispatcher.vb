@@ -68,7 +68,7 @@ Partial Public Class frmBrainSchool
                         ' The sound plays only when this setting equals the decoded value.
                         ' Any other value, including an empty string, starts the game silently.
                         ' The sound starts before the launch call, never after a refusal.
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+                        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -93,7 +93,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+                        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -115,7 +115,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+                        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -137,7 +137,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+                        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -158,7 +158,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+                        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -182,7 +182,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+                        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -205,7 +205,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+                        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -226,7 +226,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+                        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -247,7 +247,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+                        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -268,7 +268,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+                        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -289,7 +289,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+                        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -310,7 +310,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+                        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -331,7 +331,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+                        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -352,7 +352,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+                        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -373,7 +373,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+                        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -394,7 +394,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+                        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -415,7 +415,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+                        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -436,7 +436,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+                        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -457,7 +457,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+                        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If
@@ -482,7 +482,7 @@ Partial Public Class frmBrainSchool
                         di()
                     Else
 
-                        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+                        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 
                             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.StartSound)
                         End If

@@ -84,9 +84,9 @@ Partial Public Class frmBrainSchool
     ''' Large from 480 pixels wide; below that small, with the taller rows once the height allows them.
     ''' </summary>
     Private Sub SetLayoutFlags()
-        Imaging.AppState.ActiveFlags.LargeScreen = Me.ClientSize.Width >= 480
-        Imaging.AppState.ActiveFlags.SmallScreen = Not Imaging.AppState.ActiveFlags.LargeScreen
-        Imaging.AppState.ActiveFlags.SmallScreenDetailed = Imaging.AppState.ActiveFlags.SmallScreen And Me.ClientSize.Height >= 300
+        Imaging.AppState.ScreenLayout.LargeScreen = Me.ClientSize.Width >= 480
+        Imaging.AppState.ScreenLayout.SmallScreen = Not Imaging.AppState.ScreenLayout.LargeScreen
+        Imaging.AppState.ScreenLayout.SmallScreenDetailed = Imaging.AppState.ScreenLayout.SmallScreen And Me.ClientSize.Height >= 300
     End Sub
 
     ''' <summary>
@@ -111,7 +111,7 @@ Partial Public Class frmBrainSchool
     End Sub
 
     Private Sub DrawMenuIcon(ByVal gameName As String, ByVal y As Integer)
-        Dim size As Integer = If(Imaging.AppState.ActiveFlags.LargeScreen, 32, 16)
+        Dim size As Integer = If(Imaging.AppState.ScreenLayout.LargeScreen, 32, 16)
         _graphics.DrawImage(Imaging.AppState.IconImage, New Rectangle(Me.ClientSize.Width - size - 8, y, size, size))
     End Sub
 
@@ -131,7 +131,7 @@ Partial Public Class frmBrainSchool
     Private Sub DisplayTargetInfo()
         _graphics.Clear(Color.White)
         _graphics.DrawString("Level " & _progress.Level, Imaging.AppState.BoldText16Font, _textBrush, 20, 40)
-        If _state.TargetInfoShown And Imaging.AppState.LayoutInfo.BlocksTarget + Imaging.AppState.LayoutInfo.TrackTarget > 0 Then _graphics.DrawString("Target: " & (Imaging.AppState.LayoutInfo.BlocksTarget + Imaging.AppState.LayoutInfo.TrackTarget), Imaging.AppState.BoldText12Font, _textBrush, 20, 80)
+        If _state.TargetInfoShown And Imaging.AppState.RoundState.BlocksTarget + Imaging.AppState.RoundState.TrackTarget > 0 Then _graphics.DrawString("Target: " & (Imaging.AppState.RoundState.BlocksTarget + Imaging.AppState.RoundState.TrackTarget), Imaging.AppState.BoldText12Font, _textBrush, 20, 80)
         picGameDisplay.Image = _backBuffer
         picGameDisplay.Refresh()
     End Sub
@@ -156,7 +156,7 @@ Partial Public Class frmBrainSchool
     ''' </summary>
     Private Sub UpdatePiano()
         If Imaging.AppState.RightSpeaker Is Nothing Then Exit Sub
-        If _state.PianoActive And Imaging.AppState.CurrentRecord.PianoEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+        If _state.PianoActive And Imaging.AppState.ProgramOptions.PianoEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
             PlayBackgroundTrack()
         Else
             Imaging.AppState.RightSpeaker.stopSounds()
@@ -175,8 +175,8 @@ Partial Public Class frmBrainSchool
     End Sub
 
     Private Sub PrepareTargets()
-        Imaging.AppState.LayoutInfo.BlocksTarget = 0
-        Imaging.AppState.LayoutInfo.TrackTarget = 0
+        Imaging.AppState.RoundState.BlocksTarget = 0
+        Imaging.AppState.RoundState.TrackTarget = 0
     End Sub
 
     Private Sub PrepareLevel()
@@ -211,9 +211,9 @@ Partial Public Class frmBrainSchool
     Friend Sub LoadSettings()
         Dim entries = ReadDataFile()
         Dim isOn As String = StringDecoder.TextCodec.Decode("MQA=")
-        Imaging.AppState.CurrentRecord.SoundsEnabled = If(entries.ContainsKey("SoundsEnabled"), entries("SoundsEnabled")(0), isOn)
-        Imaging.AppState.CurrentRecord.PianoEnabled = If(entries.ContainsKey("PianoEnabled"), entries("PianoEnabled")(0), isOn)
-        Imaging.AppState.CurrentRecord.QuitRequested = If(entries.ContainsKey("QuitRequested"), entries("QuitRequested")(0), "0")
+        Imaging.AppState.ProgramOptions.SoundsEnabled = If(entries.ContainsKey("SoundsEnabled"), entries("SoundsEnabled")(0), isOn)
+        Imaging.AppState.ProgramOptions.PianoEnabled = If(entries.ContainsKey("PianoEnabled"), entries("PianoEnabled")(0), isOn)
+        Imaging.AppState.ProgramOptions.QuitRequested = If(entries.ContainsKey("QuitRequested"), entries("QuitRequested")(0), "0")
     End Sub
 
     ''' <summary>
@@ -254,9 +254,9 @@ Partial Public Class frmBrainSchool
 
     Friend Shared Sub SaveRecords()
         Dim lines As New System.Collections.Generic.List(Of String)
-        lines.Add("SoundsEnabled" & ControlChars.Tab & Imaging.AppState.CurrentRecord.SoundsEnabled)
-        lines.Add("PianoEnabled" & ControlChars.Tab & Imaging.AppState.CurrentRecord.PianoEnabled)
-        lines.Add("QuitRequested" & ControlChars.Tab & Imaging.AppState.CurrentRecord.QuitRequested)
+        lines.Add("SoundsEnabled" & ControlChars.Tab & Imaging.AppState.ProgramOptions.SoundsEnabled)
+        lines.Add("PianoEnabled" & ControlChars.Tab & Imaging.AppState.ProgramOptions.PianoEnabled)
+        lines.Add("QuitRequested" & ControlChars.Tab & Imaging.AppState.ProgramOptions.QuitRequested)
         lines.Add("Pupil" & ControlChars.Tab & Imaging.AppState.CurrentPupil)
         For pupil As Integer = 1 To 10
             Dim record As Object = Imaging.AppState.PupilRecords(pupil)

@@ -19,13 +19,13 @@ Partial Public Class frmBrainSchool
     ''' </summary>
     Private Sub timHighlightSelectedYear_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timHighlightSelectedYear.Tick
         timHighlightSelectedYear.Enabled = False
-        Imaging.AppState.LayoutInfo.GameName = StringDecoder.TextCodec.Decode("RQB4AGEAbQA=")
-        Imaging.AppState.LayoutInfo.Level = 3
+        Imaging.AppState.RoundState.GameName = StringDecoder.TextCodec.Decode("RQB4AGEAbQA=")
+        Imaging.AppState.RoundState.Level = 3
         PrepareTargets()
-        Imaging.AppState.LayoutInfo.Completed = False
-        Imaging.AppState.LayoutInfo.Aborted = False
-        Imaging.AppState.LayoutInfo.CorrectCount = 0
-        Imaging.AppState.LayoutInfo.QuestionCount = 0
+        Imaging.AppState.RoundState.Completed = False
+        Imaging.AppState.RoundState.Aborted = False
+        Imaging.AppState.RoundState.CorrectCount = 0
+        Imaging.AppState.RoundState.QuestionCount = 0
         StartGame()
     End Sub
 
@@ -42,7 +42,7 @@ Partial Public Class frmBrainSchool
         timExamMode.Enabled = False
         GameState.Exam.Running = False
         GameState.Exam.Finished = Not timedOut
-        GameState.Exam.Score = Imaging.AppState.LayoutInfo.CorrectCount
+        GameState.Exam.Score = Imaging.AppState.RoundState.CorrectCount
         Dim record As ValueType = Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil)
         Dim history As Reflection.FieldInfo = record.GetType().GetField("Counter" & GameState.Exam.Kind & "Text")
         history.SetValue(record, history.GetValue(record) & String.Join(",", Today.Day, Today.Month, Today.Year, GameState.Exam.Score) & ",")
@@ -86,7 +86,7 @@ Partial Public Class frmBrainSchool
             New Func(Of Object, Integer)() {AddressOf CountMatchesInSlot5, AddressOf CountSlotFourMatches, AddressOf CountSlotThreeMatches, AddressOf CountSlotTwoMatches, AddressOf CountMatchesAtIndex1},
             New Func(Of Object, Integer)() {AddressOf CountSlotsAt5, AddressOf CountSlotsAt4, AddressOf CountSlotsAt3, AddressOf CountMatchesInSlot2, AddressOf CountMatchesInSlot1},
             New Func(Of Object, Integer)() {AddressOf CountSixthRowSlot5, AddressOf CountSixthRowSlot4, AddressOf CountMatchesAtIndex3, AddressOf CountMatchesAtIndex2, AddressOf CountMatchesAtIndex12}}
-        Dim bounds As Imaging.AppState.MarginBounds = Imaging.AppState.CellBounds
+        Dim bounds As Imaging.AppState.PointValueSet = Imaging.AppState.PointValues
         Dim points() As Double = {bounds.BeginnerTime, bounds.IntermediateTime, bounds.AdvancedTime, bounds.ExpertTime, bounds.MasterTime, bounds.GrandMasterTime}
         For row As Integer = 0 To 5
             For Each count As Func(Of Object, Integer) In grades(row)

@@ -26,13 +26,13 @@ Partial Public Class frmBrainSchool
         ' Doubling scales the left margin as well as the gap. 19, 59, 99, 139 and 179 become 38,
         ' 118, 198, 278 and 358, so the steps sit 80 pixels apart. The y value is left unscaled.
         ' If both flags are set, large mode wins.
-        If (Global.Imaging.AppState.ActiveFlags.LargeScreen) Then
+        If (Global.Imaging.AppState.ScreenLayout.LargeScreen) Then
             firstX = firstX * 2
             secondX = secondX * 2
             thirdX = thirdX * 2
             fourthX = fourthX * 2
             fifthX = fifthX * 2
-        ElseIf (Global.Imaging.AppState.ActiveFlags.SmallScreen) Then
+        ElseIf (Global.Imaging.AppState.ScreenLayout.SmallScreen) Then
         End If
 
         Select Case (level)

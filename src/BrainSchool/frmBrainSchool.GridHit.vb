@@ -23,7 +23,7 @@ Namespace BrainSchool
 
             ' LargeScreen is tested first, so it takes precedence over the other flags.
             ' SmallScreenDetailed is read only when LargeScreen is False and SmallScreen is True.
-            If Imaging.AppState.ActiveFlags.LargeScreen = True Then
+            If Imaging.AppState.ScreenLayout.LargeScreen = True Then
                 ' With these values the rows span 40-112, 146-218, 252-324, 358-430 and 464-536.
                 ' The columns span 44-108, 124-188, 204-268, 284-348 and 364-428.
                 yCur = CellSize
@@ -32,8 +32,8 @@ Namespace BrainSchool
                 yHotStep = 80
                 xHotSpace = 64
                 xStart = 72
-            ElseIf Imaging.AppState.ActiveFlags.SmallScreen = True Then
-                If Imaging.AppState.ActiveFlags.SmallScreenDetailed = True Then
+            ElseIf Imaging.AppState.ScreenLayout.SmallScreen = True Then
+                If Imaging.AppState.ScreenLayout.SmallScreenDetailed = True Then
                     ' Every value here is exactly half of the LargeScreen layout. Rows span 20-56, 73-109,
                     ' 126-162, 179-215 and 232-268. Columns span 22-54, 62-94, 102-134, 142-174
                     ' and 182-214.

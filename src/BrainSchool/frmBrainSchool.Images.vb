@@ -22,10 +22,10 @@ Partial Public Class frmBrainSchool
         ' LargeScreen is tested before SmallScreen here and in both branches below, so if both
         ' flags are set the large values and images win. The offset halves with each step down: 32
         ' for large, 16 for detailed small, 8 for plain small.
-        If Imaging.AppState.ActiveFlags.LargeScreen = True Then
+        If Imaging.AppState.ScreenLayout.LargeScreen = True Then
             _scrollOffset = 32
-        ElseIf Imaging.AppState.ActiveFlags.SmallScreen = True Then
-            If Imaging.AppState.ActiveFlags.SmallScreenDetailed = True Then
+        ElseIf Imaging.AppState.ScreenLayout.SmallScreen = True Then
+            If Imaging.AppState.ScreenLayout.SmallScreenDetailed = True Then
                 _scrollOffset = 16
             Else
                 _scrollOffset = 8
@@ -42,10 +42,10 @@ Partial Public Class frmBrainSchool
         ' The small bitmaps are exactly half the large ones on each side: 108 x 32 becomes 54 x
         ' 16. Detailed and plain small modes share the 54 x 16 size even though their scroll
         ' offsets differ.
-        If Imaging.AppState.ActiveFlags.LargeScreen = True Then
+        If Imaging.AppState.ScreenLayout.LargeScreen = True Then
             Imaging.AppState.MainBitmap = New Bitmap(108, 32)
             Imaging.AppState.BackBitmap = New Bitmap(108, 32)
-        ElseIf Imaging.AppState.ActiveFlags.SmallScreen = True Then
+        ElseIf Imaging.AppState.ScreenLayout.SmallScreen = True Then
             Imaging.AppState.MainBitmap = New Bitmap(54, 16)
             Imaging.AppState.BackBitmap = New Bitmap(54, 16)
         End If
@@ -59,7 +59,7 @@ Partial Public Class frmBrainSchool
 
         ' Each of the three branches assigns the same 24 slots, Sprite01 to Sprite24. A slot added
         ' to one branch must be added to the other two, or it stays unset in those modes.
-        If Imaging.AppState.ActiveFlags.LargeScreen = True Then
+        If Imaging.AppState.ScreenLayout.LargeScreen = True Then
 
             i = currentAssembly.GetManifestResourceStream(StringDecoder.TextCodec.Decode("QgByAGEAaQBuAFMAYwBoAG8AbwBsAC4AUgBlAHAAbwByAHQAcwBWAEcAQQBTAG0AYQBsAGwAQQBQAGwAdQBzAC4AZwBpAGYA"))
             _images.Sprite01 = New Bitmap(i)
@@ -136,8 +136,8 @@ Partial Public Class frmBrainSchool
             i = currentAssembly.GetManifestResourceStream(StringDecoder.TextCodec.Decode("QgByAGEAaQBuAFMAYwBoAG8AbwBsAC4AUgBlAHAAbwByAHQAcwBWAEcAQQBFAC4AZwBpAGYA"))
             _images.Sprite24 = New Bitmap(i)
 
-        ElseIf Imaging.AppState.ActiveFlags.SmallScreen = True Then
-            If Imaging.AppState.ActiveFlags.SmallScreenDetailed = True Then
+        ElseIf Imaging.AppState.ScreenLayout.SmallScreen = True Then
+            If Imaging.AppState.ScreenLayout.SmallScreenDetailed = True Then
 
                 i = currentAssembly.GetManifestResourceStream(StringDecoder.TextCodec.Decode("QgByAGEAaQBuAFMAYwBoAG8AbwBsAC4AUgBlAHAAbwByAHQAcwBTAG0AYQBsAGwAQQBQAGwAdQBzAC4AZwBpAGYA"))
                 _images.Sprite01 = New Bitmap(i)

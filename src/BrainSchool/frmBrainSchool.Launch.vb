@@ -49,11 +49,11 @@ Partial Public Class frmBrainSchool
     Private Sub LaunchGame(ByVal gameName As String)
         mnuMain.Enabled = False
         Imaging.AppState.RightSpeaker.stopSounds()
-        Imaging.AppState.LayoutInfo.Completed = False
-        Imaging.AppState.LayoutInfo.Aborted = False
+        Imaging.AppState.RoundState.Completed = False
+        Imaging.AppState.RoundState.Aborted = False
         ClearGameDisplay()
-        Imaging.AppState.LayoutInfo.GameName = gameName
-        Imaging.AppState.LayoutInfo.Level = chosenLevel
+        Imaging.AppState.RoundState.GameName = gameName
+        Imaging.AppState.RoundState.Level = chosenLevel
         _progress.Level = chosenLevel
         BeginGame()
     End Sub

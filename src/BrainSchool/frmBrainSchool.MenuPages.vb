@@ -42,16 +42,16 @@ Partial Public Class frmBrainSchool
 
         ' Immersive is tested before GamerTag, so it wins when both are set. Immersive rows start
         ' at CellSize (40) and step 106, so row tops are 40, 146, 252, 358 and 464.
-        If Imaging.AppState.ActiveFlags.LargeScreen Then
+        If Imaging.AppState.ScreenLayout.LargeScreen Then
             CapY = CellSize
             tHeight = 106
             tWidth = 44
             menuFont = Imaging.AppState.BoldText10Font
             IsSelected = False
-        ElseIf Imaging.AppState.ActiveFlags.SmallScreen Then
+        ElseIf Imaging.AppState.ScreenLayout.SmallScreen Then
             ' The LikeXP layout is half the Immersive one (start 20, step 53, text at x 22), with
             ' the same 10 pt font and no shadow.
-            If Imaging.AppState.ActiveFlags.SmallScreenDetailed Then
+            If Imaging.AppState.ScreenLayout.SmallScreenDetailed Then
                 CapY = 20
                 tHeight = 53
                 tWidth = 22
@@ -71,7 +71,7 @@ Partial Public Class frmBrainSchool
 
         ' Both close images are placed from the form's Width, so they stay a fixed distance from
         ' the right edge when the form is resized.
-        If Imaging.AppState.ActiveFlags.LargeScreen Then
+        If Imaging.AppState.ScreenLayout.LargeScreen Then
             _graphics.DrawImage(Imaging.AppState.LogoImage, Width - 35, 2)
         Else
             _graphics.DrawImage(Imaging.AppState.ButtonDownImage, Width - 27, 2)
@@ -132,14 +132,14 @@ Partial Public Class frmBrainSchool
 
         ' These skin settings are repeated on every page. A change to one skin must be made on all
         ' four pages, or the pages will stop lining up.
-        If Imaging.AppState.ActiveFlags.LargeScreen Then
+        If Imaging.AppState.ScreenLayout.LargeScreen Then
             CapY = CellSize
             tHeight = 106
             tWidth = 44
             menuFont = Imaging.AppState.BoldText10Font
             IsSelected = False
-        ElseIf Imaging.AppState.ActiveFlags.SmallScreen Then
-            If Imaging.AppState.ActiveFlags.SmallScreenDetailed Then
+        ElseIf Imaging.AppState.ScreenLayout.SmallScreen Then
+            If Imaging.AppState.ScreenLayout.SmallScreenDetailed Then
                 CapY = 20
                 tHeight = 53
                 tWidth = 22
@@ -154,7 +154,7 @@ Partial Public Class frmBrainSchool
             End If
         End If
 
-        If Imaging.AppState.ActiveFlags.LargeScreen Then
+        If Imaging.AppState.ScreenLayout.LargeScreen Then
             _graphics.DrawImage(Imaging.AppState.LogoImage, Width - 35, 2)
         Else
             _graphics.DrawImage(Imaging.AppState.ButtonDownImage, Width - 27, 2)
@@ -202,14 +202,14 @@ Partial Public Class frmBrainSchool
         Dim tHeight As Integer
         Dim tWidth As Integer
 
-        If Imaging.AppState.ActiveFlags.LargeScreen Then
+        If Imaging.AppState.ScreenLayout.LargeScreen Then
             CapY = CellSize
             tHeight = 106
             tWidth = 44
             menuFont = Imaging.AppState.BoldText10Font
             IsSelected = False
-        ElseIf Imaging.AppState.ActiveFlags.SmallScreen Then
-            If Imaging.AppState.ActiveFlags.SmallScreenDetailed Then
+        ElseIf Imaging.AppState.ScreenLayout.SmallScreen Then
+            If Imaging.AppState.ScreenLayout.SmallScreenDetailed Then
                 CapY = 20
                 tHeight = 53
                 tWidth = 22
@@ -224,7 +224,7 @@ Partial Public Class frmBrainSchool
             End If
         End If
 
-        If Imaging.AppState.ActiveFlags.LargeScreen Then
+        If Imaging.AppState.ScreenLayout.LargeScreen Then
             _graphics.DrawImage(Imaging.AppState.LogoImage, Width - 35, 2)
         Else
             _graphics.DrawImage(Imaging.AppState.ButtonDownImage, Width - 27, 2)
@@ -273,14 +273,14 @@ Partial Public Class frmBrainSchool
         Dim tHeight As Integer
         Dim tWidth As Integer
 
-        If Imaging.AppState.ActiveFlags.LargeScreen Then
+        If Imaging.AppState.ScreenLayout.LargeScreen Then
             CapY = CellSize
             tHeight = 106
             tWidth = 44
             menuFont = Imaging.AppState.BoldText10Font
             IsSelected = False
-        ElseIf Imaging.AppState.ActiveFlags.SmallScreen Then
-            If Imaging.AppState.ActiveFlags.SmallScreenDetailed Then
+        ElseIf Imaging.AppState.ScreenLayout.SmallScreen Then
+            If Imaging.AppState.ScreenLayout.SmallScreenDetailed Then
                 CapY = 20
                 tHeight = 53
                 tWidth = 22
@@ -295,7 +295,7 @@ Partial Public Class frmBrainSchool
             End If
         End If
 
-        If Imaging.AppState.ActiveFlags.LargeScreen Then
+        If Imaging.AppState.ScreenLayout.LargeScreen Then
             _graphics.DrawImage(Imaging.AppState.LogoImage, Width - 35, 2)
         Else
             _graphics.DrawImage(Imaging.AppState.ButtonDownImage, Width - 27, 2)

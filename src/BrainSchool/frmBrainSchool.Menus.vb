@@ -58,13 +58,13 @@ Partial Public Class frmBrainSchool
 #Region "Options"
     Private Sub mnuSoundsOn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSoundsOn.Click
         mnuSoundsOn.Checked = Not mnuSoundsOn.Checked
-        Imaging.AppState.CurrentRecord.SoundsEnabled = If(mnuSoundsOn.Checked, StringDecoder.TextCodec.Decode("MQA="), "0")
+        Imaging.AppState.ProgramOptions.SoundsEnabled = If(mnuSoundsOn.Checked, StringDecoder.TextCodec.Decode("MQA="), "0")
         SaveRecords()
     End Sub
 
     Private Sub mnuBackgroundPianoOn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuBackgroundPianoOn.Click
         mnuBackgroundPianoOn.Checked = Not mnuBackgroundPianoOn.Checked
-        Imaging.AppState.CurrentRecord.PianoEnabled = If(mnuBackgroundPianoOn.Checked, StringDecoder.TextCodec.Decode("MQA="), "0")
+        Imaging.AppState.ProgramOptions.PianoEnabled = If(mnuBackgroundPianoOn.Checked, StringDecoder.TextCodec.Decode("MQA="), "0")
         SaveRecords()
         UpdatePiano()
     End Sub

@@ -9,18 +9,18 @@ Partial Public Class frmBrainSchool
     Private Sub HandleMenuClick(ByVal X As Integer, ByVal Y As Integer, ByVal pX As Integer)
         Dim I, h, o As Integer
         Dim ffff, gggg, tttt As Integer
-        ' If neither Imaging.AppState.ActiveFlags.LargeScreen nor Imaging.AppState.ActiveFlags.SmallScreen is set, every bound stays 0, so only a click at exactly
+        ' If neither Imaging.AppState.ScreenLayout.LargeScreen nor Imaging.AppState.ScreenLayout.SmallScreen is set, every bound stays 0, so only a click at exactly
         ' (0,0) can match, and it then matches every row and column at once.
-        If Imaging.AppState.ActiveFlags.LargeScreen = True Then
+        If Imaging.AppState.ScreenLayout.LargeScreen = True Then
             I = constStartY
             h = 106
             o = 44
             gggg = 80
             ffff = 64
             tttt = 72
-        ElseIf Imaging.AppState.ActiveFlags.SmallScreen = True Then
-            If Imaging.AppState.ActiveFlags.SmallScreenDetailed = True Then
-                ' With Imaging.AppState.ActiveFlags.SmallScreenDetailed, the row tops are 20, 73, 126, 179 and 232.
+        ElseIf Imaging.AppState.ScreenLayout.SmallScreen = True Then
+            If Imaging.AppState.ScreenLayout.SmallScreenDetailed = True Then
+                ' With Imaging.AppState.ScreenLayout.SmallScreenDetailed, the row tops are 20, 73, 126, 179 and 232.
                 I = 20
                 h = 53
                 o = 22
@@ -30,7 +30,7 @@ Partial Public Class frmBrainSchool
                 ffff = 32
                 tttt = 36
             Else
-                ' Smaller tiles for the small layout without Imaging.AppState.ActiveFlags.SmallScreenDetailed. The row tops are 10, 46,
+                ' Smaller tiles for the small layout without Imaging.AppState.ScreenLayout.SmallScreenDetailed. The row tops are 10, 46,
                 ' 82, 118 and 154, so the grid ends at 180.
                 I = 10
                 h = 36

@@ -36,7 +36,7 @@ Partial Public Class frmBrainSchool
         If _state.ShowScore Then
             ' The large layout's position values are exactly twice the medium ones (160/80, 74/37,
             ' 68/34, 8/4, 60/30). totalTop is the exception and stays 5 in both.
-            If (AppState.ActiveFlags.LargeScreen) Then
+            If (AppState.ScreenLayout.LargeScreen) Then
                 textFont = AppState.BoldText16Font
                 iconLeft = 160
                 rowTop = 74
@@ -45,8 +45,8 @@ Partial Public Class frmBrainSchool
                 scoreOffset = 60
                 totalTop = 5
             Else
-                If (AppState.ActiveFlags.SmallScreen) Then
-                    If (AppState.ActiveFlags.SmallScreenDetailed) Then
+                If (AppState.ScreenLayout.SmallScreen) Then
+                    If (AppState.ScreenLayout.SmallScreenDetailed) Then
                         textFont = AppState.BoldText16Font
                         iconLeft = 80
                         rowTop = 37
@@ -82,7 +82,7 @@ Partial Public Class frmBrainSchool
 
             ' A row's score is its match count times that row's point value. For example, 3
             ' matches × 50 points gives 150.
-            rowScore = CDbl(rowCount) * AppState.CellBounds.BeginnerTime
+            rowScore = CDbl(rowCount) * AppState.PointValues.BeginnerTime
             ' totalScore starts at 0, the default for a Double local, and collects the six row
             ' scores and then the time bonus.
             totalScore += rowScore
@@ -97,11 +97,11 @@ Partial Public Class frmBrainSchool
             ' example, in the large layout a 40-pixel-wide count starts at x = 120.
             _graphics.DrawString(countText, textFont, _textBrush, iconLeft - AppState.CardSize.Width, rowTop + textOffset)
 
-            If (AppState.ActiveFlags.LargeScreen) Then
+            If (AppState.ScreenLayout.LargeScreen) Then
                 _graphics.DrawImage(_images.Row1Icon, iconLeft, rowTop)
             Else
-                If (AppState.ActiveFlags.SmallScreen) Then
-                    If (AppState.ActiveFlags.SmallScreenDetailed) Then
+                If (AppState.ScreenLayout.SmallScreen) Then
+                    If (AppState.ScreenLayout.SmallScreenDetailed) Then
                         _graphics.DrawImage(_images.Row1Icon, iconLeft, rowTop)
                     Else
                         ' Small icons go 5 pixels below the row top, while full-size icons in the
@@ -126,7 +126,7 @@ Partial Public Class frmBrainSchool
             rowCount += CountMarksInSlot2(AppState.CurrentPupil)
             rowCount += CountMarksInSlot1(AppState.CurrentPupil)
 
-            rowScore = CDbl(rowCount) * AppState.CellBounds.IntermediateTime
+            rowScore = CDbl(rowCount) * AppState.PointValues.IntermediateTime
 
             totalScore += rowScore
 
@@ -136,11 +136,11 @@ Partial Public Class frmBrainSchool
             AppState.CardSize = _graphics.MeasureString(countText, textFont)
             _graphics.DrawString(countText, textFont, _textBrush, iconLeft - AppState.CardSize.Width, rowTop + textOffset)
 
-            If (AppState.ActiveFlags.LargeScreen) Then
+            If (AppState.ScreenLayout.LargeScreen) Then
                 _graphics.DrawImage(_images.Row2Icon, iconLeft, rowTop)
             Else
-                If (AppState.ActiveFlags.SmallScreen) Then
-                    If (AppState.ActiveFlags.SmallScreenDetailed) Then
+                If (AppState.ScreenLayout.SmallScreen) Then
+                    If (AppState.ScreenLayout.SmallScreenDetailed) Then
                         _graphics.DrawImage(_images.Row2Icon, iconLeft, rowTop)
                     Else
                         _graphics.DrawImage(_images.Row2SmallIcon, iconLeft, rowTop + 5)
@@ -158,7 +158,7 @@ Partial Public Class frmBrainSchool
             rowCount += CountMatchesInPosition2(AppState.CurrentPupil)
             rowCount += CountMatchesInPosition1(AppState.CurrentPupil)
 
-            rowScore = CDbl(rowCount) * AppState.CellBounds.AdvancedTime
+            rowScore = CDbl(rowCount) * AppState.PointValues.AdvancedTime
 
             totalScore += rowScore
 
@@ -168,11 +168,11 @@ Partial Public Class frmBrainSchool
             AppState.CardSize = _graphics.MeasureString(countText, textFont)
             _graphics.DrawString(countText, textFont, _textBrush, iconLeft - AppState.CardSize.Width, rowTop + textOffset)
 
-            If (AppState.ActiveFlags.LargeScreen) Then
+            If (AppState.ScreenLayout.LargeScreen) Then
                 _graphics.DrawImage(_images.Row3Icon, iconLeft, rowTop)
             Else
-                If (AppState.ActiveFlags.SmallScreen) Then
-                    If (AppState.ActiveFlags.SmallScreenDetailed) Then
+                If (AppState.ScreenLayout.SmallScreen) Then
+                    If (AppState.ScreenLayout.SmallScreenDetailed) Then
                         _graphics.DrawImage(_images.Row3Icon, iconLeft, rowTop)
                     Else
                         _graphics.DrawImage(_images.Row3SmallIcon, iconLeft, rowTop + 5)
@@ -190,7 +190,7 @@ Partial Public Class frmBrainSchool
             rowCount += CountSlotTwoMatches(AppState.CurrentPupil)
             rowCount += CountMatchesAtIndex1(AppState.CurrentPupil)
 
-            rowScore = CDbl(rowCount) * AppState.CellBounds.ExpertTime
+            rowScore = CDbl(rowCount) * AppState.PointValues.ExpertTime
 
             totalScore += rowScore
 
@@ -200,11 +200,11 @@ Partial Public Class frmBrainSchool
             AppState.CardSize = _graphics.MeasureString(countText, textFont)
             _graphics.DrawString(countText, textFont, _textBrush, iconLeft - AppState.CardSize.Width, rowTop + textOffset)
 
-            If (AppState.ActiveFlags.LargeScreen) Then
+            If (AppState.ScreenLayout.LargeScreen) Then
                 _graphics.DrawImage(_images.Row4Icon, iconLeft, rowTop)
             Else
-                If (AppState.ActiveFlags.SmallScreen) Then
-                    If (AppState.ActiveFlags.SmallScreenDetailed) Then
+                If (AppState.ScreenLayout.SmallScreen) Then
+                    If (AppState.ScreenLayout.SmallScreenDetailed) Then
                         _graphics.DrawImage(_images.Row4Icon, iconLeft, rowTop)
                     Else
                         _graphics.DrawImage(_images.Row4SmallIcon, iconLeft, rowTop + 5)
@@ -222,7 +222,7 @@ Partial Public Class frmBrainSchool
             rowCount += CountMatchesInSlot2(AppState.CurrentPupil)
             rowCount += CountMatchesInSlot1(AppState.CurrentPupil)
 
-            rowScore = CDbl(rowCount) * AppState.CellBounds.MasterTime
+            rowScore = CDbl(rowCount) * AppState.PointValues.MasterTime
 
             totalScore += rowScore
 
@@ -232,11 +232,11 @@ Partial Public Class frmBrainSchool
             AppState.CardSize = _graphics.MeasureString(countText, textFont)
             _graphics.DrawString(countText, textFont, _textBrush, iconLeft - AppState.CardSize.Width, rowTop + textOffset)
 
-            If (AppState.ActiveFlags.LargeScreen) Then
+            If (AppState.ScreenLayout.LargeScreen) Then
                 _graphics.DrawImage(_images.Row5Icon, iconLeft, rowTop)
             Else
-                If (AppState.ActiveFlags.SmallScreen) Then
-                    If (AppState.ActiveFlags.SmallScreenDetailed) Then
+                If (AppState.ScreenLayout.SmallScreen) Then
+                    If (AppState.ScreenLayout.SmallScreenDetailed) Then
                         _graphics.DrawImage(_images.Row5Icon, iconLeft, rowTop)
                     Else
                         _graphics.DrawImage(_images.Row5SmallIcon, iconLeft, rowTop + 5)
@@ -254,7 +254,7 @@ Partial Public Class frmBrainSchool
             rowCount += CountMatchesAtIndex2(AppState.CurrentPupil)
             rowCount += CountMatchesAtIndex12(AppState.CurrentPupil)
 
-            rowScore = CDbl(rowCount) * AppState.CellBounds.GrandMasterTime
+            rowScore = CDbl(rowCount) * AppState.PointValues.GrandMasterTime
 
             totalScore += rowScore
 
@@ -264,11 +264,11 @@ Partial Public Class frmBrainSchool
             AppState.CardSize = _graphics.MeasureString(countText, textFont)
             _graphics.DrawString(countText, textFont, _textBrush, iconLeft - AppState.CardSize.Width, rowTop + textOffset)
 
-            If (AppState.ActiveFlags.LargeScreen) Then
+            If (AppState.ScreenLayout.LargeScreen) Then
                 _graphics.DrawImage(_images.Row6Icon, iconLeft, rowTop)
             Else
-                If (AppState.ActiveFlags.SmallScreen) Then
-                    If (AppState.ActiveFlags.SmallScreenDetailed) Then
+                If (AppState.ScreenLayout.SmallScreen) Then
+                    If (AppState.ScreenLayout.SmallScreenDetailed) Then
                         _graphics.DrawImage(_images.Row6Icon, iconLeft, rowTop)
                     Else
                         _graphics.DrawImage(_images.Row6SmallIcon, iconLeft, rowTop + 5)

@@ -30,26 +30,26 @@ Partial Public Class frmBrainSchool
     ''' scores are kept and the records saved; an aborted one goes back to the menu page.
     ''' </summary>
     Private Function ShowRoundResult() As Boolean
-        If Imaging.AppState.LayoutInfo.GameName = "" Then Return False
-        If Not (Imaging.AppState.LayoutInfo.Completed Or Imaging.AppState.LayoutInfo.Aborted) Then Return False
-        Dim completed As Boolean = Imaging.AppState.LayoutInfo.Completed
-        Imaging.AppState.LayoutInfo.Completed = False
-        Imaging.AppState.LayoutInfo.Aborted = False
-        If Imaging.AppState.LayoutInfo.IsTestMode Then
+        If Imaging.AppState.RoundState.GameName = "" Then Return False
+        If Not (Imaging.AppState.RoundState.Completed Or Imaging.AppState.RoundState.Aborted) Then Return False
+        Dim completed As Boolean = Imaging.AppState.RoundState.Completed
+        Imaging.AppState.RoundState.Completed = False
+        Imaging.AppState.RoundState.Aborted = False
+        If Imaging.AppState.RoundState.IsTestMode Then
             EndExam(False)
             Return True
         End If
-        If Imaging.AppState.LayoutInfo.GameName = StringDecoder.TextCodec.Decode("RQB4AGEAbQA=") Then Return True
+        If Imaging.AppState.RoundState.GameName = StringDecoder.TextCodec.Decode("RQB4AGEAbQA=") Then Return True
         If Not completed Then
-            Imaging.AppState.LayoutInfo.GameName = ""
+            Imaging.AppState.RoundState.GameName = ""
             Return False
         End If
-        If Imaging.AppState.LayoutInfo.GameName = gszKakuro Or Imaging.AppState.LayoutInfo.GameName = gszSuDoku Then
+        If Imaging.AppState.RoundState.GameName = gszKakuro Or Imaging.AppState.RoundState.GameName = gszSuDoku Then
             ShowDetailedResults()
         Else
             ShowScoreSummary()
         End If
-        Imaging.AppState.LayoutInfo.GameName = ""
+        Imaging.AppState.RoundState.GameName = ""
         SaveRecords()
         Return True
     End Function
@@ -67,7 +67,7 @@ Partial Public Class frmBrainSchool
     End Sub
 
     Private Sub PrepareResults()
-        Imaging.AppState.LayoutInfo.NewRecord = False
+        Imaging.AppState.RoundState.NewRecord = False
     End Sub
 
     ''' <summary>
@@ -91,7 +91,7 @@ Partial Public Class frmBrainSchool
             picGameDisplay.Refresh()
         ElseIf thisExercise.ClassifiedAsExpert Or thisExercise.CashSetPointsReached Then
             _graphics.Clear(Color.White)
-            Dim message As String = If(thisExercise.CashSetPointsReached, "All five levels done!", If(Imaging.AppState.LayoutInfo.GameName = StringDecoder.TextCodec.Decode("RQB4AGEAbQA="), "Well done! The exam is finished.", "Well done! The next level is open."))
+            Dim message As String = If(thisExercise.CashSetPointsReached, "All five levels done!", If(Imaging.AppState.RoundState.GameName = StringDecoder.TextCodec.Decode("RQB4AGEAbQA="), "Well done! The exam is finished.", "Well done! The next level is open."))
             _graphics.DrawString(message, Imaging.AppState.BoldText12Font, _textBrush, 20, 60)
             picGameDisplay.Image = _backBuffer
             picGameDisplay.Refresh()
@@ -113,14 +113,14 @@ Partial Public Class frmBrainSchool
     End Sub
 
     Private Sub playButtonSound()
-        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
+        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
     End Sub
 
     ''' <summary>
     ''' A new best has been kept: the record is cleared for the next round and the records saved.
     ''' </summary>
     Private Sub finishRound()
-        Imaging.AppState.LayoutInfo.NewRecord = False
+        Imaging.AppState.RoundState.NewRecord = False
         SaveRecords()
     End Sub
 
@@ -128,7 +128,7 @@ Partial Public Class frmBrainSchool
     ''' Full marks in an exam's game: the exam is finished with that score.
     ''' </summary>
     Private Sub lookAtTheScore()
-        GameState.Exam.Score = Imaging.AppState.LayoutInfo.CorrectCount
+        GameState.Exam.Score = Imaging.AppState.RoundState.CorrectCount
         GameState.Exam.Finished = True
     End Sub
 
@@ -140,7 +140,7 @@ Partial Public Class frmBrainSchool
     ''' A level below the last was completed for the first time; the last level has its own message.
     ''' </summary>
     Private Function PassedLearn() As Boolean
-        Return Imaging.AppState.LayoutInfo.NewlyCompleted And Not Imaging.AppState.LayoutInfo.FinalLevelCompleted
+        Return Imaging.AppState.RoundState.NewlyCompleted And Not Imaging.AppState.RoundState.FinalLevelCompleted
     End Function
 
     Private Sub timHideProgressMessage_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timHideProgressMessage.Tick

@@ -14,16 +14,16 @@ Partial Public Class frmBrainSchool
     Private _secondsLabel As ResultLabel
 
     Private Sub ShowScoreSummary()
-        _answeredLabel.Text = StringDecoder.TextCodec.Decode("WQBvAHUAIABhAG4AcwB3AGUAcgBlAGQAIAA=") & CType(Imaging.AppState.LayoutInfo.CorrectCount, String)
-        _secondaryLabel.Text = StringDecoder.TextCodec.Decode("bwB1AHQAIABvAGYAIAA=") & CType(Imaging.AppState.LayoutInfo.QuestionCount, String) & StringDecoder.TextCodec.Decode("IABxAHUAZQBzAHQAaQBvAG4AcwA=")
+        _answeredLabel.Text = StringDecoder.TextCodec.Decode("WQBvAHUAIABhAG4AcwB3AGUAcgBlAGQAIAA=") & CType(Imaging.AppState.RoundState.CorrectCount, String)
+        _secondaryLabel.Text = StringDecoder.TextCodec.Decode("bwB1AHQAIABvAGYAIAA=") & CType(Imaging.AppState.RoundState.QuestionCount, String) & StringDecoder.TextCodec.Decode("IABxAHUAZQBzAHQAaQBvAG4AcwA=")
         _correctLabel.Text = StringDecoder.TextCodec.Decode("YwBvAHIAcgBlAGMAdABsAHkALgA=")
         ' The shown percent is rounded to two decimals, but the mark below uses the truncated
         ' value, so a score just under 100 can read 100.00 and still get mark 1.
-        _percentLabel.Text = StringDecoder.TextCodec.Decode("PQAgAA==") & CType(FormatNumber(CType(Imaging.AppState.LayoutInfo.CorrectCount / Imaging.AppState.LayoutInfo.QuestionCount * 100, Double), 2, TriState.True, TriState.False, TriState.False), String) & StringDecoder.TextCodec.Decode("JQA=")
+        _percentLabel.Text = StringDecoder.TextCodec.Decode("PQAgAA==") & CType(FormatNumber(CType(Imaging.AppState.RoundState.CorrectCount / Imaging.AppState.RoundState.QuestionCount * 100, Double), 2, TriState.True, TriState.False, TriState.False), String) & StringDecoder.TextCodec.Decode("JQA=")
         _timeLabel.Text = StringDecoder.TextCodec.Decode("VABpAG0AZQAgAHQAYQBrAGUAbgA6AA==")
-        _secondsLabel.Text = CType(FormatNumber(Imaging.AppState.LayoutInfo.SecondsTaken, 2, TriState.True, TriState.False, TriState.False), String) & StringDecoder.TextCodec.Decode("cwAuAA==")
+        _secondsLabel.Text = CType(FormatNumber(Imaging.AppState.RoundState.SecondsTaken, 2, TriState.True, TriState.False, TriState.False), String) & StringDecoder.TextCodec.Decode("cwAuAA==")
 
-        Dim dblPercent As Double = Imaging.AppState.LayoutInfo.CorrectCount / Imaging.AppState.LayoutInfo.QuestionCount * 100
+        Dim dblPercent As Double = Imaging.AppState.RoundState.CorrectCount / Imaging.AppState.RoundState.QuestionCount * 100
         ' Int truncates, so 17 of 18 (94.44) becomes 94; this keeps the integer bands below free
         ' of gaps.
         dblPercent = Int(dblPercent)
@@ -35,7 +35,7 @@ Partial Public Class frmBrainSchool
             Case 100
                 _levelIndex = 0
                 ApplyUnlockSelection()
-                If Imaging.AppState.LayoutInfo.IsTestMode = True Then Call lookAtTheScore()
+                If Imaging.AppState.RoundState.IsTestMode = True Then Call lookAtTheScore()
             Case 90 To 99
                 _levelIndex = 1
             Case 80 To 89
@@ -52,7 +52,7 @@ Partial Public Class frmBrainSchool
                 _levelIndex = 7
         End Select
 
-        showProgressMark(_levelIndex, Imaging.AppState.LayoutInfo.GameName, Imaging.AppState.LayoutInfo.Level)
+        showProgressMark(_levelIndex, Imaging.AppState.RoundState.GameName, Imaging.AppState.RoundState.Level)
 
         _answeredLabel.Visible = True
         _secondaryLabel.Visible = True
@@ -72,8 +72,8 @@ Partial Public Class frmBrainSchool
         _state.ShowingResults = True
         timCRaster()
 
-        If Imaging.AppState.LayoutInfo.NewRecord = True Then
-            If Imaging.AppState.LayoutInfo.IsTestMode = False AndAlso Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
+        If Imaging.AppState.RoundState.NewRecord = True Then
+            If Imaging.AppState.RoundState.IsTestMode = False AndAlso Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
             finishRound()
         End If
 
@@ -87,23 +87,23 @@ Partial Public Class frmBrainSchool
         'Set the column headings.
         _answeredLabel.Text = StringDecoder.TextCodec.Decode("WQBvAHUAIABzAG8AbAB2AGUAZAAgAHQAaABlAA==")
         _secondaryLabel.Text = StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8AIABpAG4A")
-        _correctLabel.Text = CType(FormatNumber(Imaging.AppState.LayoutInfo.SecondsTaken, 2, TriState.True, TriState.False, TriState.False), String) & StringDecoder.TextCodec.Decode("IABzAGUAYwBvAG4AZABzAC4A")
+        _correctLabel.Text = CType(FormatNumber(Imaging.AppState.RoundState.SecondsTaken, 2, TriState.True, TriState.False, TriState.False), String) & StringDecoder.TextCodec.Decode("IABzAGUAYwBvAG4AZABzAC4A")
 
         'Set the percent of the target time.
         Dim dblPercent As Double
-        Select Case Imaging.AppState.LayoutInfo.Level
+        Select Case Imaging.AppState.RoundState.Level
             Case 1
                 ' Solve time as a percent of the level's target, so lower is better: 30 s against
                 ' a 24 s target gives 125, mark 1.
-                dblPercent = Imaging.AppState.LayoutInfo.SecondsTaken / Imaging.AppState.EighthGrid.QuizLength(1) * 100
+                dblPercent = Imaging.AppState.RoundState.SecondsTaken / Imaging.AppState.EighthGame.QuizLength(1) * 100
             Case 2
-                dblPercent = Imaging.AppState.LayoutInfo.SecondsTaken / Imaging.AppState.EighthGrid.QuizLength(2) * 100
+                dblPercent = Imaging.AppState.RoundState.SecondsTaken / Imaging.AppState.EighthGame.QuizLength(2) * 100
             Case 3
-                dblPercent = Imaging.AppState.LayoutInfo.SecondsTaken / Imaging.AppState.EighthGrid.QuizLength(3) * 100
+                dblPercent = Imaging.AppState.RoundState.SecondsTaken / Imaging.AppState.EighthGame.QuizLength(3) * 100
             Case 4
-                dblPercent = Imaging.AppState.LayoutInfo.SecondsTaken / Imaging.AppState.EighthGrid.QuizLength(4) * 100
+                dblPercent = Imaging.AppState.RoundState.SecondsTaken / Imaging.AppState.EighthGame.QuizLength(4) * 100
             Case 5
-                dblPercent = Imaging.AppState.LayoutInfo.SecondsTaken / Imaging.AppState.EighthGrid.QuizLength(5) * 100
+                dblPercent = Imaging.AppState.RoundState.SecondsTaken / Imaging.AppState.EighthGame.QuizLength(5) * 100
         End Select
         dblPercent = Int(dblPercent)
 
@@ -115,7 +115,7 @@ Partial Public Class frmBrainSchool
             Case 0 To 100
                 _levelIndex = 0
                 Call ApplyUnlockSelection()
-                If Imaging.AppState.LayoutInfo.IsTestMode = True Then Call lookAtTheScore()
+                If Imaging.AppState.RoundState.IsTestMode = True Then Call lookAtTheScore()
             Case 101 To 125
                 _levelIndex = 1
             Case 126 To 160
@@ -134,7 +134,7 @@ Partial Public Class frmBrainSchool
         End Select
 
         ' Unlike the memory summary, this passes the puzzle level.
-        showProgressMark(_levelIndex, Imaging.AppState.LayoutInfo.GameName, Imaging.AppState.LayoutInfo.Level)
+        showProgressMark(_levelIndex, Imaging.AppState.RoundState.GameName, Imaging.AppState.RoundState.Level)
 
         _answeredLabel.Visible = True
         _secondaryLabel.Visible = True
@@ -153,8 +153,8 @@ Partial Public Class frmBrainSchool
         timCRaster()
 
         ' The sound plays only outside test mode, and before finishRound runs.
-        If Imaging.AppState.LayoutInfo.NewRecord = True Then
-            If Imaging.AppState.LayoutInfo.IsTestMode = False AndAlso Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
+        If Imaging.AppState.RoundState.NewRecord = True Then
+            If Imaging.AppState.RoundState.IsTestMode = False AndAlso Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
             finishRound()
         End If
 

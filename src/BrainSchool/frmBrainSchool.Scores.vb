@@ -53,7 +53,7 @@ Partial Public Class frmBrainSchool
             ' The large layout is tested first, so it wins when both layout flags are set. If
             ' neither flag is set, every layout value keeps its default of zero and all rows start
             ' at the top-left corner.
-            If AppState.ActiveFlags.LargeScreen = True Then
+            If AppState.ScreenLayout.LargeScreen = True Then
                 columnStart = 50 ' Score Size X
                 y = 74 ' Score Layer Y start Position
                 columnStep = 72 ' Column X step
@@ -62,8 +62,8 @@ Partial Public Class frmBrainSchool
                 labelOffset = CellSize
                 totalY = 5
 
-            ElseIf AppState.ActiveFlags.SmallScreen = True Then
-                If AppState.ActiveFlags.SmallScreenDetailed = True Then
+            ElseIf AppState.ScreenLayout.SmallScreen = True Then
+                If AppState.ScreenLayout.SmallScreenDetailed = True Then
                     columnStart = StartX
                     y = 37
                     columnStep = 36
@@ -97,9 +97,9 @@ Partial Public Class frmBrainSchool
             ' so reordering any one of these breaks the pairing. For example, a count1 of 3 with
             ' Weight1 of 10 and a count2 of 1 with Weight2 of 5 (all other counts zero) gives a
             ' level score of 35.
-            levelScore = count1 * AppState.CellBounds.BeginnerTime + count2 * AppState.CellBounds.IntermediateTime + count3 * _
-                         AppState.CellBounds.AdvancedTime + count4 * AppState.CellBounds.ExpertTime + count5 * AppState.CellBounds.MasterTime + count6 * _
-                         AppState.CellBounds.GrandMasterTime
+            levelScore = count1 * AppState.PointValues.BeginnerTime + count2 * AppState.PointValues.IntermediateTime + count3 * _
+                         AppState.PointValues.AdvancedTime + count4 * AppState.PointValues.ExpertTime + count5 * AppState.PointValues.MasterTime + count6 * _
+                         AppState.PointValues.GrandMasterTime
             ' totalScore starts at the Double default of 0 and collects all five level scores
             ' before the time bonus is added.
             totalScore = totalScore + levelScore ' Score Total
@@ -167,9 +167,9 @@ Partial Public Class frmBrainSchool
             count4 = CountSlotTwoMatches(AppState.CurrentPupil)
             count5 = CountMatchesInSlot2(AppState.CurrentPupil)
             count6 = CountMatchesAtIndex2(AppState.CurrentPupil)
-            levelScore = count1 * AppState.CellBounds.BeginnerTime + count2 * AppState.CellBounds.IntermediateTime + count3 * _
-                         AppState.CellBounds.AdvancedTime + count4 * AppState.CellBounds.ExpertTime + count5 * AppState.CellBounds.MasterTime + count6 * _
-                         AppState.CellBounds.GrandMasterTime
+            levelScore = count1 * AppState.PointValues.BeginnerTime + count2 * AppState.PointValues.IntermediateTime + count3 * _
+                         AppState.PointValues.AdvancedTime + count4 * AppState.PointValues.ExpertTime + count5 * AppState.PointValues.MasterTime + count6 * _
+                         AppState.PointValues.GrandMasterTime
             totalScore = totalScore + levelScore ' Score Total
 
             valueText = CStr(count1)
@@ -227,9 +227,9 @@ Partial Public Class frmBrainSchool
             count4 = CountSlotThreeMatches(AppState.CurrentPupil)
             count5 = CountSlotsAt3(AppState.CurrentPupil)
             count6 = CountMatchesAtIndex3(AppState.CurrentPupil)
-            levelScore = count1 * AppState.CellBounds.BeginnerTime + count2 * AppState.CellBounds.IntermediateTime + count3 * _
-                         AppState.CellBounds.AdvancedTime + count4 * AppState.CellBounds.ExpertTime + count5 * AppState.CellBounds.MasterTime + count6 * _
-                         AppState.CellBounds.GrandMasterTime
+            levelScore = count1 * AppState.PointValues.BeginnerTime + count2 * AppState.PointValues.IntermediateTime + count3 * _
+                         AppState.PointValues.AdvancedTime + count4 * AppState.PointValues.ExpertTime + count5 * AppState.PointValues.MasterTime + count6 * _
+                         AppState.PointValues.GrandMasterTime
             totalScore = totalScore + levelScore ' Score Total
 
             valueText = CStr(count1)
@@ -282,9 +282,9 @@ Partial Public Class frmBrainSchool
             count4 = CountSlotFourMatches(AppState.CurrentPupil)
             count5 = CountSlotsAt4(AppState.CurrentPupil)
             count6 = CountSixthRowSlot4(AppState.CurrentPupil)
-            levelScore = count1 * AppState.CellBounds.BeginnerTime + count2 * AppState.CellBounds.IntermediateTime + count3 * _
-                         AppState.CellBounds.AdvancedTime + count4 * AppState.CellBounds.ExpertTime + count5 * AppState.CellBounds.MasterTime + count6 * _
-                         AppState.CellBounds.GrandMasterTime
+            levelScore = count1 * AppState.PointValues.BeginnerTime + count2 * AppState.PointValues.IntermediateTime + count3 * _
+                         AppState.PointValues.AdvancedTime + count4 * AppState.PointValues.ExpertTime + count5 * AppState.PointValues.MasterTime + count6 * _
+                         AppState.PointValues.GrandMasterTime
             totalScore = totalScore + levelScore ' Score Total
 
             valueText = CStr(count1)
@@ -337,9 +337,9 @@ Partial Public Class frmBrainSchool
             count4 = CountMatchesInSlot5(AppState.CurrentPupil)
             count5 = CountSlotsAt5(AppState.CurrentPupil)
             count6 = CountSixthRowSlot5(AppState.CurrentPupil)
-            levelScore = count1 * AppState.CellBounds.BeginnerTime + count2 * AppState.CellBounds.IntermediateTime + count3 * _
-                         AppState.CellBounds.AdvancedTime + count4 * AppState.CellBounds.ExpertTime + count5 * AppState.CellBounds.MasterTime + count6 * _
-                         AppState.CellBounds.GrandMasterTime
+            levelScore = count1 * AppState.PointValues.BeginnerTime + count2 * AppState.PointValues.IntermediateTime + count3 * _
+                         AppState.PointValues.AdvancedTime + count4 * AppState.PointValues.ExpertTime + count5 * AppState.PointValues.MasterTime + count6 * _
+                         AppState.PointValues.GrandMasterTime
             totalScore = totalScore + levelScore ' Score Total
 
             valueText = CStr(count1)

@@ -131,9 +131,9 @@ Partial Public Class frmBrainSchool
 		Catch xException As Exception
 			' MsgBox is modal, so Status keeps this first value for as long as the box is open and
 			' takes the second only once it closes.
-			AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode("bQBzAGcAYgBvAHgA")
+			AppState.MessageState.Status = StringDecoder.TextCodec.Decode("bQBzAGcAYgBvAHgA")
 			MsgBox(xException.Message)
-			AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode("dQBuAGsAbgBvAHcAbgA=")
+			AppState.MessageState.Status = StringDecoder.TextCodec.Decode("dQBuAGsAbgBvAHcAbgA=")
 		End Try
 
 	End Sub
@@ -146,7 +146,7 @@ Partial Public Class frmBrainSchool
 		'nb we lose quality somewhat having to abide by the max width / length allowed etc, so might need to re-jig
 		'this splash image (at least if trying to use it at a high resolution eg a power of 2)
 
-		If AppState.ActiveFlags.LargeScreen = True Then
+		If AppState.ScreenLayout.LargeScreen = True Then
 			' high resoln screen
 			picSplash.Width = 384
 			picSplash.Height = 272
@@ -177,7 +177,7 @@ Partial Public Class frmBrainSchool
 		ResetMusicState()
 
 		'here: reset a couple of flags in case it's being run for the second time from start menu option!
-		AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode("dQBuAGsAbgBvAHcAbgA=")
+		AppState.MessageState.Status = StringDecoder.TextCodec.Decode("dQBuAGsAbgBvAHcAbgA=")
 		AppState.IsLocked = False
 		AppState.IsVisible = True
 
@@ -200,25 +200,25 @@ Partial Public Class frmBrainSchool
 		LoadGameData()
 		LoadSounds()
 		ApplySettings()
-		If AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+		If AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 			mnuSoundsOn.Checked = True
 		Else
 			mnuSoundsOn.Checked = False
 		End If
-		If AppState.CurrentRecord.PianoEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+		If AppState.ProgramOptions.PianoEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
 			mnuBackgroundPianoOn.Checked = True
 		Else
 			mnuBackgroundPianoOn.Checked = False
 		End If
 		' Application.Exit only tells the message loops to stop, so Exit Sub is needed to keep the
 		' rest of the setup from running.
-		If AppState.CurrentRecord.QuitRequested = StringDecoder.TextCodec.Decode("MQA=") Then
+		If AppState.ProgramOptions.QuitRequested = StringDecoder.TextCodec.Decode("MQA=") Then
 			Application.Exit()
 			GC.Collect()
 			Exit Sub
 		End If
 
-		If AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then	' sounds switched on
+		If AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then	' sounds switched on
 			' TimerSound is loaded last in LoadSounds, after the volume call, and plays on the
 			' left speaker.
 			AppState.LeftSpeaker.playSound(AppState.TimerSound)
@@ -260,15 +260,15 @@ Partial Public Class frmBrainSchool
 
 		AppState.RightSpeaker.stopSounds()
 		' Clearing both flags stops the last game's result from carrying over to this one.
-		AppState.LayoutInfo.Completed = False
-		AppState.LayoutInfo.Aborted = False
+		AppState.RoundState.Completed = False
+		AppState.RoundState.Aborted = False
 
 		ClearGameDisplay()
-		AppState.LayoutInfo.GameName = StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA=")
+		AppState.RoundState.GameName = StringDecoder.TextCodec.Decode("VwBvAHIAZABzAHcAbwByAHQAaAA=")
 
-		AppState.LayoutInfo.Level = chosenLevel
+		AppState.RoundState.Level = chosenLevel
 		' _progress.Level is set before BeginGame runs, so the game starts with the chosen level.
-		_progress.Level = AppState.LayoutInfo.Level	'added to be able to add in spaces
+		_progress.Level = AppState.RoundState.Level	'added to be able to add in spaces
 		BeginGame()
 
 	End Sub
@@ -278,18 +278,18 @@ Partial Public Class frmBrainSchool
 		'nb most subr's called here will be different for each start game menu item - ie just copy PART.
 
 		AppState.RightSpeaker.stopSounds()
-		AppState.LayoutInfo.Completed = False
-		AppState.LayoutInfo.Aborted = False
+		AppState.RoundState.Completed = False
+		AppState.RoundState.Aborted = False
 
 		ClearGameDisplay()
-		AppState.LayoutInfo.GameName = StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA")
+		AppState.RoundState.GameName = StringDecoder.TextCodec.Decode("QgBsAG8AYwBrAHMA")
 
-		AppState.LayoutInfo.Level = chosenLevel
-		AppState.LayoutInfo.BlocksScore = 0
+		AppState.RoundState.Level = chosenLevel
+		AppState.RoundState.BlocksScore = 0
 		' The level is used as an index into Targets, so chosenLevel must be in range for that
 		' grid; the score is reset before the target is read.
-		AppState.LayoutInfo.BlocksTarget = AppState.SeventhGrid.MaxNumber(AppState.LayoutInfo.Level)
-		_progress.Level = AppState.LayoutInfo.Level	'added to be able to add in spaces
+		AppState.RoundState.BlocksTarget = AppState.SeventhGame.MaxNumber(AppState.RoundState.Level)
+		_progress.Level = AppState.RoundState.Level	'added to be able to add in spaces
 		BeginGame()
 
 	End Sub
@@ -300,17 +300,17 @@ Partial Public Class frmBrainSchool
 		'nb most subr's called here will be different for each start game menu item - ie just copy PART.
 
 		AppState.RightSpeaker.stopSounds()
-		AppState.LayoutInfo.Completed = False
-		AppState.LayoutInfo.Aborted = False
+		AppState.RoundState.Completed = False
+		AppState.RoundState.Aborted = False
 
 		ClearGameDisplay()
-		AppState.LayoutInfo.GameName = StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA=")
+		AppState.RoundState.GameName = StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAVAByAGkAcAA=")
 
-		AppState.LayoutInfo.Level = chosenLevel
-		AppState.LayoutInfo.TrackScore = 0
-		' As in the blocks game, the level must be a valid index into SeventeenthGrid.Targets.
-		AppState.LayoutInfo.TrackTarget = AppState.SeventeenthGrid.MaxNumber(AppState.LayoutInfo.Level)
-		_progress.Level = AppState.LayoutInfo.Level	'added to be able to add in spaces
+		AppState.RoundState.Level = chosenLevel
+		AppState.RoundState.TrackScore = 0
+		' As in the blocks game, the level must be a valid index into SeventeenthGame.Targets.
+		AppState.RoundState.TrackTarget = AppState.SeventeenthGame.MaxNumber(AppState.RoundState.Level)
+		_progress.Level = AppState.RoundState.Level	'added to be able to add in spaces
 		BeginGame()
 
 	End Sub

@@ -275,38 +275,38 @@ Partial Public Class frmKakuro
         ElseIf e.X >= Xc3 And e.X <= Xc4 And e.Y >= Yc0 And e.Y <= Yc1 And gameFlags.EditCandidateMode = False Then ' Top Right
             ' The sound plays only when this setting is exactly the string "On". The comparison is
             ' case-sensitive.
-            If Imaging.AppState.CurrentRecord.SoundsEnabled = "On" Then
+            If Imaging.AppState.ProgramOptions.SoundsEnabled = "On" Then
 
                 Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
             End If
             chosenColour = 1
             RefreshKeypad()
         ElseIf e.X >= Xc3 And e.X <= Xc4 And e.Y >= Yc1 And e.Y <= Yc2 And gameFlags.EditCandidateMode = False Then
-            If Imaging.AppState.CurrentRecord.SoundsEnabled = "On" Then
+            If Imaging.AppState.ProgramOptions.SoundsEnabled = "On" Then
                 Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
             End If
             chosenColour = 2
             RefreshKeypad()
         ElseIf e.X >= Xc3 And e.X <= Xc4 And e.Y >= Yc2 And e.Y <= Yc3 And gameFlags.EditCandidateMode = False Then
-            If Imaging.AppState.CurrentRecord.SoundsEnabled = "On" Then
+            If Imaging.AppState.ProgramOptions.SoundsEnabled = "On" Then
                 Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
             End If
             chosenColour = 3
             RefreshKeypad()
         ElseIf e.X >= Xc3 And e.X <= Xc4 And e.Y >= Yc3 And e.Y <= Yc4 And gameFlags.EditCandidateMode = False Then
-            If Imaging.AppState.CurrentRecord.SoundsEnabled = "On" Then
+            If Imaging.AppState.ProgramOptions.SoundsEnabled = "On" Then
                 Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
             End If
             chosenColour = 4
             RefreshKeypad()
         ElseIf e.X >= Xc3 And e.X <= Xc4 And e.Y >= Yc4 And e.Y <= Yc5 And gameFlags.EditCandidateMode = False Then
-            If Imaging.AppState.CurrentRecord.SoundsEnabled = "On" Then
+            If Imaging.AppState.ProgramOptions.SoundsEnabled = "On" Then
                 Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
             End If
             chosenColour = 5
             RefreshKeypad()
         ElseIf e.X >= Xc3 And e.X <= Xc4 And e.Y >= Yc5 And e.Y <= Yc6 And gameFlags.EditCandidateMode = False Then
-            If Imaging.AppState.CurrentRecord.SoundsEnabled = "On" Then
+            If Imaging.AppState.ProgramOptions.SoundsEnabled = "On" Then
                 Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
             End If
             chosenColour = 6

@@ -138,7 +138,7 @@ Partial Public Class frmKakuro
         CountTickAndCollect()
         drawnTransform = CInt(1 + Rnd() * 4)
         _seed = CInt(Rnd() * SeedRange)
-        patternText = KakuroPattern(Imaging.AppState.LayoutInfo.Level, _seed)
+        patternText = KakuroPattern(Imaging.AppState.RoundState.Level, _seed)
     End Sub
 #End Region
 
@@ -277,11 +277,11 @@ Partial Public Class frmKakuro
             Next
         Next
         gameFlags.GameFinishedKakuroComplete = True
-        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.WinSound)
         End If
-        Imaging.AppState.LayoutInfo.SecondsTaken = (Now - _started).TotalSeconds
-        Imaging.AppState.LayoutInfo.Completed = True
+        Imaging.AppState.RoundState.SecondsTaken = (Now - _started).TotalSeconds
+        Imaging.AppState.RoundState.Completed = True
     End Sub
 #End Region
 
@@ -291,7 +291,7 @@ Partial Public Class frmKakuro
     ''' turned on or off.
     ''' </summary>
     Private Sub EnterDigit(ByVal number As Integer)
-        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
         End If
         If gameFlags.EditCandidateMode = False Then

@@ -246,13 +246,13 @@ Partial Public Class frmKakuro
         If isUQTisUbM Then
             ' In both message branches this value is set before the modal MsgBox and reset after
             ' it returns.
-            Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode("bQBzAGcAYgBvAHgA")
+            Imaging.AppState.MessageState.Status = StringDecoder.TextCodec.Decode("bQBzAGcAYgBvAHgA")
             MsgBox(StringDecoder.TextCodec.Decode("WQBvAHUAcgAgAHQAcgBpAGEAbAAgAG8AZgAgAEsAYQBrAHUAcgBvACAAaQBzACAAbwB2AGUAcgAuACAAUABsAGUAYQBzAGUAIAByAGUAZwBpAHMAdABlAHIAIAB0AG8AIABjAG8AbgB0AGkAbgB1AGUAIABwAGwAYQB5AGkAbgBnACEA"), MsgBoxStyle.Information, StringDecoder.TextCodec.Decode("VAByAGkAYQBsACAATwB2AGUAcgA="))
-            Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode("dQBuAGsAbgBvAHcAbgA=")
+            Imaging.AppState.MessageState.Status = StringDecoder.TextCodec.Decode("dQBuAGsAbgBvAHcAbgA=")
         ElseIf gameFlags.GameFinishedKakuroComplete Then
-            Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode("bQBzAGcAYgBvAHgA")
+            Imaging.AppState.MessageState.Status = StringDecoder.TextCodec.Decode("bQBzAGcAYgBvAHgA")
             MsgBox(StringDecoder.TextCodec.Decode("VABoAGkAcwAgAEsAYQBrAHUAcgBvACAAaQBzACAAbwB2AGUAcgAuACAAUABsAGUAYQBzAGUAIABjAHIAZQBhAHQAZQAgAGEAIABuAGUAdwAgAG8AbgBlAC4A"), MsgBoxStyle.Exclamation, StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"))
-            Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode("dQBuAGsAbgBvAHcAbgA=")
+            Imaging.AppState.MessageState.Status = StringDecoder.TextCodec.Decode("dQBuAGsAbgBvAHcAbgA=")
         Else
             If picNewKeypad.Visible = True Then
                 RedrawBoard()

@@ -13,7 +13,7 @@ End Class
 Public Class PupilSettings
     Public ReadOnly Property Level() As Integer
         Get
-            Return Imaging.AppState.LayoutInfo.Level
+            Return Imaging.AppState.RoundState.Level
         End Get
     End Property
 End Class

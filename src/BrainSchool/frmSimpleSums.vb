@@ -15,7 +15,7 @@ Namespace BrainSchool
 
         Protected Overrides Sub MakeRound()
             Randomize()
-            Dim largest As Integer = 10 * Imaging.AppState.LayoutInfo.Level
+            Dim largest As Integer = 10 * Imaging.AppState.RoundState.Level
             For pos As Integer = 0 To PatternCount - 1
                 Dim first As Integer = CInt(Int(Rnd() * largest)) + 1
                 Dim second As Integer = CInt(Int(Rnd() * largest)) + 1

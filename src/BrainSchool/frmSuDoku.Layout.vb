@@ -54,7 +54,7 @@ Partial Public Class frmSuDoku
         blnFormLoaded = True
         SetLayout()
         timTime.Interval = 1000
-        StartNewGame(Imaging.AppState.LayoutInfo.Level)
+        StartNewGame(Imaging.AppState.RoundState.Level)
         intSeconds = 0
         intMinutes = 0
         timTime.Enabled = True
@@ -144,7 +144,7 @@ Partial Public Class frmSuDoku
         timRandom.Enabled = False
         timTime.Enabled = False
         timCompletedGame.Enabled = False
-        If Not Imaging.AppState.LayoutInfo.Completed Then Imaging.AppState.LayoutInfo.Aborted = True
+        If Not Imaging.AppState.RoundState.Completed Then Imaging.AppState.RoundState.Aborted = True
         MyBase.OnFormClosed(e)
     End Sub
 
@@ -226,8 +226,8 @@ Partial Public Class frmSuDoku
         intCompletedStep += 1
         If intCompletedStep < 8 Then Exit Sub
         timCompletedGame.Enabled = False
-        Imaging.AppState.LayoutInfo.SecondsTaken = intMinutes * 60 + intSeconds
-        Imaging.AppState.LayoutInfo.Completed = True
+        Imaging.AppState.RoundState.SecondsTaken = intMinutes * 60 + intSeconds
+        Imaging.AppState.RoundState.Completed = True
         Close()
     End Sub
 #End Region

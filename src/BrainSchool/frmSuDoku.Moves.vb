@@ -97,7 +97,7 @@ Partial Public Class frmSuDoku
 		'--- changes value of given cell:
 
         ' play sound
-        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
         End If
 
@@ -217,7 +217,7 @@ Partial Public Class frmSuDoku
 
         ' for OK
 
-        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ClickSound)
         End If
 
@@ -286,7 +286,7 @@ Partial Public Class frmSuDoku
         gameFlags.GameFinishedSuDokuComplete = True
 
         ' play win sound
-        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
+        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode("MQA=") Then
             Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.WinSound)
         End If
 
@@ -440,9 +440,9 @@ Partial Public Class frmSuDoku
 
             ' Nothing is stored and the index stays put for an unknown type.
             Case Else
-                Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode("bQBzAGcAYgBvAHgA")
+                Imaging.AppState.MessageState.Status = StringDecoder.TextCodec.Decode("bQBzAGcAYgBvAHgA")
                 MsgBox(StringDecoder.TextCodec.Decode("RQByAHIAbwByADoAVQBuAGQAbwBIAGkAcwB0AG8AcgB5AA=="))
-                Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode("dQBuAGsAbgBvAHcAbgA=")
+                Imaging.AppState.MessageState.Status = StringDecoder.TextCodec.Decode("dQBuAGsAbgBvAHcAbgA=")
 
 
         End Select

@@ -224,7 +224,7 @@ Inherits System.Windows.Forms.Form
     ' 
     Private Sub EraseCell()
 
-        If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode( _
+        If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode( _
           "MQA=") Then Imaging.AppState.LeftSpeaker.playSound( _
             Imaging.AppState.ClickSound)
 
@@ -277,7 +277,7 @@ Inherits System.Windows.Forms.Form
         ' shows a message and leaves the board alone.
         If undoPosition > 1 Then
 
-            If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.Decode( _
+            If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.Decode( _
                 "MQA=") Then Imaging.AppState.LeftSpeaker.playSound( _
                     Imaging.AppState.ClickSound)
 
@@ -287,13 +287,13 @@ Inherits System.Windows.Forms.Form
         Else
             ' The property is set before the message box and set again after it, so the first
             ' value only holds while the box is open.
-            Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode( _
+            Imaging.AppState.MessageState.Status = StringDecoder.TextCodec.Decode( _
             "bQBzAGcAYgBvAHgA")
             MsgBox(StringDecoder.TextCodec.Decode( _
              "TgBvAHQAaABpAG4AZwAgAHQAbwAgAHUAbgBkAG8ALgA="), MsgBoxStyle.Exclamation, _
               StringDecoder.TextCodec.Decode( _
                 "VQBuAGQAbwA="))
-            Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode( _
+            Imaging.AppState.MessageState.Status = StringDecoder.TextCodec.Decode( _
             "dQBuAGsAbgBvAHcAbgA=")
             Exit Sub
         End If
@@ -401,11 +401,11 @@ Inherits System.Windows.Forms.Form
                     Next
                 Next
             Case Else
-                Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode( _
+                Imaging.AppState.MessageState.Status = StringDecoder.TextCodec.Decode( _
                             "bQBzAGcAYgBvAHgA")
                 MsgBox(StringDecoder.TextCodec.Decode( _
                 "RQBSAFIATwBSACAAVQBuAGQAbwBNAG8AdgBlAA=="), MsgBoxStyle.OkOnly)
-                Imaging.AppState.CurrentItem.Status = StringDecoder.TextCodec.Decode( _
+                Imaging.AppState.MessageState.Status = StringDecoder.TextCodec.Decode( _
                                             "dQBuAGsAbgBvAHcAbgA=")
         End Select
 

@@ -403,7 +403,7 @@ Partial Public Class TimelineControl
             Case ButtonAction.Previous
                 ' Each action plays the jump sound first, only when the current record's
                 ' SoundEnabled setting matches this value.
-                If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.DecodeBase64("MQA=") Then
+                If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.DecodeBase64("MQA=") Then
                     Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.JumpSound)
                 End If
                 ' After the scale changes, ClampSelectedDate drops a selection that no longer fits
@@ -412,21 +412,21 @@ Partial Public Class TimelineControl
                 ClampSelectedDate()
 
             Case ButtonAction.Next
-                If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.DecodeBase64("MQA=") Then
+                If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.DecodeBase64("MQA=") Then
                     Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.JumpSound)
                 End If
                 NextScale()
                 ClampSelectedDate()
 
             Case ButtonAction.Scale
-                If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.DecodeBase64("MQA=") Then
+                If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.DecodeBase64("MQA=") Then
                     Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.JumpSound)
                 End If
                 ' Button index 2 moves the selected date back one step of the current scale.
                 ShiftSelectedBack()
 
             Case ButtonAction.Reset
-                If Imaging.AppState.CurrentRecord.SoundsEnabled = StringDecoder.TextCodec.DecodeBase64("MQA=") Then
+                If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.TextCodec.DecodeBase64("MQA=") Then
                     Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.JumpSound)
                 End If
                 SelectAnchorDate()

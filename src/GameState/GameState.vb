@@ -1,15 +1,15 @@
 Namespace GameState
     ''' <summary>
-    ''' The game being started is the one LayoutInfo names; Current is the exam's game while an exam
+    ''' The game being started is the one RoundState names; Current is the exam's game while an exam
     ''' runs.
     ''' </summary>
     Module Games
         Public Property Selected() As String
             Get
-                Return Imaging.AppState.LayoutInfo.GameName
+                Return Imaging.AppState.RoundState.GameName
             End Get
             Set(ByVal value As String)
-                Imaging.AppState.LayoutInfo.GameName = value
+                Imaging.AppState.RoundState.GameName = value
             End Set
         End Property
 
@@ -19,16 +19,16 @@ Namespace GameState
     Module Player
         Public Property Activity() As String
             Get
-                Return Imaging.AppState.LayoutInfo.CurrentActivity
+                Return Imaging.AppState.RoundState.CurrentActivity
             End Get
             Set(ByVal value As String)
-                Imaging.AppState.LayoutInfo.CurrentActivity = value
+                Imaging.AppState.RoundState.CurrentActivity = value
             End Set
         End Property
     End Module
 
     ''' <summary>
-    ''' The exam: its kind (1 to 4, the year), level, score and time left; Running is LayoutInfo's test
+    ''' The exam: its kind (1 to 4, the year), level, score and time left; Running is RoundState's test
     ''' mode.
     ''' </summary>
     Module Exam
@@ -40,10 +40,10 @@ Namespace GameState
 
         Public Property Running() As Boolean
             Get
-                Return Imaging.AppState.LayoutInfo.IsTestMode
+                Return Imaging.AppState.RoundState.IsTestMode
             End Get
             Set(ByVal value As Boolean)
-                Imaging.AppState.LayoutInfo.IsTestMode = value
+                Imaging.AppState.RoundState.IsTestMode = value
             End Set
         End Property
     End Module
@@ -72,7 +72,7 @@ Namespace SharedCode
         Public Class Settings
             Public Shared ReadOnly Property Sound() As String
                 Get
-                    Return Imaging.AppState.CurrentRecord.SoundsEnabled
+                    Return Imaging.AppState.ProgramOptions.SoundsEnabled
                 End Get
             End Property
         End Class
@@ -96,10 +96,10 @@ Namespace AppGlobals
         Public Class Current
             Public Shared Property Context() As String
                 Get
-                    Return Imaging.AppState.CurrentItem.Status
+                    Return Imaging.AppState.MessageState.Status
                 End Get
                 Set(ByVal value As String)
-                    Imaging.AppState.CurrentItem.Status = value
+                    Imaging.AppState.MessageState.Status = value
                 End Set
             End Property
         End Class

@@ -43,10 +43,10 @@ Module AppState
     Public Title As String
     Public Caption As String
     ''' <summary>
-    ''' FlagSet is a structure, so Nothing here sets every Show flag to False rather than leaving a
+    ''' LayoutFlags is a structure, so Nothing here sets every Show flag to False rather than leaving a
     ''' null reference. This field is never Nothing when read.
     ''' </summary>
-    Public ActiveFlags As FlagSet = Nothing
+    Public ScreenLayout As LayoutFlags = Nothing
     ''' <summary>
     ''' Starts at -1, which no zero-based array accepts, so indexing with it before a page is chosen
     ''' throws IndexOutOfRangeException.
@@ -102,8 +102,8 @@ Module AppState
     ''' </summary>
     Public LeftSpeaker As hssNET.Speaker
     Public RightSpeaker As hssNET.Speaker
-    Public CellBounds As MarginBounds
-    Public Structure MarginBounds
+    Public PointValues As PointValueSet
+    Public Structure PointValueSet
         Public BeginnerTime As Double
         Public IntermediateTime As Double
         Public AdvancedTime As Double
@@ -141,11 +141,11 @@ Module AppState
     Public ExplosionSound As hssNET.Sound
     Public TimerSound As hssNET.Sound
     ''' <summary>
-    ''' All arrays start as Nothing. Copying a TextGrid copies the array references, so a write to
+    ''' All arrays start as Nothing. Copying a GameSettings copies the array references, so a write to
     ''' Texts or IsOccupied through the copy shows up in the original. Only a ReDim on the copy
     ''' detaches it.
     ''' </summary>
-    Public Structure TextGrid
+    Public Structure GameSettings
         Public MaxNumber() As Integer
         Public MinNumber() As Integer
         Public QuizLength() As Integer
@@ -155,32 +155,32 @@ Module AppState
         Public Answer() As String
         Public CustomQuestion() As Boolean
     End Structure
-    Public FirstGrid As TextGrid
-    Public SecondGrid As TextGrid
-    Public ThirdGrid As TextGrid
-    Public FourthGrid As TextGrid
-    Public FifthGrid As TextGrid
-    Public SixthGrid As TextGrid
-    Public SeventhGrid As TextGrid
-    Public EighthGrid As TextGrid
-    Public NinthGrid As TextGrid
-    Public TenthGrid As TextGrid
-    Public EleventhGrid As TextGrid
-    Public TwelfthGrid As TextGrid
-    Public ThirteenthGrid As TextGrid
-    Public FourteenthGrid As TextGrid
-    Public FifteenthGrid As TextGrid
-    Public SixteenthGrid As TextGrid
-    Public SeventeenthGrid As TextGrid
-    Public EighteenthGrid As TextGrid
-    Public NineteenthGrid As TextGrid
-    Public TwentiethGrid As TextGrid
-    Public LayoutInfo As LayoutData
+    Public FirstGame As GameSettings
+    Public SecondGame As GameSettings
+    Public ThirdGame As GameSettings
+    Public FourthGame As GameSettings
+    Public FifthGame As GameSettings
+    Public SixthGame As GameSettings
+    Public SeventhGame As GameSettings
+    Public EighthGame As GameSettings
+    Public NinthGame As GameSettings
+    Public TenthGame As GameSettings
+    Public EleventhGame As GameSettings
+    Public TwelfthGame As GameSettings
+    Public ThirteenthGame As GameSettings
+    Public FourteenthGame As GameSettings
+    Public FifteenthGame As GameSettings
+    Public SixteenthGame As GameSettings
+    Public SeventeenthGame As GameSettings
+    Public EighteenthGame As GameSettings
+    Public NineteenthGame As GameSettings
+    Public TwentiethGame As GameSettings
+    Public RoundState As RoundData
     ''' <summary>
     ''' This is a large value type. Each assignment or ByVal pass copies every field, and a change
-    ''' made on a copy leaves LayoutInfo unchanged.
+    ''' made on a copy leaves RoundState unchanged.
     ''' </summary>
-    Public Structure LayoutData
+    Public Structure RoundData
         Public SourceX As Integer
         Public SourceY As Integer
         Public ScaleX As Double
@@ -274,8 +274,8 @@ Module AppState
         Public Index As Integer
         Public IsActive As Boolean
     End Structure
-    Public CurrentItem As ItemState
-    Public Structure ItemState
+    Public MessageState As MessageInfo
+    Public Structure MessageInfo
         Public Status As String
         Public IsChecked As Boolean
         Public IsHovered As Boolean
@@ -313,8 +313,8 @@ Module AppState
     Public RedBrush As New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(225, 0, 0))
     Public GoldBrush As New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(255, 206, 0))
     Public AlertBrush As New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(225, 0, 0))
-    Public CurrentRecord As RecordInfo
-    Public Structure RecordInfo
+    Public ProgramOptions As OptionsInfo
+    Public Structure OptionsInfo
         Public SoundsEnabled As String
         Public PianoEnabled As String
         Public IsRequired As Boolean
@@ -525,7 +525,7 @@ Module AppState
         Public CdlKOtvjAL() As Integer
         Public GfJKUxqapo() As Double
     End Structure
-    Public Structure FlagSet
+    Public Structure LayoutFlags
         Public ShowHeader As Boolean
         Public ShowFooter As Boolean
         Public ShowBorder As Boolean
@@ -564,11 +564,11 @@ Module AppState
     End Function
 
     ''' <summary>
-    ''' Gives the twenty settings grids their arrays.
+    ''' Gives the twenty games' settings their arrays.
     ''' </summary>
-    Public Sub SizeGrids()
+    Public Sub SizeGameSettings()
         For Each field As System.Reflection.FieldInfo In GetType(AppState).GetFields()
-            If field.FieldType Is GetType(TextGrid) Then field.SetValue(Nothing, NewSizedRecord(GetType(TextGrid)))
+            If field.FieldType Is GetType(GameSettings) Then field.SetValue(Nothing, NewSizedRecord(GetType(GameSettings)))
         Next
     End Sub
 End Module

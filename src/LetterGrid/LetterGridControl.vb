@@ -140,7 +140,7 @@ Public Class LetterGridControl : Inherits Windows.Forms.Control
         DrawCellBorder(g, m_keyWidth, m_keyHeight)
         g.Dispose()
 
-        If Global.Imaging.AppState.ActiveFlags.SmallLetters Then
+        If Global.Imaging.AppState.ScreenLayout.SmallLetters Then
             keyFont = New Font(StringDecoder.TextCodec.Decode("VABhAGgAbwBtAGEA"), CSng(Math.Min(m_keyHeight, m_keyWidth) / 4), FontStyle.Bold)
         Else
             keyFont = New Font(StringDecoder.TextCodec.Decode("VABhAGgAbwBtAGEA"), CSng(Math.Min(m_keyHeight, m_keyWidth) / 2), FontStyle.Bold)

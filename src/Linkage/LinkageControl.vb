@@ -772,13 +772,13 @@ Namespace Linkage
             Dim area As Rectangle
 
             If Not _overlay Is Nothing Then
-                If AppState.ActiveFlags.LargeScreen Then
+                If AppState.ScreenLayout.LargeScreen Then
                     ' The 128 by 128 source area is centred, drawn at double size here and at its
                     ' own size below.
                     area = New Rectangle(CInt((Width - 256) / 2), CInt((Height - 256) / 2), 256, 256)
 
                     _bufferGraphics.DrawImage(_overlay, area, 0, 0, 128, 128, GraphicsUnit.Pixel, AppState.DimAttributes)
-                ElseIf AppState.ActiveFlags.SmallScreen Then
+                ElseIf AppState.ScreenLayout.SmallScreen Then
                     area = New Rectangle(CInt((Width - 128) / 2), CInt((Height - 128) / 2), 128, 128)
                     _bufferGraphics.DrawImage(_overlay, area, 0, 0, 128, 128, GraphicsUnit.Pixel, AppState.DimAttributes)
                 End If

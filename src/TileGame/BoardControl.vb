@@ -102,7 +102,7 @@ Partial Public Class BoardControl
         CellSize = Math.Min(CellSize, signLimit)
         ' CellSize ends as 64 on high-resolution screens and 32 otherwise. BoardImage, painting
         ' and hit-testing all use this value.
-        If AppState.ActiveFlags.IsHighRes Then
+        If AppState.ScreenLayout.IsHighRes Then
             CellSize = 64
         Else
             CellSize = 32
@@ -443,12 +443,12 @@ RerandomizeGunPosition:
         ClickTimer.Enabled = True
 
         If x = CurrentState.TargetColumn And y = CurrentState.TargetRow Then
-            If AppState.CurrentRecord.SoundOption = "1" Then
+            If AppState.ProgramOptions.SoundOption = "1" Then
                 AppState.LeftSpeaker.playSound(AppState.StartSound)
             End If
             Me.Hits_img = Me.CorrectImage
         Else
-            If AppState.CurrentRecord.SoundOption = "1" Then
+            If AppState.ProgramOptions.SoundOption = "1" Then
                 AppState.LeftSpeaker.playSound(AppState.DoorSound)
             End If
             Me.Hits_img = Me.WrongImage
@@ -575,9 +575,9 @@ RerandomizeGunPosition:
         If Not Me.Hits_img Is Nothing Then
             ' The source is the top-left 128x128 pixels, shown at 256 on high-resolution screens
             ' and at 128 on low-resolution ones. With neither flag set it is not drawn.
-            If AppState.ActiveFlags.IsHighRes Then
+            If AppState.ScreenLayout.IsHighRes Then
                 BufferGraphics.DrawImage(Me.Hits_img, New Rectangle(CInt((Me.Width - 256) / 2), CInt((Me.Height - 256) / 2), 256, 256), 0, 0, 128, 128, GraphicsUnit.Pixel, AppState.DimAttributes)
-            ElseIf AppState.ActiveFlags.IsLowRes Then
+            ElseIf AppState.ScreenLayout.IsLowRes Then
                 BufferGraphics.DrawImage(Me.Hits_img, New Rectangle(CInt((Me.Width - 128) / 2), CInt((Me.Height - 128) / 2), 128, 128), 0, 0, 128, 128, GraphicsUnit.Pixel, AppState.DimAttributes)
             End If
         End If

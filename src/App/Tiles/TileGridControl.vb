@@ -71,7 +71,7 @@ Partial Public Class TileGridControl : Inherits Control
     
     
     Public Function ComputeTileWidth(ByVal first As Integer , ByVal second As Integer) As Integer
-        Return (If(Global.Imaging.AppState.ActiveFlags.LargeScreen, 152 , 76))
+        Return (If(Global.Imaging.AppState.ScreenLayout.LargeScreen, 152 , 76))
     End Function
     
     
@@ -157,11 +157,11 @@ Partial Public Class TileGridControl : Inherits Control
         Dim cellHeight As Integer
         Dim cellWidth As Integer
         
-        If Global.Imaging.AppState.ActiveFlags.SmallScreen Then
+        If Global.Imaging.AppState.ScreenLayout.SmallScreen Then
             cellWidth = 40
             cellHeight = 37
         End If
-        If Global.Imaging.AppState.ActiveFlags.LargeScreen Then
+        If Global.Imaging.AppState.ScreenLayout.LargeScreen Then
             cellWidth = 80
             cellHeight = 74
         End If
