@@ -15,21 +15,21 @@ Partial Public Class frmBrainSchool
 	
 	
 	
-	Dim CursorPosition As Integer
+	Dim progressMark As Integer
 	
 	Dim thisExercise As ExerciseState
 	
-	Dim bXPos As ScoreLine
+	Dim resultLine1 As ScoreLine
 	
-	Dim bYpos As ScoreLine
+	Dim resultLine2 As ScoreLine
 	
-	Dim bXPosTarget As ScoreLine
+	Dim resultLine3 As ScoreLine
 	
-	Dim bYPosTarget As ScoreLine
+	Dim resultLine4 As ScoreLine
 	
-	Dim bc As ScoreLine
+	Dim resultLine5 As ScoreLine
 	
-	Dim bd As ScoreLine
+	Dim resultLine6 As ScoreLine
 	
 	''' <summary>
 	''' The value of nextAction picks which stored best score is checked. For a value outside 1 to
@@ -42,10 +42,10 @@ Partial Public Class frmBrainSchool
 		Select Case Exam.Kind
 			
 			Case 1
-				bXPos.Caption = StringDecoder.Decode("RQB4AGEAbQAgAFIAZQBzAHUAbAB0AHMA")
-				bYpos.Caption = StringDecoder.Decode("WQBlAGEAcgAgADEA")
-				bXPosTarget.Caption = CStr(Exam.Score)
-				bYPosTarget.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
+				resultLine1.Caption = StringDecoder.Decode("RQB4AGEAbQAgAFIAZQBzAHUAbAB0AHMA")
+				resultLine2.Caption = StringDecoder.Decode("WQBlAGEAcgAgADEA")
+				resultLine3.Caption = CStr(Exam.Score)
+				resultLine4.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
 				' The best score is kept as a string, so CDbl must be able to read it. A score
 				' only counts as a new record when it is strictly higher, so equalling the best
 				' saves nothing.
@@ -58,13 +58,13 @@ Partial Public Class frmBrainSchool
 					' The new best is written straight away, not when the results close.
 					Call SaveRecords()
 				End If
-				CursorPosition = -1
+				progressMark = -1
 			
 			Case 2
-				bXPos.Caption = StringDecoder.Decode("RQB4AGEAbQAgAFIAZQBzAHUAbAB0AHMA")
-				bYpos.Caption = StringDecoder.Decode("WQBlAGEAcgAgADIA")
-				bXPosTarget.Caption = CStr(Exam.Score)
-				bYPosTarget.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
+				resultLine1.Caption = StringDecoder.Decode("RQB4AGEAbQAgAFIAZQBzAHUAbAB0AHMA")
+				resultLine2.Caption = StringDecoder.Decode("WQBlAGEAcgAgADIA")
+				resultLine3.Caption = CStr(Exam.Score)
+				resultLine4.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
 				If Exam.Score > CDbl(Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Counter2Value) Then
 					If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.Decode("MQA=") Then
 						Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
@@ -73,13 +73,13 @@ Partial Public Class frmBrainSchool
 					Imaging.AppState.RoundState.NewRecord = True
 					Call SaveRecords()
 				End If
-				CursorPosition = -1
+				progressMark = -1
 			
 			Case 3
-				bXPos.Caption = StringDecoder.Decode("RQB4AGEAbQAgAFIAZQBzAHUAbAB0AHMA")
-				bYpos.Caption = StringDecoder.Decode("WQBlAGEAcgAgADMA")
-				bXPosTarget.Caption = CStr(Exam.Score)
-				bYPosTarget.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
+				resultLine1.Caption = StringDecoder.Decode("RQB4AGEAbQAgAFIAZQBzAHUAbAB0AHMA")
+				resultLine2.Caption = StringDecoder.Decode("WQBlAGEAcgAgADMA")
+				resultLine3.Caption = CStr(Exam.Score)
+				resultLine4.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
 				If Exam.Score > CDbl(Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Counter3Value) Then
 					If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.Decode("MQA=") Then
 						Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
@@ -88,13 +88,13 @@ Partial Public Class frmBrainSchool
 					Imaging.AppState.RoundState.NewRecord = True
 					Call SaveRecords()
 				End If
-				CursorPosition = -1
+				progressMark = -1
 			
 			Case 4
-				bXPos.Caption = StringDecoder.Decode("QgByAGEAaQBuACAAUwBjAGgAbwBvAGwA")
-				bYpos.Caption = StringDecoder.Decode("WQBlAGEAcgAgADQAIABGAGkAbgBhAGwAcwA=")
-				bXPosTarget.Caption = CStr(Exam.Score)
-				bYPosTarget.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
+				resultLine1.Caption = StringDecoder.Decode("QgByAGEAaQBuACAAUwBjAGgAbwBvAGwA")
+				resultLine2.Caption = StringDecoder.Decode("WQBlAGEAcgAgADQAIABGAGkAbgBhAGwAcwA=")
+				resultLine3.Caption = CStr(Exam.Score)
+				resultLine4.Caption = StringDecoder.Decode("QwBvAHIAcgBlAGMAdAAgAEEAbgBzAHcAZQByAHMA")
 				If Exam.Score > CDbl(Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Counter4Value) Then
 					If Imaging.AppState.ProgramOptions.SoundsEnabled = StringDecoder.Decode("MQA=") Then
 						Imaging.AppState.LeftSpeaker.playSound(Imaging.AppState.ReloadSound)
@@ -103,25 +103,25 @@ Partial Public Class frmBrainSchool
 					Imaging.AppState.RoundState.NewRecord = True
 					Call SaveRecords()
 				End If
-				CursorPosition = -1
+				progressMark = -1
 			
 		End Select
 		
-		bXPos.Enabled = True
-		bYpos.Enabled = True
-		bXPosTarget.Enabled = True
-		bYPosTarget.Enabled = True
+		resultLine1.Enabled = True
+		resultLine2.Enabled = True
+		resultLine3.Enabled = True
+		resultLine4.Enabled = True
 		' Only the first four lines hold results here, so the time lines stay disabled.
-		bc.Enabled = False
-		bd.Enabled = False
+		resultLine5.Enabled = False
+		resultLine6.Enabled = False
 		
 		' The lines sit 25 apart, from 60 down to 185.
-		bXPos.BoxHeight = 60
-		bYpos.BoxHeight = 85
-		bXPosTarget.BoxHeight = 110
-		bYPosTarget.BoxHeight = 135
-		bc.BoxHeight = 160
-		bd.BoxHeight = 185
+		resultLine1.BoxHeight = 60
+		resultLine2.BoxHeight = 85
+		resultLine3.BoxHeight = 110
+		resultLine4.BoxHeight = 135
+		resultLine5.BoxHeight = 160
+		resultLine6.BoxHeight = 185
 		
 		_state.ShowingResults = True
 		
@@ -244,63 +244,63 @@ Partial Public Class frmBrainSchool
 	
 	Private Sub Exercise1AnswerDone()
 		
-		bXPos.Caption = StringDecoder.Decode("WQBvAHUAIABhAG4AcwB3AGUAcgBlAGQAIAA=") & CStr(Imaging.AppState.RoundState.CorrectCount)
-		bYpos.Caption = StringDecoder.Decode("bwB1AHQAIABvAGYAIAA=") & CStr(Imaging.AppState.RoundState.QuestionCount) & StringDecoder.Decode("IABxAHUAZQBzAHQAaQBvAG4AcwA=")
-		bXPosTarget.Caption = StringDecoder.Decode("YwBvAHIAcgBlAGMAdABsAHkALgA=")
-		bYPosTarget.Caption = StringDecoder.Decode("PQAgAA==") & FormatNumber(CDbl(Imaging.AppState.RoundState.CorrectCount) / CDbl(Imaging.AppState.RoundState.QuestionCount) * 100, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("JQA=")
-		bc.Caption = StringDecoder.Decode("VABpAG0AZQAgAHQAYQBrAGUAbgA6AA==")
-		bd.Caption = FormatNumber(Imaging.AppState.RoundState.SecondsTaken, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("cwAuAA==")
+		resultLine1.Caption = StringDecoder.Decode("WQBvAHUAIABhAG4AcwB3AGUAcgBlAGQAIAA=") & CStr(Imaging.AppState.RoundState.CorrectCount)
+		resultLine2.Caption = StringDecoder.Decode("bwB1AHQAIABvAGYAIAA=") & CStr(Imaging.AppState.RoundState.QuestionCount) & StringDecoder.Decode("IABxAHUAZQBzAHQAaQBvAG4AcwA=")
+		resultLine3.Caption = StringDecoder.Decode("YwBvAHIAcgBlAGMAdABsAHkALgA=")
+		resultLine4.Caption = StringDecoder.Decode("PQAgAA==") & FormatNumber(CDbl(Imaging.AppState.RoundState.CorrectCount) / CDbl(Imaging.AppState.RoundState.QuestionCount) * 100, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("JQA=")
+		resultLine5.Caption = StringDecoder.Decode("VABpAG0AZQAgAHQAYQBrAGUAbgA6AA==")
+		resultLine6.Caption = FormatNumber(Imaging.AppState.RoundState.SecondsTaken, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("cwAuAA==")
 		
 		Dim iPercent As Double
 		' The percentage is truncated, not rounded. For example, 7 of 8 is 87.5, which becomes 87
 		' and position 2, and 99.9 never counts as 100. If N0TestQuestions is 0, or the score is
-		' above it, no case matches and CursorPosition keeps its earlier value.
+		' above it, no case matches and progressMark keeps its earlier value.
 		iPercent = (CDbl(Imaging.AppState.RoundState.CorrectCount) / CDbl(Imaging.AppState.RoundState.QuestionCount)) * 100
 		iPercent = Int(iPercent)
 		
 		Call playButtonSound()
-		' CursorPosition runs from 0 (full marks) to 7 (below 40) and picks the sound played
+		' progressMark runs from 0 (full marks) to 7 (below 40) and picks the sound played
 		' below.
 		Select Case iPercent
 			Case Is = 100
-				CursorPosition = 0
+				progressMark = 0
 				Call ApplyUnlockSelection()
 				If Imaging.AppState.RoundState.IsTestMode Then
 					Call lookAtTheScore()
 				End If
 			Case 90 To 99
-				CursorPosition = 1
+				progressMark = 1
 			Case 80 To 89
-				CursorPosition = 2
+				progressMark = 2
 			Case 70 To 79
-				CursorPosition = 3
+				progressMark = 3
 			Case 60 To 69
-				CursorPosition = 4
+				progressMark = 4
 			Case 50 To 59
-				CursorPosition = 5
+				progressMark = 5
 			Case 40 To 49
-				CursorPosition = 6
+				progressMark = 6
 			Case 0 To 39
-				CursorPosition = 7
+				progressMark = 7
 				
 		End Select
 		
 		' This must come after the Select Case, which sets the grade position used here.
-		Call showProgressMark(CursorPosition, StringDecoder.Decode("UwB5AGwAbABhAGIAbABlAHMA"), Imaging.AppState.RoundState.Level)
+		Call showProgressMark(progressMark, StringDecoder.Decode("UwB5AGwAbABhAGIAbABlAHMA"), Imaging.AppState.RoundState.Level)
 		
-		bXPos.Enabled = True
-		bYpos.Enabled = True
-		bXPosTarget.Enabled = True
-		bYPosTarget.Enabled = True
-		bc.Enabled = True
-		bd.Enabled = True
+		resultLine1.Enabled = True
+		resultLine2.Enabled = True
+		resultLine3.Enabled = True
+		resultLine4.Enabled = True
+		resultLine5.Enabled = True
+		resultLine6.Enabled = True
 		
-		bXPos.BoxHeight = 60
-		bYpos.BoxHeight = 85
-		bXPosTarget.BoxHeight = 110
-		bYPosTarget.BoxHeight = 135
-		bc.BoxHeight = 160
-		bd.BoxHeight = 185
+		resultLine1.BoxHeight = 60
+		resultLine2.BoxHeight = 85
+		resultLine3.BoxHeight = 110
+		resultLine4.BoxHeight = 135
+		resultLine5.BoxHeight = 160
+		resultLine6.BoxHeight = 185
 		
 		_state.ShowingResults = True
 		
@@ -322,13 +322,13 @@ Partial Public Class frmBrainSchool
 	
 	Private Sub Exercise2AnswerDone()
 		
-		bXPos.Caption = StringDecoder.Decode("WQBvAHUAIABhAG4AcwB3AGUAcgBlAGQAIAA=") & CStr(Imaging.AppState.RoundState.CorrectCount)
-		bYpos.Caption = StringDecoder.Decode("bwB1AHQAIABvAGYAIAA=") & CStr(Imaging.AppState.RoundState.QuestionCount) & StringDecoder.Decode("IABxAHUAZQBzAHQAaQBvAG4AcwA=")
-		bXPosTarget.Caption = StringDecoder.Decode("YwBvAHIAcgBlAGMAdABsAHkALgA=")
-		bYPosTarget.Caption = StringDecoder.Decode("PQAgAA==") & FormatNumber(CDbl(Imaging.AppState.RoundState.CorrectCount) / CDbl(Imaging.AppState.RoundState.QuestionCount) * 100, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("JQA=")
+		resultLine1.Caption = StringDecoder.Decode("WQBvAHUAIABhAG4AcwB3AGUAcgBlAGQAIAA=") & CStr(Imaging.AppState.RoundState.CorrectCount)
+		resultLine2.Caption = StringDecoder.Decode("bwB1AHQAIABvAGYAIAA=") & CStr(Imaging.AppState.RoundState.QuestionCount) & StringDecoder.Decode("IABxAHUAZQBzAHQAaQBvAG4AcwA=")
+		resultLine3.Caption = StringDecoder.Decode("YwBvAHIAcgBlAGMAdABsAHkALgA=")
+		resultLine4.Caption = StringDecoder.Decode("PQAgAA==") & FormatNumber(CDbl(Imaging.AppState.RoundState.CorrectCount) / CDbl(Imaging.AppState.RoundState.QuestionCount) * 100, 2, TriState.True, TriState.False, TriState.False) & StringDecoder.Decode("JQA=")
 		' This result has no time taken, so the last two lines are blanked but left enabled.
-		bc.Caption = ""
-		bd.Caption = ""
+		resultLine5.Caption = ""
+		resultLine6.Caption = ""
 		
 		Dim iPercent As Double
 		iPercent = (CDbl(Imaging.AppState.RoundState.CorrectCount) / CDbl(Imaging.AppState.RoundState.QuestionCount)) * 100
@@ -337,44 +337,44 @@ Partial Public Class frmBrainSchool
 		Call playButtonSound()
 		Select Case iPercent
 			Case Is = 100
-				CursorPosition = 0
+				progressMark = 0
 				' Full marks here run the same routine as in Exercise1AnswerDone.
 				Call ApplyUnlockSelection()
 				If Imaging.AppState.RoundState.IsTestMode Then
 					Call lookAtTheScore()
 				End If
 			Case 90 To 99
-				CursorPosition = 1
+				progressMark = 1
 			Case 80 To 89
-				CursorPosition = 2
+				progressMark = 2
 			Case 70 To 79
-				CursorPosition = 3
+				progressMark = 3
 			Case 60 To 69
-				CursorPosition = 4
+				progressMark = 4
 			Case 50 To 59
-				CursorPosition = 5
+				progressMark = 5
 			Case 40 To 49
-				CursorPosition = 6
+				progressMark = 6
 			Case 0 To 39
-				CursorPosition = 7
+				progressMark = 7
 				
 		End Select
 		
-		Call showProgressMark(CursorPosition, StringDecoder.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), Imaging.AppState.RoundState.Level)
+		Call showProgressMark(progressMark, StringDecoder.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"), Imaging.AppState.RoundState.Level)
 		
-		bXPos.Enabled = True
-		bYpos.Enabled = True
-		bXPosTarget.Enabled = True
-		bYPosTarget.Enabled = True
-		bc.Enabled = True
-		bd.Enabled = True
+		resultLine1.Enabled = True
+		resultLine2.Enabled = True
+		resultLine3.Enabled = True
+		resultLine4.Enabled = True
+		resultLine5.Enabled = True
+		resultLine6.Enabled = True
 		
-		bXPos.BoxHeight = 60
-		bYpos.BoxHeight = 85
-		bXPosTarget.BoxHeight = 110
-		bYPosTarget.BoxHeight = 135
-		bc.BoxHeight = 160
-		bd.BoxHeight = 185
+		resultLine1.BoxHeight = 60
+		resultLine2.BoxHeight = 85
+		resultLine3.BoxHeight = 110
+		resultLine4.BoxHeight = 135
+		resultLine5.BoxHeight = 160
+		resultLine6.BoxHeight = 185
 		
 		_state.ShowingResults = True
 		

@@ -28,12 +28,12 @@ Partial Public Class frmBrainSchool
     ''' <summary>
     ''' The progress view chosen from the progress menu: one flag for each year and one for overall.
     ''' </summary>
-    Private Structure PS2
-        Public ShowKS0 As Boolean
-        Public ShowKS1 As Boolean
-        Public ShowKS2 As Boolean
-        Public ShowKS3 As Boolean
-        Public ShowLevel2 As Boolean
+    Private Structure ProgressView
+        Public ShowYear3 As Boolean
+        Public ShowYear1 As Boolean
+        Public ShowYear2 As Boolean
+        Public ShowYear4 As Boolean
+        Public ShowOverall As Boolean
     End Structure
 
     Private _backBuffer As Bitmap

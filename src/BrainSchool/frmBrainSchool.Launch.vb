@@ -145,7 +145,7 @@ Partial Public Class frmBrainSchool
 
 #Region "Progress"
     Private Sub DoRefresh()
-        mProgressVars = New PS2
+        mProgressView = New ProgressView
     End Sub
 
     ''' <summary>
@@ -154,7 +154,7 @@ Partial Public Class frmBrainSchool
     ''' </summary>
     Private Sub ShowProgress()
         Dim pupil As String = Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Caption
-        If mProgressVars.ShowLevel2 Then
+        If mProgressView.ShowOverall Then
             DrawMenuPage()
             _state.ShowScore = True
             _graphics.Clear(Color.White)
@@ -164,9 +164,9 @@ Partial Public Class frmBrainSchool
             Next
         Else
             Dim year As Integer = 1
-            If mProgressVars.ShowKS2 Then year = 2
-            If mProgressVars.ShowKS0 Then year = 3
-            If mProgressVars.ShowKS3 Then year = 4
+            If mProgressView.ShowYear2 Then year = 2
+            If mProgressView.ShowYear3 Then year = 3
+            If mProgressView.ShowYear4 Then year = 4
             _selectedIndex = year - 1
             DrawMenuPage()
             _state.ShowScore = True

@@ -3,52 +3,52 @@ Partial Public Class frmBrainSchool
     Inherits System.Windows.Forms.Form
 
     Private Const constStartY As Integer = 40
-    Private mProgressVars As PS2
+    Private mProgressView As ProgressView
 
 #Region "Menu page clicks"
-    Private Sub HandleMenuClick(ByVal X As Integer, ByVal Y As Integer, ByVal pX As Integer)
-        Dim I, h, o As Integer
-        Dim ffff, gggg, tttt As Integer
+    Private Sub HandleMenuClick(ByVal X As Integer, ByVal Y As Integer, ByVal page As Integer)
+        Dim rowTop, rowPitch, columnLeft As Integer
+        Dim columnWidth, columnPitch, rowHeight As Integer
         ' If neither Imaging.AppState.ScreenLayout.LargeScreen nor Imaging.AppState.ScreenLayout.SmallScreen is set, every bound stays 0, so only a click at exactly
         ' (0,0) can match, and it then matches every row and column at once.
         If Imaging.AppState.ScreenLayout.LargeScreen = True Then
-            I = constStartY
-            h = 106
-            o = 44
-            gggg = 80
-            ffff = 64
-            tttt = 72
+            rowTop = constStartY
+            rowPitch = 106
+            columnLeft = 44
+            columnPitch = 80
+            columnWidth = 64
+            rowHeight = 72
         ElseIf Imaging.AppState.ScreenLayout.SmallScreen = True Then
             If Imaging.AppState.ScreenLayout.SmallScreenDetailed = True Then
                 ' With Imaging.AppState.ScreenLayout.SmallScreenDetailed, the row tops are 20, 73, 126, 179 and 232.
-                I = 20
-                h = 53
-                o = 22
+                rowTop = 20
+                rowPitch = 53
+                columnLeft = 22
                 ' Column pitch for both small layouts is tied to constStartY, so changing that
                 ' constant moves the small-screen columns as well as the large-screen first row.
-                gggg = constStartY
-                ffff = 32
-                tttt = 36
+                columnPitch = constStartY
+                columnWidth = 32
+                rowHeight = 36
             Else
                 ' Smaller tiles for the small layout without Imaging.AppState.ScreenLayout.SmallScreenDetailed. The row tops are 10, 46,
                 ' 82, 118 and 154, so the grid ends at 180.
-                I = 10
-                h = 36
-                o = 22
-                gggg = constStartY
-                ffff = 32
-                tttt = 26
+                rowTop = 10
+                rowPitch = 36
+                columnLeft = 22
+                columnPitch = constStartY
+                columnWidth = 32
+                rowHeight = 26
             End If
         End If
-        ' Both ends of each range are inclusive. Tiles never share a pixel because the row step h
-        ' is larger than the tile height tttt and the column step gggg is larger than the tile
-        ' width ffff. For example, in the large layout, 106 > 72 and 80 > 64. So a click starts at
+        ' Both ends of each range are inclusive. Tiles never share a pixel because the row step rowPitch
+        ' is larger than the tile height rowHeight and the column step columnPitch is larger than the tile
+        ' width columnWidth. For example, in the large layout, 106 > 72 and 80 > 64. So a click starts at
         ' most one game even though the tests are separate Ifs rather than ElseIf.
-        If Y >= I And Y <= I + tttt Then
-            If X >= o And X <= o + ffff Then
-                ' A pX outside 1 to 4 matches no Case, so the click does nothing. The second
+        If Y >= rowTop And Y <= rowTop + rowHeight Then
+            If X >= columnLeft And X <= columnLeft + columnWidth Then
+                ' A page outside 1 to 4 matches no Case, so the click does nothing. The second
                 ' argument to ChooseGame is the column number, 1 to 5 from left to right.
-                Select Case pX
+                Select Case page
                     Case 1
                         ChooseGame(gszMagicHat, 1)
                     Case 2
@@ -59,10 +59,10 @@ Partial Public Class frmBrainSchool
                         ChooseGame(gszRomanHistory, 1)
                 End Select
             End If
-            ' Column k (0 to 4) spans o + gggg*k to o + gggg*k + ffff. In the large layout, column
+            ' Column k (0 to 4) spans columnLeft + columnPitch*k to columnLeft + columnPitch*k + columnWidth. In the large layout, column
             ' 2 spans 44 + 160 = 204 to 268.
-            If X >= o + gggg And X <= o + gggg + ffff Then
-                Select Case pX
+            If X >= columnLeft + columnPitch And X <= columnLeft + columnPitch + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszMagicHat, 2)
                     Case 2
@@ -73,8 +73,8 @@ Partial Public Class frmBrainSchool
                         ChooseGame(gszRomanHistory, 2)
                 End Select
             End If
-            If X >= o + gggg * 2 And X <= o + gggg * 2 + ffff Then
-                Select Case pX
+            If X >= columnLeft + columnPitch * 2 And X <= columnLeft + columnPitch * 2 + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszMagicHat, 3)
                     Case 2
@@ -85,8 +85,8 @@ Partial Public Class frmBrainSchool
                         ChooseGame(gszRomanHistory, 3)
                 End Select
             End If
-            If X >= o + gggg * 3 And X <= o + gggg * 3 + ffff Then
-                Select Case pX
+            If X >= columnLeft + columnPitch * 3 And X <= columnLeft + columnPitch * 3 + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszMagicHat, 4)
                     Case 2
@@ -97,8 +97,8 @@ Partial Public Class frmBrainSchool
                         ChooseGame(gszRomanHistory, 4)
                 End Select
             End If
-            If X >= o + gggg * 4 And X <= o + gggg * 4 + ffff Then
-                Select Case pX
+            If X >= columnLeft + columnPitch * 4 And X <= columnLeft + columnPitch * 4 + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszMagicHat, 5)
                     Case 2
@@ -112,10 +112,10 @@ Partial Public Class frmBrainSchool
         End If
         ' Moves down to the next row. In the large layout, the row tops are 40, 146, 252, 358 and
         ' 464, and each row is 72 high. For example, the third row spans 252 to 324.
-        I += h
-        If Y >= I And Y <= I + tttt Then
-            If X >= o And X <= o + ffff Then
-                Select Case pX
+        rowTop += rowPitch
+        If Y >= rowTop And Y <= rowTop + rowHeight Then
+            If X >= columnLeft And X <= columnLeft + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszHeaviest, 1)
                     Case 2
@@ -126,8 +126,8 @@ Partial Public Class frmBrainSchool
                         ChooseGame(gszMusicLessons, 1)
                 End Select
             End If
-            If X >= o + gggg And X <= o + gggg + ffff Then
-                Select Case pX
+            If X >= columnLeft + columnPitch And X <= columnLeft + columnPitch + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszHeaviest, 2)
                     Case 2
@@ -138,8 +138,8 @@ Partial Public Class frmBrainSchool
                         ChooseGame(gszMusicLessons, 2)
                 End Select
             End If
-            If X >= o + gggg * 2 And X <= o + gggg * 2 + ffff Then
-                Select Case pX
+            If X >= columnLeft + columnPitch * 2 And X <= columnLeft + columnPitch * 2 + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszHeaviest, 3)
                     Case 2
@@ -150,8 +150,8 @@ Partial Public Class frmBrainSchool
                         ChooseGame(gszMusicLessons, 3)
                 End Select
             End If
-            If X >= o + gggg * 3 And X <= o + gggg * 3 + ffff Then
-                Select Case pX
+            If X >= columnLeft + columnPitch * 3 And X <= columnLeft + columnPitch * 3 + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszHeaviest, 4)
                     Case 2
@@ -162,8 +162,8 @@ Partial Public Class frmBrainSchool
                         ChooseGame(gszMusicLessons, 4)
                 End Select
             End If
-            If X >= o + gggg * 4 And X <= o + gggg * 4 + ffff Then
-                Select Case pX
+            If X >= columnLeft + columnPitch * 4 And X <= columnLeft + columnPitch * 4 + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszHeaviest, 5)
                     Case 2
@@ -175,10 +175,10 @@ Partial Public Class frmBrainSchool
                 End Select
             End If
         End If
-        I += h
-        If Y >= I And Y <= I + tttt Then
-            If X >= o And X <= o + ffff Then
-                Select Case pX
+        rowTop += rowPitch
+        If Y >= rowTop And Y <= rowTop + rowHeight Then
+            If X >= columnLeft And X <= columnLeft + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszSimpleSums, 1)
                     Case 2
@@ -189,8 +189,8 @@ Partial Public Class frmBrainSchool
                         ChooseGame(gszKakuro, 1)
                 End Select
             End If
-            If X >= o + gggg And X <= o + gggg + ffff Then
-                Select Case pX
+            If X >= columnLeft + columnPitch And X <= columnLeft + columnPitch + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszSimpleSums, 2)
                     Case 2
@@ -201,8 +201,8 @@ Partial Public Class frmBrainSchool
                         ChooseGame(gszKakuro, 2)
                 End Select
             End If
-            If X >= o + gggg * 2 And X <= o + gggg * 2 + ffff Then
-                Select Case pX
+            If X >= columnLeft + columnPitch * 2 And X <= columnLeft + columnPitch * 2 + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszSimpleSums, 3)
                     Case 2
@@ -213,8 +213,8 @@ Partial Public Class frmBrainSchool
                         ChooseGame(gszKakuro, 3)
                 End Select
             End If
-            If X >= o + gggg * 3 And X <= o + gggg * 3 + ffff Then
-                Select Case pX
+            If X >= columnLeft + columnPitch * 3 And X <= columnLeft + columnPitch * 3 + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszSimpleSums, 4)
                     Case 2
@@ -225,8 +225,8 @@ Partial Public Class frmBrainSchool
                         ChooseGame(gszKakuro, 4)
                 End Select
             End If
-            If X >= o + gggg * 4 And X <= o + gggg * 4 + ffff Then
-                Select Case pX
+            If X >= columnLeft + columnPitch * 4 And X <= columnLeft + columnPitch * 4 + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszSimpleSums, 5)
                     Case 2
@@ -238,10 +238,10 @@ Partial Public Class frmBrainSchool
                 End Select
             End If
         End If
-        I += h
-        If Y >= I And Y <= I + tttt Then
-            If X >= o And X <= o + ffff Then
-                Select Case pX
+        rowTop += rowPitch
+        If Y >= rowTop And Y <= rowTop + rowHeight Then
+            If X >= columnLeft And X <= columnLeft + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszPlasticPuzzle, 1)
                     Case 2
@@ -252,8 +252,8 @@ Partial Public Class frmBrainSchool
                         ChooseGame(gszSuDoku, 1)
                 End Select
             End If
-            If X >= o + gggg And X <= o + gggg + ffff Then
-                Select Case pX
+            If X >= columnLeft + columnPitch And X <= columnLeft + columnPitch + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszPlasticPuzzle, 2)
                     Case 2
@@ -264,8 +264,8 @@ Partial Public Class frmBrainSchool
                         ChooseGame(gszSuDoku, 2)
                 End Select
             End If
-            If X >= o + gggg * 2 And X <= o + gggg * 2 + ffff Then
-                Select Case pX
+            If X >= columnLeft + columnPitch * 2 And X <= columnLeft + columnPitch * 2 + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszPlasticPuzzle, 3)
                     Case 2
@@ -276,8 +276,8 @@ Partial Public Class frmBrainSchool
                         ChooseGame(gszSuDoku, 3)
                 End Select
             End If
-            If X >= o + gggg * 3 And X <= o + gggg * 3 + ffff Then
-                Select Case pX
+            If X >= columnLeft + columnPitch * 3 And X <= columnLeft + columnPitch * 3 + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszPlasticPuzzle, 4)
                     Case 2
@@ -288,8 +288,8 @@ Partial Public Class frmBrainSchool
                         ChooseGame(gszSuDoku, 4)
                 End Select
             End If
-            If X >= o + gggg * 4 And X <= o + gggg * 4 + ffff Then
-                Select Case pX
+            If X >= columnLeft + columnPitch * 4 And X <= columnLeft + columnPitch * 4 + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszPlasticPuzzle, 5)
                     Case 2
@@ -301,10 +301,10 @@ Partial Public Class frmBrainSchool
                 End Select
             End If
         End If
-        I += h
-        If Y >= I And Y <= I + tttt Then
-            If X >= o And X <= o + ffff Then
-                Select Case pX
+        rowTop += rowPitch
+        If Y >= rowTop And Y <= rowTop + rowHeight Then
+            If X >= columnLeft And X <= columnLeft + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszShapeMaths, 1)
                     Case 2
@@ -315,8 +315,8 @@ Partial Public Class frmBrainSchool
                         ChooseGame(gszMaze, 1)
                 End Select
             End If
-            If X >= o + gggg And X <= o + gggg + ffff Then
-                Select Case pX
+            If X >= columnLeft + columnPitch And X <= columnLeft + columnPitch + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszShapeMaths, 2)
                     Case 2
@@ -327,8 +327,8 @@ Partial Public Class frmBrainSchool
                         ChooseGame(gszMaze, 2)
                 End Select
             End If
-            If X >= o + gggg * 2 And X <= o + gggg * 2 + ffff Then
-                Select Case pX
+            If X >= columnLeft + columnPitch * 2 And X <= columnLeft + columnPitch * 2 + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszShapeMaths, 3)
                     Case 2
@@ -339,8 +339,8 @@ Partial Public Class frmBrainSchool
                         ChooseGame(gszMaze, 3)
                 End Select
             End If
-            If X >= o + gggg * 3 And X <= o + gggg * 3 + ffff Then
-                Select Case pX
+            If X >= columnLeft + columnPitch * 3 And X <= columnLeft + columnPitch * 3 + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszShapeMaths, 4)
                     Case 2
@@ -351,8 +351,8 @@ Partial Public Class frmBrainSchool
                         ChooseGame(gszMaze, 4)
                 End Select
             End If
-            If X >= o + gggg * 4 And X <= o + gggg * 4 + ffff Then
-                Select Case pX
+            If X >= columnLeft + columnPitch * 4 And X <= columnLeft + columnPitch * 4 + columnWidth Then
+                Select Case page
                     Case 1
                         ChooseGame(gszShapeMaths, 5)
                     Case 2
@@ -366,43 +366,36 @@ Partial Public Class frmBrainSchool
         End If
     End Sub
     ''' <summary>
-    ''' Each progress item runs the same steps: DoRefresh, then one flag on mProgressVars, then
+    ''' Each progress item runs the same steps: DoRefresh, then one flag on mProgressView, then
     ''' ShowProgress. Only the flag differs between the items.
     ''' </summary>
     Private Sub mnuProgressYear1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuProgressYear1.Click
         Call DoRefresh()
-        mProgressVars.ShowKS1 = True
+        mProgressView.ShowYear1 = True
         Call ShowProgress()
     End Sub
 
     Private Sub mnuProgressYear2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuProgressYear2.Click
         Call DoRefresh()
-        mProgressVars.ShowKS2 = True
+        mProgressView.ShowYear2 = True
         Call ShowProgress()
     End Sub
 
-    ''' <summary>
-    ''' The Year 3 item sets ShowKS0 and the Year 4 item sets ShowKS3, so the year numbers do not
-    ''' follow the KS numbers in the flag names.
-    ''' </summary>
     Private Sub mnuProgressYear3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuProgressYear3.Click
         Call DoRefresh()
-        mProgressVars.ShowKS0 = True
+        mProgressView.ShowYear3 = True
         Call ShowProgress()
     End Sub
 
     Private Sub mnuProgressYear4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuProgressYear4.Click
         Call DoRefresh()
-        mProgressVars.ShowKS3 = True
+        mProgressView.ShowYear4 = True
         Call ShowProgress()
     End Sub
 
-    ''' <summary>
-    ''' The overall view sets ShowLevel2 rather than any of the KS flags.
-    ''' </summary>
     Private Sub mnuProgressOverall_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuProgressOverall.Click
         Call DoRefresh()
-        mProgressVars.ShowLevel2 = True
+        mProgressView.ShowOverall = True
         Call ShowProgress()
     End Sub
 #End Region

@@ -10,8 +10,8 @@ Partial Public Class frmBrainSchool
     Private Sub CreateResultLines()
         _answeredLabel = New ResultLabel : _secondaryLabel = New ResultLabel : _correctLabel = New ResultLabel
         _percentLabel = New ResultLabel : _timeLabel = New ResultLabel : _secondsLabel = New ResultLabel
-        bXPos = _answeredLabel : bYpos = _secondaryLabel : bXPosTarget = _correctLabel
-        bYPosTarget = _percentLabel : bc = _timeLabel : bd = _secondsLabel
+        resultLine1 = _answeredLabel : resultLine2 = _secondaryLabel : resultLine3 = _correctLabel
+        resultLine4 = _percentLabel : resultLine5 = _timeLabel : resultLine6 = _secondsLabel
         For Each line As ResultLabel In ResultLines()
             line.SetBounds(20, 0, 300, 22)
             line.BackColor = Color.White
