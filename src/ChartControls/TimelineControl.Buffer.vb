@@ -31,32 +31,32 @@ Partial Public Class TimelineControl
     ''' track's grid and its entries in the shown period, and the four buttons along the bottom.
     ''' </summary>
     Private Sub UpdateBuffer()
-        gInBuffer = New Bitmap(Math.Max(1, Width), Math.Max(1, Height))
-        sCG = System.Drawing.Graphics.FromImage(gInBuffer)
-        sCG.Clear(BackCColor)
+        chartBuffer = New Bitmap(Math.Max(1, Width), Math.Max(1, Height))
+        chartGraphics = System.Drawing.Graphics.FromImage(chartBuffer)
+        chartGraphics.Clear(ChartBackColor)
         UpdateEndDate()
 
         Dim size As Integer = Math.Max(16, Height \ 10)
         For i As Integer = 0 To ButtonCount - 1
-            gButtonRct(i) = New Rectangle(ButtonMargin + i * (size + ButtonMargin), Height - size - ButtonMargin, size, size)
+            buttonRects(i) = New Rectangle(ButtonMargin + i * (size + ButtonMargin), Height - size - ButtonMargin, size, size)
         Next
         Dim plot As New Rectangle(30, 28, Math.Max(1, Width - 40), Math.Max(1, Height - size - 2 * ButtonMargin - 48))
-        sCG.DrawString(Text, HeaderFont, BlackCBrush, 2, 2)
+        chartGraphics.DrawString(Text, HeaderFont, ChartTextBrush, 2, 2)
 
         Dim start As Date = PeriodStart()
         Dim days As Double = (mendDate - start).TotalDays
         Dim top As Integer = 1
-        For stack As Integer = 0 To fValuesCount - 1
-            For Each entry As TimeEntry In altStack(stack).Entries
+        For stack As Integer = 0 To trackCount - 1
+            For Each entry As TimeEntry In trackList(stack).Entries
                 top = Math.Max(top, entry.Value)
             Next
         Next
-        For stack As Integer = 0 To fValuesCount - 1
-            Dim track As Track = altStack(stack)
+        For stack As Integer = 0 To trackCount - 1
+            Dim track As Track = trackList(stack)
             If track.GridSpacing > 0 Then
                 For value As Integer = track.GridSpacing To top Step track.GridSpacing
                     Dim gridY As Single = CSng(plot.Bottom - value / top * plot.Height)
-                    sCG.DrawLine(track.GridPen, plot.Left, gridY, plot.Right, gridY)
+                    chartGraphics.DrawLine(track.GridPen, plot.Left, gridY, plot.Right, gridY)
                 Next
             End If
             Dim linePen As New Pen(track.LineColor, track.LineWidth)
@@ -64,24 +64,24 @@ Partial Public Class TimelineControl
             For Each entry As TimeEntry In track.Entries
                 If entry.EntryDate < start Or entry.EntryDate > mendDate Then Continue For
                 Dim point As New PointF(CSng(plot.Left + (entry.EntryDate - start).TotalDays / days * plot.Width), CSng(plot.Bottom - entry.Value / top * plot.Height))
-                If Not last.IsEmpty Then sCG.DrawLine(linePen, last, point)
-                sCG.FillEllipse(track.LineBrush, point.X - 3, point.Y - 3, 6, 6)
+                If Not last.IsEmpty Then chartGraphics.DrawLine(linePen, last, point)
+                chartGraphics.FillEllipse(track.LineBrush, point.X - 3, point.Y - 3, 6, 6)
                 last = point
             Next
         Next
 
-        sCG.DrawLine(BlackPen, plot.Left, plot.Top, plot.Left, plot.Bottom)
-        sCG.DrawLine(BlackPen, plot.Left, plot.Bottom, plot.Right, plot.Bottom)
-        sCG.DrawString(CStr(top), AxisFont, BlackCBrush, 2, plot.Top)
-        sCG.DrawString("0", AxisFont, BlackCBrush, 2, plot.Bottom - 12)
-        sCG.DrawString(getXRangeText(start), AxisFont, BlackCBrush, plot.Left, plot.Bottom + 2)
+        chartGraphics.DrawLine(BlackPen, plot.Left, plot.Top, plot.Left, plot.Bottom)
+        chartGraphics.DrawLine(BlackPen, plot.Left, plot.Bottom, plot.Right, plot.Bottom)
+        chartGraphics.DrawString(CStr(top), AxisFont, ChartTextBrush, 2, plot.Top)
+        chartGraphics.DrawString("0", AxisFont, ChartTextBrush, 2, plot.Bottom - 12)
+        chartGraphics.DrawString(getXRangeText(start), AxisFont, ChartTextBrush, plot.Left, plot.Bottom + 2)
         Dim endText As String = getXRangeText(mendDate)
-        sCG.DrawString(endText, AxisFont, BlackCBrush, plot.Right - sCG.MeasureString(endText, AxisFont).Width, plot.Bottom + 2)
+        chartGraphics.DrawString(endText, AxisFont, ChartTextBrush, plot.Right - chartGraphics.MeasureString(endText, AxisFont).Width, plot.Bottom + 2)
 
-        If mdisabled Then sCG.FillRectangle(New SolidBrush(Color.FromArgb(128, BackPen.Color)), ClientRectangle)
+        If mdisabled Then chartGraphics.FillRectangle(New SolidBrush(Color.FromArgb(128, BackPen.Color)), ClientRectangle)
         DrawGrButtonImg()
         For i As Integer = 0 To ButtonCount - 1
-            sCG.DrawRectangle(BlackPen, gButtonRct(i))
+            chartGraphics.DrawRectangle(BlackPen, buttonRects(i))
         Next
         bInvalid = False
     End Sub

@@ -7,10 +7,10 @@ Partial Public Class TimelineControl
 
     ' Drawing buffer
     ' --------------
-    Private gInBuffer As Image
-    Private sCG As System.Drawing.Graphics
+    Private chartBuffer As Image
+    Private chartGraphics As System.Drawing.Graphics
     ''' <summary>
-    ''' Set True by every change that affects the picture. OnPaint rebuilds gInBuffer only while
+    ''' Set True by every change that affects the picture. OnPaint rebuilds chartBuffer only while
     ''' this is set and otherwise reuses the cached image.
     ''' </summary>
     Private bInvalid As Boolean = True
@@ -20,9 +20,9 @@ Partial Public Class TimelineControl
     ''' never arrives.
     ''' </summary>
     Private WithEvents ClickTimer As New Timer     ' clicking and holding cursor on buttons
-    Private BackCColor As Color = Color.White
-    Private BlackCBrush As New SolidBrush(Color.Black)
-    Private YellowCBrush As New SolidBrush(Color.Yellow)
+    Private ChartBackColor As Color = Color.White
+    Private ChartTextBrush As New SolidBrush(Color.Black)
+    Private PressedButtonBrush As New SolidBrush(Color.Yellow)
     Private BackBrush As Brush
     Private BlackPen As New Pen(Color.Black)
     Private BackPen As New Pen(Color.Gray)
@@ -37,14 +37,14 @@ Partial Public Class TimelineControl
     ''' Indices 0 to 3 line up with the ButtonAction values tested in MouseDown and with the image
     ''' order in DrawGrButtonImg.
     ''' </summary>
-    Private gButtonRct(3) As Rectangle
+    Private buttonRects(3) As Rectangle
 
     Private mcurrentButton As Integer = -1 ' -1 when no button is pressed
-    Private fValuesCount As Integer = 0
+    Private trackCount As Integer = 0
 
     ' Collection of tracks
     ' --------------------
-    Private altStack() As Track
+    Private trackList() As Track
     Private mdisabled As Boolean = False
     Private mcurrentDate As Date = Date.MinValue
     Private mendDate As Date
@@ -76,10 +76,10 @@ Partial Public Class TimelineControl
         Public Value As Integer
 
         Public Function CompareTo(ByVal obj As Object) As Integer Implements IComparable.CompareTo
-            Dim typedObj As TimeEntry
+            Dim otherEntry As TimeEntry
 
-            typedObj = CType(obj, TimeEntry)
-            Return EntryDate.CompareTo(typedObj.EntryDate)
+            otherEntry = CType(obj, TimeEntry)
+            Return EntryDate.CompareTo(otherEntry.EntryDate)
         End Function
     End Class
 
@@ -101,7 +101,7 @@ Partial Public Class TimelineControl
     End Enum
 
     Sub New()
-        BackBrush = New SolidBrush(BackCColor)
+        BackBrush = New SolidBrush(ChartBackColor)
     End Sub
 
     Public Sub SetButtonImages(ByVal leftButton As Image, ByVal rightButton As Image, _
@@ -120,11 +120,11 @@ Partial Public Class TimelineControl
     ''' stack index passed elsewhere must be below valuesCount, or the array access throws.
     ''' </summary>
     Public Sub SetTrackCount(ByVal valuesCount As Integer)
-        Me.fValuesCount = valuesCount
+        Me.trackCount = valuesCount
 
-        ReDim Me.altStack(valuesCount - 1)
-        For i As Integer = 0 To Me.fValuesCount - 1
-            altStack(i) = New Track
+        ReDim Me.trackList(valuesCount - 1)
+        For i As Integer = 0 To Me.trackCount - 1
+            trackList(i) = New Track
         Next
 
         bInvalid = True : Invalidate()
@@ -135,12 +135,12 @@ Partial Public Class TimelineControl
             Throw New Exception(StringDecoder.TextCodec.DecodeBase64("aQBuAHYAYQBsAGkAZAAgAGcAcgBhAHAAaAAgAHQAaABpAGMAawBuAGUAcwBzAA=="))
         End If
 
-        altStack(stack).LineColor = color
-        altStack(stack).LinePen.Dispose()
-        altStack(stack).LineBrush.Dispose()
-        altStack(stack).LinePen = New Pen(color)
-        altStack(stack).LineBrush = New SolidBrush(color)
-        altStack(stack).LineWidth = width
+        trackList(stack).LineColor = color
+        trackList(stack).LinePen.Dispose()
+        trackList(stack).LineBrush.Dispose()
+        trackList(stack).LinePen = New Pen(color)
+        trackList(stack).LineBrush = New SolidBrush(color)
+        trackList(stack).LineWidth = width
 
         bInvalid = True : Invalidate()
     End Sub
@@ -153,10 +153,10 @@ Partial Public Class TimelineControl
             Throw New Exception(StringDecoder.TextCodec.DecodeBase64("aQBuAHYAYQBsAGkAZAAgAGcAcgBhAHAAaAAgAHQAaABpAGMAawBuAGUAcwBzAA=="))
         End If
 
-        altStack(stack).GridColor = color
-        altStack(stack).GridPen.Dispose()
-        altStack(stack).GridPen = New Pen(color)
-        altStack(stack).GridSpacing = spacing
+        trackList(stack).GridColor = color
+        trackList(stack).GridPen.Dispose()
+        trackList(stack).GridPen = New Pen(color)
+        trackList(stack).GridSpacing = spacing
 
         bInvalid = True : Invalidate()
     End Sub
@@ -166,23 +166,23 @@ Partial Public Class TimelineControl
     ''' equal level returns without a redraw.
     ''' </summary>
     Public Sub AddEntry(ByVal stack As Integer, ByVal dDate As Date, ByVal level As Integer)
-        Dim iDate As New TimeEntry
+        Dim newEntry As New TimeEntry
         Dim index As Integer
-        Dim fDate As TimeEntry
+        Dim existingEntry As TimeEntry
 
-        iDate.EntryDate = dDate
-        iDate.Value = level
+        newEntry.EntryDate = dDate
+        newEntry.Value = level
 
-        index = altStack(stack).Entries.BinarySearch(0, altStack(stack).Entries.Count, iDate, Nothing)
+        index = trackList(stack).Entries.BinarySearch(0, trackList(stack).Entries.Count, newEntry, Nothing)
 
         If index < 0 Then
             ' A miss returns the complement of the insertion point. With dates at positions 0 and
             ' 1 and a new date between them, BinarySearch gives -2, and Not -2 is 1.
-            altStack(stack).Entries.Insert((Not index), iDate)
+            trackList(stack).Entries.Insert((Not index), newEntry)
         Else
-            fDate = CType(altStack(stack).Entries(index), TimeEntry)
-            If level > fDate.Value Then
-                fDate.Value = level
+            existingEntry = CType(trackList(stack).Entries(index), TimeEntry)
+            If level > existingEntry.Value Then
+                existingEntry.Value = level
             Else
                 Exit Sub
             End If
@@ -197,13 +197,12 @@ Partial Public Class TimelineControl
     ''' month throw.
     ''' </summary>
     Public Sub LoadEntries(ByVal stack As Integer, ByVal dateAndLevel As String)
-        Dim dateHelp As String = dateAndLevel
         Dim dateArray() As String
         Dim dateTime As Date
         Dim i As Integer
         Dim level As Integer
 
-        dateArray = dateHelp.Split(","c)
+        dateArray = dateAndLevel.Split(","c)
         For i = 0 To (dateArray.GetUpperBound(0) + 1) \ 4 - 1
             dateTime = New Date(CInt(dateArray(i * 4 + 2)), CInt(dateArray(i * 4 + 1)), CInt(dateArray((i * 4) + 0)))
             level = CInt(dateArray((i * 4) + 3))
@@ -213,7 +212,7 @@ Partial Public Class TimelineControl
     End Sub
 
     Public Sub ClearTrack(ByVal stack As Integer)
-        altStack(stack).Entries.Clear()
+        trackList(stack).Entries.Clear()
         bInvalid = True : Invalidate()
     End Sub
 
@@ -224,13 +223,13 @@ Partial Public Class TimelineControl
     Public Function GetEarliestDate() As Date
         GetEarliestDate = Date.MinValue
 
-        For i As Integer = 0 To fValuesCount - 1
-            Dim fDate As TimeEntry
+        For i As Integer = 0 To trackCount - 1
+            Dim existingEntry As TimeEntry
 
-            If altStack(i).Entries.Count > 0 Then
-                fDate = CType(altStack(i).Entries(0), TimeEntry)
-                If GetEarliestDate.Equals(Date.MinValue) OrElse fDate.EntryDate < GetEarliestDate Then
-                    GetEarliestDate = fDate.EntryDate
+            If trackList(i).Entries.Count > 0 Then
+                existingEntry = CType(trackList(i).Entries(0), TimeEntry)
+                If GetEarliestDate.Equals(Date.MinValue) OrElse existingEntry.EntryDate < GetEarliestDate Then
+                    GetEarliestDate = existingEntry.EntryDate
                 End If
             End If
         Next
@@ -239,13 +238,13 @@ Partial Public Class TimelineControl
     Public Function GetLatestDate() As Date
         GetLatestDate = Date.MinValue
 
-        For i As Integer = 0 To fValuesCount - 1
-            Dim fDate As TimeEntry
+        For i As Integer = 0 To trackCount - 1
+            Dim existingEntry As TimeEntry
 
-            If altStack(i).Entries.Count > 0 Then
-                fDate = CType(altStack(i).Entries(altStack(i).Entries.Count - 1), TimeEntry)
-                If GetLatestDate.Equals(Date.MinValue) OrElse fDate.EntryDate > GetLatestDate Then
-                    GetLatestDate = fDate.EntryDate
+            If trackList(i).Entries.Count > 0 Then
+                existingEntry = CType(trackList(i).Entries(trackList(i).Entries.Count - 1), TimeEntry)
+                If GetLatestDate.Equals(Date.MinValue) OrElse existingEntry.EntryDate > GetLatestDate Then
+                    GetLatestDate = existingEntry.EntryDate
                 End If
             End If
         Next
@@ -358,10 +357,10 @@ Partial Public Class TimelineControl
 
     ' OnPaint override for the Control. 
     Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
-        If bInvalid Or (gInBuffer Is Nothing) Then
+        If bInvalid Or (chartBuffer Is Nothing) Then
             UpdateBuffer()
         End If
-        pe.Graphics.DrawImage(gInBuffer, 0, 0)
+        pe.Graphics.DrawImage(chartBuffer, 0, 0)
     End Sub
 
     Private Sub TimelineControl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
@@ -371,18 +370,18 @@ Partial Public Class TimelineControl
 
 
     Private Sub TimelineControl_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
-        Dim id As Integer = -1
+        Dim pressedButton As Integer = -1
 
         'Find out which button was hit, if any
         Dim j As Integer = 0
         ' All four rectangles are tested, so if two overlap the higher index wins.
         Do
-            If gButtonRct(j).Contains(e.X, e.Y) Then
-                id = j
+            If buttonRects(j).Contains(e.X, e.Y) Then
+                pressedButton = j
             End If
             j += 1
         Loop Until j > 3
-        If id < 0 Then Return
+        If pressedButton < 0 Then Return
 
         ' to stop clicking and holding events, we start a timer
         ' when a singe click occurs
@@ -392,13 +391,13 @@ Partial Public Class TimelineControl
 
         ' set index so drawing routine shows pressed-in button
         ' and redraw
-        mcurrentButton = id
+        mcurrentButton = pressedButton
         ' Drawing the pressed button into the buffer and refreshing synchronously shows the
         ' highlight before the action runs.
         DrawGrButtonImg()
         Invalidate() : Refresh() ' cashing so we should refresh
 
-        Select Case id
+        Select Case pressedButton
 
             Case ButtonAction.Previous
                 ' Each action plays the jump sound first, only when the current record's
@@ -458,16 +457,16 @@ Partial Public Class TimelineControl
     ''' image is inset 2 pixels and drawn at its natural size.
     ''' </summary>
     Private Sub DrawGrButtons(ByVal btnIndex As Integer, ByVal img As Image)
-        Dim bt As Rectangle = gButtonRct(btnIndex)
+        Dim buttonBounds As Rectangle = buttonRects(btnIndex)
         If mcurrentButton = btnIndex Then
-            sCG.FillRectangle(YellowCBrush, bt)
+            chartGraphics.FillRectangle(PressedButtonBrush, buttonBounds)
 
-            sCG.DrawRectangle(BlackPen, bt)
+            chartGraphics.DrawRectangle(BlackPen, buttonBounds)
         Else
-            sCG.FillRectangle(BackBrush, bt)
+            chartGraphics.FillRectangle(BackBrush, buttonBounds)
         End If
 
-        sCG.DrawImage(img, New Rectangle(bt.X + 2, bt.Y + 2, img.Width, img.Height), _
+        chartGraphics.DrawImage(img, New Rectangle(buttonBounds.X + 2, buttonBounds.Y + 2, img.Width, img.Height), _
         0, 0, img.Width, img.Height, GraphicsUnit.Pixel, Imaging.AppState.DimAttributes)
     End Sub
 
