@@ -49,12 +49,12 @@ Public Class ImageStripControl
       Throw New Exception(StringDecoder.TextCodec.Decode("VABvAG8AIABtAGEAbgB5ACAAYgB1AHQAdABvAG4AcwAgAGkAbgAgAGsAZQB5AHAAYQBkAA=="))
     End If
 
-    Dim ti As New ImageSlot
+    Dim newSlot As New ImageSlot
 
-    ti.Picture = image
-    ti.Scale = scale
+    newSlot.Picture = image
+    newSlot.Scale = scale
 
-    slots.Add(ti)
+    slots.Add(newSlot)
 
     needsUpdate = True
     Invalidate()
@@ -65,14 +65,14 @@ Public Class ImageStripControl
         ByVal Height As Integer, ByVal count As Integer) As Integer
     ' Calculate the button size that
     ' fits into a given area
-    Dim cxButton As Integer = CInt(Width / count)
+    Dim slotWidth As Integer = CInt(Width / count)
 
     ' Example: width 400, count 5 and height 200 give 80, clamped to 200 \ 4 = 50.
-    If cxButton > Height \ 4 Then
-      cxButton = Height \ 4
+    If slotWidth > Height \ 4 Then
+      slotWidth = Height \ 4
     End If
 
-    ClampOffset = cxButton
+    ClampOffset = slotWidth
   End Function
 
   ''' <summary>
@@ -159,15 +159,15 @@ Public Class ImageStripControl
       upImage = New Bitmap(Math.Max(1, buttonWidth), Math.Max(1, buttonHeight))
       downImage = New Bitmap(Math.Max(1, buttonWidth), Math.Max(1, buttonHeight))
 
-      Dim cEx As Graphics = Graphics.FromImage(upImage)
-      cEx.Clear(Color.LightGray)
-      DrawFrame(cEx, buttonWidth, buttonHeight)
-      cEx.Dispose()
+      Dim buttonGraphics As Graphics = Graphics.FromImage(upImage)
+      buttonGraphics.Clear(Color.LightGray)
+      DrawFrame(buttonGraphics, buttonWidth, buttonHeight)
+      buttonGraphics.Dispose()
 
-      cEx = Graphics.FromImage(downImage)
-      cEx.Clear(Color.LightYellow)
-      DrawFrame(cEx, buttonWidth, buttonHeight)
-      cEx.Dispose()
+      buttonGraphics = Graphics.FromImage(downImage)
+      buttonGraphics.Clear(Color.LightYellow)
+      DrawFrame(buttonGraphics, buttonWidth, buttonHeight)
+      buttonGraphics.Dispose()
     End If
 
     Invalidate()
@@ -199,7 +199,7 @@ Public Class ImageStripControl
       ' Bit i of flags selects button i, so -1 repaints every button and a single power of two
       ' repaints one button.
       If (flags And CLng(2 ^ i)) <> 0 Then
-        Dim tiButton As ImageSlot = slots(i), _
+        Dim paintedSlot As ImageSlot = slots(i), _
          down As Boolean = (i = downIndex)
         Dim x As Integer = i * buttonWidth + (i + 1) * Spacing
         Dim y As Integer = 0
@@ -211,14 +211,14 @@ Public Class ImageStripControl
 
         ' Example: an 80x50 button with a 100x100 picture gives min(0.8, 0.5) = 0.5; a scale of
         ' 0.8 makes it 0.4, so 40x40, centred at x+20, y+5.
-        Dim ratio As Double = Math.Min(buttonWidth / tiButton.Picture.Width, buttonHeight / tiButton.Picture.Height)
-        ratio *= tiButton.Scale
-        Dim cxI As Integer = CInt(tiButton.Picture.Width * ratio)
-        Dim cyI As Integer = CInt(tiButton.Picture.Height * ratio)
+        Dim ratio As Double = Math.Min(buttonWidth / paintedSlot.Picture.Width, buttonHeight / paintedSlot.Picture.Height)
+        ratio *= paintedSlot.Scale
+        Dim pictureWidth As Integer = CInt(paintedSlot.Picture.Width * ratio)
+        Dim pictureHeight As Integer = CInt(paintedSlot.Picture.Height * ratio)
 
-        g.DrawImage(tiButton.Picture, New Rectangle( _
-          CInt(x + (buttonWidth - cxI) / 2), CInt(y + (buttonHeight - cyI) / 2), _
-          cxI, cyI), 0, 0, tiButton.Picture.Width, tiButton.Picture.Height, _
+        g.DrawImage(paintedSlot.Picture, New Rectangle( _
+          CInt(x + (buttonWidth - pictureWidth) / 2), CInt(y + (buttonHeight - pictureHeight) / 2), _
+          pictureWidth, pictureHeight), 0, 0, paintedSlot.Picture.Width, paintedSlot.Picture.Height, _
           GraphicsUnit.Pixel, keyAttributes)
       End If
     Next i

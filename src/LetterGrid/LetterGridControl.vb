@@ -13,8 +13,8 @@ Public Class LetterGridControl : Inherits Windows.Forms.Control
 
     Friend Event LetterSelected As LetterSelectedHandler
 
-    Dim offscreen As Image
-    Dim offscreen_pressed As Image
+    Dim keyImage As Image
+    Dim pressedKeyImage As Image
     Dim upArrow As Image
     Dim downArrow As Image
     Dim m_keyWidth As Integer
@@ -118,24 +118,24 @@ Public Class LetterGridControl : Inherits Windows.Forms.Control
 
     Private Sub RecreateGraphics()
         ' The old bitmaps and font are released because every resize builds new ones.
-        If offscreen IsNot Nothing Then offscreen.Dispose()
-        If offscreen_pressed IsNot Nothing Then offscreen_pressed.Dispose()
+        If keyImage IsNot Nothing Then keyImage.Dispose()
+        If pressedKeyImage IsNot Nothing Then pressedKeyImage.Dispose()
         If keyFont IsNot Nothing Then keyFont.Dispose()
         ' For a 400x120 control, keys are 40x40 and the font is 20, or 10 with SmallLetters.
         m_keyWidth = Math.Max(1, Width \ c_keyColumnCount)
         m_keyHeight = Math.Max(1, Height \ c_keyRowCount)
-        offscreen = New Bitmap(m_keyWidth, m_keyHeight)
-        offscreen_pressed = New Bitmap(m_keyWidth, m_keyHeight)
+        keyImage = New Bitmap(m_keyWidth, m_keyHeight)
+        pressedKeyImage = New Bitmap(m_keyWidth, m_keyHeight)
 
         ' fill it
         Dim g As Graphics
-        g = Graphics.FromImage(offscreen)
+        g = Graphics.FromImage(keyImage)
         g.Clear(Drawing.Color.LightGray)
         DrawCellBorder(g, m_keyWidth, m_keyHeight)
         g.Dispose()
 
         ' fill it
-        g = Graphics.FromImage(offscreen_pressed)
+        g = Graphics.FromImage(pressedKeyImage)
         g.Clear(Drawing.Color.LightYellow)
         DrawCellBorder(g, m_keyWidth, m_keyHeight)
         g.Dispose()
@@ -149,15 +149,15 @@ Public Class LetterGridControl : Inherits Windows.Forms.Control
     End Sub
 
     Public Sub DrawCellBorder(ByVal g As Graphics, ByVal cellWidth As Integer, ByVal cellHeight As Integer)
-        Dim Lightcolor As New Pen(System.Drawing.Color.WhiteSmoke)
+        Dim highlightPen As New Pen(System.Drawing.Color.WhiteSmoke)
         Dim darkColor As New Pen(System.Drawing.Color.DarkGray)
         'light color
-        g.DrawLine(Lightcolor, 0, 0, 0, cellHeight - 1)
-        g.DrawLine(Lightcolor, 0, 0, cellWidth - 1, 0)
+        g.DrawLine(highlightPen, 0, 0, 0, cellHeight - 1)
+        g.DrawLine(highlightPen, 0, 0, cellWidth - 1, 0)
         ' dark color
         g.DrawLine(darkColor, cellWidth - 1, 0, cellWidth - 1, cellHeight - 1)
         g.DrawLine(darkColor, 0, cellHeight - 1, cellWidth - 1, cellHeight - 1)
-        Lightcolor.Dispose()
+        highlightPen.Dispose()
         darkColor.Dispose()
     End Sub
 
@@ -168,64 +168,64 @@ Public Class LetterGridControl : Inherits Windows.Forms.Control
     End Sub
 
     Private Sub paintKeys(ByVal g As Graphics, ByVal flags As Integer)
-        Dim cellrow As Integer, cellx As Integer
-        Dim flag As Integer
+        Dim keyRow As Integer, keyColumn As Integer
+        Dim keyIndex As Integer
         Dim keydown As Boolean
 
-        flag = 0
+        keyIndex = 0
         Do
             ' Flags is a bit mask with bit n standing for key n. The c_keyNone value -1 has every
             ' bit set, so it repaints all 28 keys.
-            If (flags And CLng(2 ^ flag)) <> 0 Then
+            If (flags And CLng(2 ^ keyIndex)) <> 0 Then
 
-                keydown = (flag = lastIndex)
+                keydown = (keyIndex = lastIndex)
 
                 ' Key numbers map to rows as 0-9 in the top row, 10-18 in the middle and 19-27 in
                 ' the bottom. Rows 1 and 2 hold nine keys each.
-                If flag < c_keyColumnCount Then
-                    cellrow = 0
-                    cellx = flag
-                ElseIf flag < 19 Then
-                    cellrow = 1
-                    cellx = flag - c_keyColumnCount
+                If keyIndex < c_keyColumnCount Then
+                    keyRow = 0
+                    keyColumn = keyIndex
+                ElseIf keyIndex < 19 Then
+                    keyRow = 1
+                    keyColumn = keyIndex - c_keyColumnCount
                 Else
-                    cellrow = 2
-                    cellx = flag - c_keyColumnCount - 9
+                    keyRow = 2
+                    keyColumn = keyIndex - c_keyColumnCount - 9
                 End If
 
-                Dim offset As Integer = cellx * m_keyWidth
+                Dim offset As Integer = keyColumn * m_keyWidth
                 ' Lower rows are shifted right by half a key to give the staggered layout.
-                If cellrow > 0 Then offset += (m_keyWidth \ 2)
-                Dim ycoord As Integer = cellrow * m_keyHeight
+                If keyRow > 0 Then offset += (m_keyWidth \ 2)
+                Dim keyTop As Integer = keyRow * m_keyHeight
 
                 ' The first key of a lower row also fills the half-key gap to its left.
-                If cellx = 0 AndAlso cellrow > 0 Then
-                    g.FillRectangle(cellBrush, 0, ycoord, offset, m_keyHeight)
+                If keyColumn = 0 AndAlso keyRow > 0 Then
+                    g.FillRectangle(cellBrush, 0, keyTop, offset, m_keyHeight)
                 End If
 
                 ' The last key of a lower row fills from its right edge to the control's edge.
-                If cellx = 8 AndAlso cellrow > 0 Then
-                    g.FillRectangle(cellBrush, offset + m_keyWidth, ycoord, Width - (offset + m_keyWidth), m_keyHeight)
+                If keyColumn = 8 AndAlso keyRow > 0 Then
+                    g.FillRectangle(cellBrush, offset + m_keyWidth, keyTop, Width - (offset + m_keyWidth), m_keyHeight)
                 End If
 
                 If keydown Then
-                    g.DrawImage(offscreen_pressed, offset, ycoord)
+                    g.DrawImage(pressedKeyImage, offset, keyTop)
                 Else
-                    g.DrawImage(offscreen, offset, ycoord)
+                    g.DrawImage(keyImage, offset, keyTop)
                 End If
 
-                If Char.IsLetter(StringDecoder.TextCodec.Decode("UQBXAEUAUgBUAFkAVQBJAE8AUABBAFMARABGAEcASABKAEsATABaAFgAQwBWAEIATgBNADwAKgA=").Chars(flag)) Then
-                    Dim labsize As SizeF
-                    Dim label_small As String
-                    label_small = StringDecoder.TextCodec.Decode("UQBXAEUAUgBUAFkAVQBJAE8AUABBAFMARABGAEcASABKAEsATABaAFgAQwBWAEIATgBNADwAKgA=").Substring(flag, 1)
-                    labsize = g.MeasureString(label_small, keyFont)
-                    g.DrawString(label_small, keyFont, keyBrush, _
-                        CSng(offset + (m_keyWidth - labsize.Width) / 2), _
-                        CSng(ycoord + (m_keyHeight - labsize.Height) / 2) _
+                If Char.IsLetter(StringDecoder.TextCodec.Decode("UQBXAEUAUgBUAFkAVQBJAE8AUABBAFMARABGAEcASABKAEsATABaAFgAQwBWAEIATgBNADwAKgA=").Chars(keyIndex)) Then
+                    Dim labelSize As SizeF
+                    Dim keyLabel As String
+                    keyLabel = StringDecoder.TextCodec.Decode("UQBXAEUAUgBUAFkAVQBJAE8AUABBAFMARABGAEcASABKAEsATABaAFgAQwBWAEIATgBNADwAKgA=").Substring(keyIndex, 1)
+                    labelSize = g.MeasureString(keyLabel, keyFont)
+                    g.DrawString(keyLabel, keyFont, keyBrush, _
+                        CSng(offset + (m_keyWidth - labelSize.Width) / 2), _
+                        CSng(keyTop + (m_keyHeight - labelSize.Height) / 2) _
                     )
                 Else
                     Dim arrowImage As Image
-                    If CStr(StringDecoder.TextCodec.Decode("UQBXAEUAUgBUAFkAVQBJAE8AUABBAFMARABGAEcASABKAEsATABaAFgAQwBWAEIATgBNADwAKgA=").Chars(flag)) = StringDecoder.TextCodec.Decode("PAA=") Then
+                    If CStr(StringDecoder.TextCodec.Decode("UQBXAEUAUgBUAFkAVQBJAE8AUABBAFMARABGAEcASABKAEsATABaAFgAQwBWAEIATgBNADwAKgA=").Chars(keyIndex)) = StringDecoder.TextCodec.Decode("PAA=") Then
                         arrowImage = downArrow
                     Else
                         arrowImage = upArrow
@@ -237,10 +237,10 @@ Public Class LetterGridControl : Inherits Windows.Forms.Control
                         ' Fits the arrow into half the key while keeping its aspect ratio. A 40x40
                         ' key and a 32x16 image give a scale of min(20/32, 20/16) = 0.625, so the
                         ' arrow is drawn at 20x10.
-                        Dim scalex As Double = Math.Min(m_keyWidth / 2 / arrowImage.Width, m_keyHeight / 2 / arrowImage.Height)
-                        imageWidth = CInt(arrowImage.Width * scalex)
-                        imageHeight = CInt(arrowImage.Height * scalex)
-                        g.DrawImage(arrowImage, New Rectangle(CInt(offset + (m_keyWidth - imageWidth) / 2), CInt(ycoord + (m_keyHeight - imageHeight) / 2), imageWidth, imageHeight), 0, 0, arrowImage.Width, arrowImage.Height, GraphicsUnit.Pixel, Global.Imaging.AppState.DimAttributes)
+                        Dim arrowScale As Double = Math.Min(m_keyWidth / 2 / arrowImage.Width, m_keyHeight / 2 / arrowImage.Height)
+                        imageWidth = CInt(arrowImage.Width * arrowScale)
+                        imageHeight = CInt(arrowImage.Height * arrowScale)
+                        g.DrawImage(arrowImage, New Rectangle(CInt(offset + (m_keyWidth - imageWidth) / 2), CInt(keyTop + (m_keyHeight - imageHeight) / 2), imageWidth, imageHeight), 0, 0, arrowImage.Width, arrowImage.Height, GraphicsUnit.Pixel, Global.Imaging.AppState.DimAttributes)
 
                     End If
 
@@ -248,8 +248,8 @@ Public Class LetterGridControl : Inherits Windows.Forms.Control
 
 
             End If
-            flag += 1
-        Loop Until flag > c_keyCount - 1
+            keyIndex += 1
+        Loop Until keyIndex > c_keyCount - 1
     End Sub
 
     Private Sub clickCleanup()
