@@ -6,10 +6,10 @@ Namespace BrainSchool
 Public Class BlocksPanel
     Inherits System.Windows.Forms.Control
 
-#Region " *Blokları belirle* "
-    'Bloklar :
-    '8 satır, 8 sütun, 8 katman
-    'Sırası ile : X, Y, Z
+#Region " Blocks "
+    'Blocks:
+    '8 rows, 8 columns, 8 layers
+    'in the order X, Y, Z
     Private Const CAN_COUNT As Integer = 8
     ''' <summary>
     ''' Cos(THETA) is about 0.894 and Sin(THETA) about 0.447, so a block's top face is twice as wide
@@ -20,7 +20,7 @@ Public Class BlocksPanel
     ''' <summary>
     ''' Colour key for the block bitmaps, set in DrawRoom whenever the block size changes.
     ''' </summary>
-    Private ImageRuzgar As New System.Drawing.Imaging.ImageAttributes
+    Private mBlockKeyAttributes As New System.Drawing.Imaging.ImageAttributes
 
 #End Region
 
@@ -32,12 +32,12 @@ Public Class BlocksPanel
         Me.Controls.Add(KeypadControl)
         Dim keypadImage As Image
         Dim keypadSelectedImage As Image
-        Dim asz As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
+        Dim resourceAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim s As Stream
 
-        s = asz.GetManifestResourceStream(StringDecoder.Decode("QgByAGEAaQBuAFMAYwBoAG8AbwBsAC4ASwBlAHkAcABhAGQALgBnAGkAZgA="))
+        s = resourceAssembly.GetManifestResourceStream(StringDecoder.Decode("QgByAGEAaQBuAFMAYwBoAG8AbwBsAC4ASwBlAHkAcABhAGQALgBnAGkAZgA="))
         keypadImage = New Bitmap(s)
-        s = asz.GetManifestResourceStream(StringDecoder.Decode("QgByAGEAaQBuAFMAYwBoAG8AbwBsAC4ASwBlAHkAcABhAGQAUwBlAGwAZQBjAHQAZQBkAC4AZwBpAGYA"))
+        s = resourceAssembly.GetManifestResourceStream(StringDecoder.Decode("QgByAGEAaQBuAFMAYwBoAG8AbwBsAC4ASwBlAHkAcABhAGQAUwBlAGwAZQBjAHQAZQBkAC4AZwBpAGYA"))
         keypadSelectedImage = New Bitmap(s)
         ' iArea stays 0 when neither display flag is set.
         Dim iArea As Integer
@@ -60,7 +60,7 @@ Public Class BlocksPanel
 
 #Region " Declarations "
     ' Graphics variables
-    Private grafizm As System.Drawing.Graphics
+    Private mBackGraphics As System.Drawing.Graphics
     Private mRedrawRoom As Boolean = True
     ' Cached block size
     Private mBlockWidth As Integer = -1
@@ -199,7 +199,7 @@ Public Class BlocksPanel
     ''' After clearing, Generate may repeat earlier rooms.
     ''' </summary>
     Public Sub ClearHistory()
-        mGuzergahTutma.Clear()
+        mRoomHistory.Clear()
     End Sub
 #End Region
 
@@ -265,8 +265,8 @@ Public Class BlocksPanel
     Private Sub DrawRoom()
         mRedrawRoom = False
         ' Release the previous buffer
-        If Not grafizm Is Nothing Then
-            grafizm.Dispose()
+        If Not mBackGraphics Is Nothing Then
+            mBackGraphics.Dispose()
         End If
         If Not mBackBuffer Is Nothing Then
             mBackBuffer.Dispose()
@@ -274,10 +274,10 @@ Public Class BlocksPanel
 
         'Create a new bitmap
         mBackBuffer = New Bitmap(Me.Width, Me.Height)
-        grafizm = Graphics.FromImage(mBackBuffer)
+        mBackGraphics = Graphics.FromImage(mBackBuffer)
 
         ' Fill the background of the bitmap
-        grafizm.Clear(Color.LightGreen)
+        mBackGraphics.Clear(Color.LightGreen)
         ' Check that there are blocks to draw
         If mRoomBlockCount <= 0 Then
             Exit Sub
@@ -365,7 +365,7 @@ Public Class BlocksPanel
             mImageBlockTop = CreateTwoSidedBlock(IntWidth, False)
             ' The background colour at pixel (1,1) of the block bitmap is keyed out, so only the
             ' faces are drawn over neighbouring blocks.
-            ImageRuzgar.SetColorKey(mImageBlockSides.GetPixel(1, 1), mImageBlockSides.GetPixel(1, 1))
+            mBlockKeyAttributes.SetColorKey(mImageBlockSides.GetPixel(1, 1), mImageBlockSides.GetPixel(1, 1))
         End If
 
         ' Whole pixel steps for the block size
@@ -380,24 +380,24 @@ Public Class BlocksPanel
                     If RoomContents(xIdx, yIdx, zIdx) Then
                         projX = (yIdx - xIdx) * cos - cos
                         projY = (yIdx + xIdx) * sin - zIdx * mBlockWidth - mBlockWidth
-                        Dim bsImg As Bitmap = Nothing
+                        Dim blockImage As Bitmap = Nothing
                         ' Blocks alternate colour by X column: even columns use the image built
                         ' with the blue brushes, odd ones the grey image.
                         If (xIdx Mod 2) = 0 Then
-                            bsImg = mImageBlockSides
+                            blockImage = mImageBlockSides
                         Else
-                            bsImg = CType(mImageBlockTop, Bitmap)
+                            blockImage = CType(mImageBlockTop, Bitmap)
                         End If
 
-                        grafizm.DrawImage(bsImg, _
+                        mBackGraphics.DrawImage(blockImage, _
                                         New Rectangle( _
                                                         CInt(mOffsetLeft + projX), _
                                                         CInt(mOffsetTop + projY), _
-                                                        bsImg.Width, _
-                                                        bsImg.Height _
+                                                        blockImage.Width, _
+                                                        blockImage.Height _
                                         ), _
-                                            0, 0, bsImg.Width, bsImg.Height, _
-                                            GraphicsUnit.Pixel, ImageRuzgar)
+                                            0, 0, blockImage.Width, blockImage.Height, _
+                                            GraphicsUnit.Pixel, mBlockKeyAttributes)
 
                     End If
                 Next
@@ -407,8 +407,8 @@ Public Class BlocksPanel
         ' Draw the text
         If strCurrentAnswer.Length > 0 Then
             Dim font As Font = New Font("Tahoma", 14, FontStyle.Bold)
-            Dim StringSize As SizeF = grafizm.MeasureString(strCurrentAnswer, font)
-            DrawStringOffset(grafizm, strCurrentAnswer, font, _
+            Dim StringSize As SizeF = mBackGraphics.MeasureString(strCurrentAnswer, font)
+            DrawStringOffset(mBackGraphics, strCurrentAnswer, font, _
                              CInt(Me.Width - 10 - StringSize.Width), _
                              CInt(Me.Height - Me.KeypadControl.Height - 10 - StringSize.Height), _
                              brushYellow, brushBlack)
@@ -419,7 +419,7 @@ Public Class BlocksPanel
         If Not mResultImage Is Nothing Then
             If GlobalData.Display.IsVga Then
 
-                grafizm.DrawImage(mResultImage, _
+                mBackGraphics.DrawImage(mResultImage, _
                                     New Rectangle( _
                                                     CInt((Me.Width - 256) / 2), _
                                                     CInt((Me.Height - Me.KeypadControl.Height - 256) / 2), _
@@ -429,7 +429,7 @@ Public Class BlocksPanel
                                     GraphicsUnit.Pixel, GlobalData.TransparentImageAttributes)
             Else
 
-                grafizm.DrawImage(mResultImage, _
+                mBackGraphics.DrawImage(mResultImage, _
                                     New Rectangle( _
                                                     CInt((Me.Width - 128) / 2), _
                                                     CInt((Me.Height - Me.KeypadControl.Height - 128) / 2), _
@@ -462,7 +462,7 @@ Public Class BlocksPanel
     ''' <summary>
     ''' RoomString values of rooms accepted by Generate. It is emptied only by ClearHistory.
     ''' </summary>
-    Dim mGuzergahTutma As New ArrayList
+    Dim mRoomHistory As New ArrayList
 
     ' Draw the text with an outline
     Private Sub DrawStringOffset(ByVal graphic As Graphics, ByVal text As String, ByVal Font As Font, _
@@ -922,7 +922,7 @@ Public Class BlocksPanel
             createNew = False
             Dim strRoomString As String = RoomString()
             Dim strExisting As String
-            For Each strExisting In mGuzergahTutma
+            For Each strExisting In mRoomHistory
                 If strExisting = strRoomString Then
                     createNew = True
                     Exit For
@@ -930,7 +930,7 @@ Public Class BlocksPanel
             Next
             If Not createNew Then
                 ' Remember the new room
-                mGuzergahTutma.Add(strRoomString)
+                mRoomHistory.Add(strRoomString)
                 Exit For
             End If
         Next

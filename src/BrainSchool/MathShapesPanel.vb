@@ -37,10 +37,10 @@ Public Class MathShapesPanel
     ''' <summary>
     ''' Side flags of one quadrant. GetShapeCornerSide returns sums of them.
     ''' </summary>
-    Private Const REMEBER_LEFT_SIDE As Integer = 1
-    Private Const REMEBER_RIGHT_SIDE As Integer = 2
-    Private Const REMEBER_TOP_SIDE As Integer = 4
-    Private Const REMEBER_BOTTOM_SIDE As Integer = 8
+    Private Const REMEMBER_LEFT_SIDE As Integer = 1
+    Private Const REMEMBER_RIGHT_SIDE As Integer = 2
+    Private Const REMEMBER_TOP_SIDE As Integer = 4
+    Private Const REMEMBER_BOTTOM_SIDE As Integer = 8
 
     Private Const OUTSIDE_VERT_EDGE As Integer = 2
 
@@ -699,47 +699,47 @@ Public Class MathShapesPanel
             Dim nShiftY As Integer = nTopy
             If nQuadrant >= 2 Then nShiftY += nRealSize
 
-            ' Collects, as REMEBER_ flags, the sides of this quadrant that a neighbour touches,
+            ' Collects, as REMEMBER_ flags, the sides of this quadrant that a neighbour touches,
             ' such as the right neighbour's left side or the lower neighbour's top side.
-            Dim nNeedToRemeberSide As Integer = 0
+            Dim nNeedToRememberSide As Integer = 0
 
             Select Case nQuadrant
                 Case Is = 0
                     ' Example: with squares in quadrants 0 and 1, the square reports 15, which
-                    ' includes REMEBER_LEFT_SIDE, so quadrant 0 skips its right edge and the pair
+                    ' includes REMEMBER_LEFT_SIDE, so quadrant 0 skips its right edge and the pair
                     ' reads as one rectangle.
-                    If GetShapeCornerSide(1, nQuadrants(1)) And REMEBER_LEFT_SIDE Then
-                        nNeedToRemeberSide = nNeedToRemeberSide Or REMEBER_RIGHT_SIDE
+                    If GetShapeCornerSide(1, nQuadrants(1)) And REMEMBER_LEFT_SIDE Then
+                        nNeedToRememberSide = nNeedToRememberSide Or REMEMBER_RIGHT_SIDE
                     End If
-                    If GetShapeCornerSide(2, nQuadrants(2)) And REMEBER_TOP_SIDE Then
-                        nNeedToRemeberSide = nNeedToRemeberSide Or REMEBER_BOTTOM_SIDE
+                    If GetShapeCornerSide(2, nQuadrants(2)) And REMEMBER_TOP_SIDE Then
+                        nNeedToRememberSide = nNeedToRememberSide Or REMEMBER_BOTTOM_SIDE
                     End If
                 Case Is = 1
-                    If GetShapeCornerSide(0, nQuadrants(0)) And REMEBER_RIGHT_SIDE Then
-                        nNeedToRemeberSide = nNeedToRemeberSide Or REMEBER_LEFT_SIDE
+                    If GetShapeCornerSide(0, nQuadrants(0)) And REMEMBER_RIGHT_SIDE Then
+                        nNeedToRememberSide = nNeedToRememberSide Or REMEMBER_LEFT_SIDE
                     End If
-                    If GetShapeCornerSide(3, nQuadrants(3)) And REMEBER_TOP_SIDE Then
-                        nNeedToRemeberSide = nNeedToRemeberSide Or REMEBER_BOTTOM_SIDE
+                    If GetShapeCornerSide(3, nQuadrants(3)) And REMEMBER_TOP_SIDE Then
+                        nNeedToRememberSide = nNeedToRememberSide Or REMEMBER_BOTTOM_SIDE
                     End If
                 Case Is = 2
-                    If GetShapeCornerSide(3, nQuadrants(3)) And REMEBER_LEFT_SIDE Then
-                        nNeedToRemeberSide = nNeedToRemeberSide Or REMEBER_RIGHT_SIDE
+                    If GetShapeCornerSide(3, nQuadrants(3)) And REMEMBER_LEFT_SIDE Then
+                        nNeedToRememberSide = nNeedToRememberSide Or REMEMBER_RIGHT_SIDE
                     End If
-                    If GetShapeCornerSide(0, nQuadrants(0)) And REMEBER_BOTTOM_SIDE Then
-                        nNeedToRemeberSide = nNeedToRemeberSide Or REMEBER_TOP_SIDE
+                    If GetShapeCornerSide(0, nQuadrants(0)) And REMEMBER_BOTTOM_SIDE Then
+                        nNeedToRememberSide = nNeedToRememberSide Or REMEMBER_TOP_SIDE
                     End If
                 Case Is = 3
-                    If GetShapeCornerSide(2, nQuadrants(2)) And REMEBER_RIGHT_SIDE Then
-                        nNeedToRemeberSide = nNeedToRemeberSide Or REMEBER_LEFT_SIDE
+                    If GetShapeCornerSide(2, nQuadrants(2)) And REMEMBER_RIGHT_SIDE Then
+                        nNeedToRememberSide = nNeedToRememberSide Or REMEMBER_LEFT_SIDE
                     End If
-                    If GetShapeCornerSide(1, nQuadrants(1)) And REMEBER_BOTTOM_SIDE Then
-                        nNeedToRemeberSide = nNeedToRemeberSide Or REMEBER_TOP_SIDE
+                    If GetShapeCornerSide(1, nQuadrants(1)) And REMEMBER_BOTTOM_SIDE Then
+                        nNeedToRememberSide = nNeedToRememberSide Or REMEMBER_TOP_SIDE
                     End If
             End Select
 
             ' Not turns the set into the sides that still need an edge. The higher bits it also
             ' sets are never tested.
-            nNeedToRemeberSide = Not nNeedToRemeberSide
+            nNeedToRememberSide = Not nNeedToRememberSide
 
             Select Case nType
                 Case QUADRANT_EMPTY
@@ -750,21 +750,21 @@ Public Class MathShapesPanel
                     ' Right and bottom edges get a two-pixel dark line and left and top a single
                     ' light line, matching the light top-left and dark bottom-right rim of the
                     ' tile background.
-                    If nNeedToRemeberSide And REMEBER_RIGHT_SIDE Then
+                    If nNeedToRememberSide And REMEMBER_RIGHT_SIDE Then
                         gr.DrawLine(m_Pen_OrangeOvalBorder, nShiftX + nRealSize - 1, nShiftY, nShiftX + nRealSize - 1, nShiftY + nRealSize - 1)
                         gr.DrawLine(m_Pen_VioletSquareBorder, nShiftX + nRealSize, nShiftY + 1, nShiftX + nRealSize, nShiftY + nRealSize)
                     End If
 
-                    If nNeedToRemeberSide And REMEBER_BOTTOM_SIDE Then
+                    If nNeedToRememberSide And REMEMBER_BOTTOM_SIDE Then
                         gr.DrawLine(m_Pen_OrangeOvalBorder, nShiftX, nShiftY + nRealSize - 1, nShiftX + nRealSize - 1, nShiftY + nRealSize - 1)
                         gr.DrawLine(m_Pen_VioletSquareBorder, nShiftX + 1, nShiftY + nRealSize, nShiftX + nRealSize, nShiftY + nRealSize)
                     End If
 
-                    If nNeedToRemeberSide And REMEBER_LEFT_SIDE Then
+                    If nNeedToRememberSide And REMEMBER_LEFT_SIDE Then
                         gr.DrawLine(m_Pen_YellowTriangleBorder, nShiftX, nShiftY, nShiftX, nShiftY + nRealSize - 1)
                     End If
 
-                    If nNeedToRemeberSide And REMEBER_TOP_SIDE Then
+                    If nNeedToRememberSide And REMEMBER_TOP_SIDE Then
                         gr.DrawLine(m_Pen_YellowTriangleBorder, nShiftX, nShiftY, nShiftX + nRealSize - 1, nShiftY)
                     End If
                 ' Each triangle has its right angle at the tile centre and its long side facing
@@ -780,12 +780,12 @@ Public Class MathShapesPanel
                             gr.FillPolygon(m_Brush_YellowSquareFill, pts)
                             gr.DrawPolygon(m_Pen_YellowSquareBorder, pts)
 
-                            If nNeedToRemeberSide And REMEBER_RIGHT_SIDE Then
+                            If nNeedToRememberSide And REMEMBER_RIGHT_SIDE Then
                                 gr.DrawLine(m_Pen_OrangeOvalBorder, nShiftX + nRealSize - 1, nShiftY, nShiftX + nRealSize - 1, nShiftY + nRealSize - 1)
                                 gr.DrawLine(m_Pen_VioletSquareBorder, nShiftX + nRealSize, nShiftY + 1, nShiftX + nRealSize, nShiftY + nRealSize)
                             End If
 
-                            If nNeedToRemeberSide And REMEBER_BOTTOM_SIDE Then
+                            If nNeedToRememberSide And REMEMBER_BOTTOM_SIDE Then
                                 gr.DrawLine(m_Pen_OrangeOvalBorder, nShiftX, nShiftY + nRealSize - 1, nShiftX + nRealSize - 1, nShiftY + nRealSize - 1)
                                 gr.DrawLine(m_Pen_VioletSquareBorder, nShiftX + 1, nShiftY + nRealSize, nShiftX + nRealSize, nShiftY + nRealSize)
                             End If
@@ -800,7 +800,7 @@ Public Class MathShapesPanel
                             gr.FillPolygon(m_Brush_YellowSquareFill, pts)
                             gr.DrawPolygon(m_Pen_YellowSquareBorder, pts)
 
-                            If nNeedToRemeberSide And REMEBER_BOTTOM_SIDE Then
+                            If nNeedToRememberSide And REMEMBER_BOTTOM_SIDE Then
                                 gr.DrawLine(m_Pen_OrangeOvalBorder, nShiftX, nShiftY + nRealSize - 1, nShiftX + nRealSize - 1, nShiftY + nRealSize - 1)
                                 gr.DrawLine(m_Pen_VioletSquareBorder, nShiftX + 1, nShiftY + nRealSize, nShiftX + nRealSize, nShiftY + nRealSize)
                             End If
@@ -808,7 +808,7 @@ Public Class MathShapesPanel
                             gr.DrawLine(m_Pen_OrangeOvalBorder, nShiftX, nShiftY, nShiftX + nRealSize - 1, nShiftY + nRealSize - 1)
                             gr.DrawLine(m_Pen_VioletTriangleBorder, nShiftX, nShiftY - 1, nShiftX + nRealSize, nShiftY + nRealSize - 1)
 
-                            If nNeedToRemeberSide And REMEBER_LEFT_SIDE Then
+                            If nNeedToRememberSide And REMEMBER_LEFT_SIDE Then
                                 gr.DrawLine(m_Pen_YellowTriangleBorder, nShiftX, nShiftY, nShiftX, nShiftY + nRealSize - 1)
                             End If
                         Case Is = 2
@@ -819,12 +819,12 @@ Public Class MathShapesPanel
                             gr.FillPolygon(m_Brush_YellowSquareFill, pts)
                             gr.DrawPolygon(m_Pen_YellowSquareBorder, pts)
 
-                            If nNeedToRemeberSide And REMEBER_RIGHT_SIDE Then
+                            If nNeedToRememberSide And REMEMBER_RIGHT_SIDE Then
                                 gr.DrawLine(m_Pen_OrangeOvalBorder, nShiftX + nRealSize - 1, nShiftY, nShiftX + nRealSize - 1, nShiftY + nRealSize - 1)
                                 gr.DrawLine(m_Pen_VioletSquareBorder, nShiftX + nRealSize, nShiftY + 1, nShiftX + nRealSize, nShiftY + nRealSize)
                             End If
 
-                            If nNeedToRemeberSide And REMEBER_TOP_SIDE Then
+                            If nNeedToRememberSide And REMEMBER_TOP_SIDE Then
                                 gr.DrawLine(m_Pen_YellowTriangleBorder, nShiftX, nShiftY, nShiftX + nRealSize - 1, nShiftY)
                             End If
 
@@ -842,11 +842,11 @@ Public Class MathShapesPanel
                             gr.DrawLine(m_Pen_VioletSquareBorder, nShiftX + nRealSize - 1, nShiftY + 1, nShiftX + 1, nShiftY + nRealSize - 1)
                             gr.DrawLine(m_Pen_VioletSquareBorder, nShiftX + nRealSize, nShiftY + 1, nShiftX + 1, nShiftY + nRealSize)
 
-                            If nNeedToRemeberSide And REMEBER_LEFT_SIDE Then
+                            If nNeedToRememberSide And REMEMBER_LEFT_SIDE Then
                                 gr.DrawLine(m_Pen_YellowTriangleBorder, nShiftX, nShiftY, nShiftX, nShiftY + nRealSize - 1)
                             End If
 
-                            If nNeedToRemeberSide And REMEBER_TOP_SIDE Then
+                            If nNeedToRememberSide And REMEMBER_TOP_SIDE Then
                                 gr.DrawLine(m_Pen_YellowTriangleBorder, nShiftX, nShiftY, nShiftX + nRealSize - 1, nShiftY)
                             End If
                     End Select
@@ -869,12 +869,12 @@ Public Class MathShapesPanel
                                 gr.FillRectangle(m_Brush_YellowTriangleFill, nShiftX + nRealSize - 1 - nX, nShiftY + nRealSize - 1 - arH(nX), 1, 1)
                             Next
 
-                            If nNeedToRemeberSide And REMEBER_RIGHT_SIDE Then
+                            If nNeedToRememberSide And REMEMBER_RIGHT_SIDE Then
                                 gr.DrawLine(m_Pen_OrangeOvalBorder, nShiftX + nRealSize - 1, nShiftY, nShiftX + nRealSize - 1, nShiftY + nRealSize - 1)
                                 gr.DrawLine(m_Pen_VioletSquareBorder, nShiftX + nRealSize, nShiftY + 1, nShiftX + nRealSize, nShiftY + nRealSize)
                             End If
 
-                            If nNeedToRemeberSide And REMEBER_BOTTOM_SIDE Then
+                            If nNeedToRememberSide And REMEMBER_BOTTOM_SIDE Then
                                 gr.DrawLine(m_Pen_OrangeOvalBorder, nShiftX, nShiftY + nRealSize - 1, nShiftX + nRealSize - 1, nShiftY + nRealSize - 1)
                                 gr.DrawLine(m_Pen_VioletSquareBorder, nShiftX + 1, nShiftY + nRealSize, nShiftX + nRealSize, nShiftY + nRealSize)
                             End If
@@ -915,12 +915,12 @@ Public Class MathShapesPanel
                                 End If
                             Next
 
-                            If nNeedToRemeberSide And REMEBER_BOTTOM_SIDE Then
+                            If nNeedToRememberSide And REMEMBER_BOTTOM_SIDE Then
                                 gr.DrawLine(m_Pen_OrangeOvalBorder, nShiftX, nShiftY + nRealSize - 1, nShiftX + nRealSize - 1, nShiftY + nRealSize - 1)
                                 gr.DrawLine(m_Pen_VioletSquareBorder, nShiftX + 1, nShiftY + nRealSize, nShiftX + nRealSize, nShiftY + nRealSize)
                             End If
 
-                            If nNeedToRemeberSide And REMEBER_LEFT_SIDE Then
+                            If nNeedToRememberSide And REMEMBER_LEFT_SIDE Then
                                 gr.DrawLine(m_Pen_YellowTriangleBorder, nShiftX, nShiftY, nShiftX, nShiftY + nRealSize - 1)
                             End If
                         Case Is = 2
@@ -958,12 +958,12 @@ Public Class MathShapesPanel
                                 End If
                             Next
 
-                            If nNeedToRemeberSide And REMEBER_RIGHT_SIDE Then
+                            If nNeedToRememberSide And REMEMBER_RIGHT_SIDE Then
                                 gr.DrawLine(m_Pen_OrangeOvalBorder, nShiftX + nRealSize - 1, nShiftY, nShiftX + nRealSize - 1, nShiftY + nRealSize - 1)
                                 gr.DrawLine(m_Pen_VioletSquareBorder, nShiftX + nRealSize, nShiftY + 1, nShiftX + nRealSize, nShiftY + nRealSize)
                             End If
 
-                            If nNeedToRemeberSide And REMEBER_TOP_SIDE Then
+                            If nNeedToRememberSide And REMEMBER_TOP_SIDE Then
                                 gr.DrawLine(m_Pen_YellowTriangleBorder, nShiftX, nShiftY, nShiftX + nRealSize - 1, nShiftY)
                             End If
                         Case Is = 3
@@ -981,11 +981,11 @@ Public Class MathShapesPanel
                                 gr.FillRectangle(m_Brush_OrangeOvalFill, nShiftX + nX, nShiftY + arH(nX), 1, 1)
                             Next
 
-                            If nNeedToRemeberSide And REMEBER_LEFT_SIDE Then
+                            If nNeedToRememberSide And REMEMBER_LEFT_SIDE Then
                                 gr.DrawLine(m_Pen_YellowTriangleBorder, nShiftX, nShiftY, nShiftX, nShiftY + nRealSize - 1)
                             End If
 
-                            If nNeedToRemeberSide And REMEBER_TOP_SIDE Then
+                            If nNeedToRememberSide And REMEMBER_TOP_SIDE Then
                                 gr.DrawLine(m_Pen_YellowTriangleBorder, nShiftX, nShiftY, nShiftX + nRealSize - 1, nShiftY)
                             End If
                     End Select
@@ -995,7 +995,7 @@ Public Class MathShapesPanel
     End Sub
 
     ''' <summary>
-    ''' Returns the sides of quadrant nCorner that a piece of type nShape touches, as REMEBER_
+    ''' Returns the sides of quadrant nCorner that a piece of type nShape touches, as REMEMBER_
     ''' flags. A square touches all four (15 = 1+2+4+8). Triangles and ovals touch only the two
     ''' sides meeting at the tile centre: 10 is right and bottom for quadrant 0, 9 is left and
     ''' bottom for 1, 6 is right and top for 2, and 5 is left and top for 3. Empty touches none.

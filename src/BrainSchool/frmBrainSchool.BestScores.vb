@@ -7,7 +7,7 @@ Namespace BrainSchool
 Partial Public Class frmBrainSchool
     Inherits System.Windows.Forms.Form
 
-#Region " Code Modified "
+#Region " Best scores "
 
     ''' <summary>
     ''' Compares the round just finished with the stored best for the current game and mode, and

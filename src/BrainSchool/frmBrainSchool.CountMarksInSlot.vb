@@ -4,9 +4,9 @@ Namespace BrainSchool
 Partial Public Class frmBrainSchool
     Inherits System.Windows.Forms.Form
 
-#Region " Méthodes "
+#Region " Methods "
 
-#Region " Méthodes de mise à jour "
+#Region " Update methods "
 
     ''' <summary>
     ''' The index comes in as Object and is converted with CInt on every line, so a Nothing argument

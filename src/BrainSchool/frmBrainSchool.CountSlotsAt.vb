@@ -2,7 +2,7 @@ Namespace BrainSchool
 Partial Public Class frmBrainSchool
     Inherits System.Windows.Forms.Form
 
-#Region "Частные методы "
+#Region "Private methods "
 
     ''' <summary>
     ''' Counts how many of the twenty slots in the row chosen by ABC hold the decoded code at

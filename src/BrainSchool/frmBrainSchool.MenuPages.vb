@@ -28,7 +28,7 @@ Partial Public Class frmBrainSchool
     Private _shadowBrush As SolidBrush
 #End Region
 
-#Region "Painting Mechanism (Creation Mechanism)"
+#Region "Menu pages"
     ''' <summary>
     ''' Draws the first menu page: a close image at the top right, then five game rows, each with a
     ''' gauge, an icon and a title. Rows are laid out top-down from CapY, with tHeight between them.

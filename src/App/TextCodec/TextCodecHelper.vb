@@ -19,7 +19,7 @@ Namespace App.TextCodec
 
         Private Shared isEnabled As Boolean
 
-#Region "Funciones saluditas"
+#Region "Helper functions"
         Friend Shared Sub SetEnabled(ByVal enabled As Boolean)
         End Sub
 
