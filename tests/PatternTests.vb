@@ -7,7 +7,7 @@ Public Class PatternTests
     Private Shared ReadOnly Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 
     Private Shared Function Pattern(ByVal game As frmNumberPatterns, ByVal pos As Integer, ByVal part As String) As String
-        Dim entry As Object = CType(GetType(frmNumberPatterns).GetField("MyPattern", Flags).GetValue(game), Array).GetValue(pos)
+        Dim entry As Object = CType(GetType(frmNumberPatterns).GetField("roundPatterns", Flags).GetValue(game), Array).GetValue(pos)
         Return CStr(entry.GetType().GetField(part).GetValue(entry))
     End Function
 
@@ -92,7 +92,7 @@ Public Class PatternTests
     <Fact>
     Public Sub EachLevelMakesPatternsTheKeypadCanAnswer()
         Using game As New frmNumberPatterns()
-            Dim generate As Reflection.MethodInfo = GetType(frmNumberPatterns).GetMethod("GenerateNumberPattern2", Flags)
+            Dim generate As Reflection.MethodInfo = GetType(frmNumberPatterns).GetMethod("GenerateNumberPattern", Flags)
             For level As Integer = 1 To 5
                 AppState.RoundState.Level = level
                 For draw As Integer = 1 To 500

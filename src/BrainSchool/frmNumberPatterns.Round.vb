@@ -21,12 +21,12 @@ End Class
 Partial Public Class frmNumberPatterns
 
     ''' <summary>
-    ''' The texts a pattern is written with: lang2 is the separator after each term.
+    ''' The texts a pattern is written with: termSeparators(separatorIndex) follows each term.
     ''' </summary>
-    Private ReadOnly ez() As String = {", "}
-    Private Const lang2 As Integer = 0
+    Private ReadOnly termSeparators() As String = {", "}
+    Private Const separatorIndex As Integer = 0
 
-    Private MyPattern(PatternCount - 1) As TextPair
+    Private roundPatterns(PatternCount - 1) As TextPair
 
     Public Sub New()
         Text = "Number Patterns"
@@ -38,7 +38,7 @@ Partial Public Class frmNumberPatterns
     Protected Overrides Sub MakeRound()
         Randomize()
         For pos As Integer = 0 To PatternCount - 1
-            GenerateNumberPattern2(pos)
+            GenerateNumberPattern(pos)
         Next
     End Sub
 
@@ -50,11 +50,11 @@ Partial Public Class frmNumberPatterns
     End Function
 
     Protected Overrides Function Question(ByVal pos As Integer) As String
-        Return MyPattern(pos).patternquestion
+        Return roundPatterns(pos).patternquestion
     End Function
 
     Protected Overrides Function Answer(ByVal pos As Integer) As String
-        Return MyPattern(pos).patternanswer
+        Return roundPatterns(pos).patternanswer
     End Function
 
 End Class

@@ -143,36 +143,36 @@ Partial Public Class BoardControl
     ''' patterns exist, so a board with columns * rows above 255 never finishes.
     ''' </summary>
     Public Sub GenerateRandomBoard(ByVal columns As Integer, ByVal rows As Integer)
-        Dim dfd As Integer(,,) = New Integer(columns - 1, rows - 1, 3) {}
+        Dim randomCells As Integer(,,) = New Integer(columns - 1, rows - 1, 3) {}
 
-        Dim pakesh_list As New ArrayList()
+        Dim usedPatterns As New ArrayList()
 
         For y As Integer = 0 To columns - 1
             For k As Integer = 0 To rows - 1
-                Dim get_pake(3) As Integer
+                Dim quadrantFills(3) As Integer
 ' The label sits after the Dim, so a retry overwrites the same array.
 RerandomizeGunPosition:
-                Dim g0_str As String = ""
+                Dim patternKey As String = ""
                 For i As Integer = 0 To 3
                     If RandomGen.Next() Mod 2 = 0 Then
-                        get_pake(i) = 0
+                        quadrantFills(i) = 0
                     Else
-                        get_pake(i) = RandomGen.Next(1, 4)
+                        quadrantFills(i) = RandomGen.Next(1, 4)
                     End If
-                    g0_str = g0_str & get_pake(i)
+                    patternKey = patternKey & quadrantFills(i)
                 Next
-                If g0_str = "0000" Then GoTo RerandomizeGunPosition
-                If pakesh_list.IndexOf(g0_str) >= 0 Then GoTo RerandomizeGunPosition
+                If patternKey = "0000" Then GoTo RerandomizeGunPosition
+                If usedPatterns.IndexOf(patternKey) >= 0 Then GoTo RerandomizeGunPosition
 
-                pakesh_list.Add(g0_str)
+                usedPatterns.Add(patternKey)
 
                 For j As Integer = 0 To 3
-                    dfd(y, k, j) = get_pake(j)
+                    randomCells(y, k, j) = quadrantFills(j)
                 Next
             Next
         Next
 
-        Call LoadBoard(dfd)
+        Call LoadBoard(randomCells)
 
     End Sub
 
@@ -191,9 +191,9 @@ RerandomizeGunPosition:
     End Sub
 
     Public Function HasSeenState(ByVal sa As BoardState) As Boolean
-        Dim g0_tile As String = StateKey(sa)
+        Dim candidateKey As String = StateKey(sa)
         For Each occupied As String In SeenStates
-            If occupied = g0_tile Then Return True
+            If occupied = candidateKey Then Return True
         Next
         Return False
     End Function
@@ -205,53 +205,53 @@ RerandomizeGunPosition:
     ''' must stay within 1 to 4, the bounds of Cells and SeparatorFlags.
     ''' </summary>
     Public Function CreateRandomState(ByVal lvl As Integer) As BoardState
-        Dim _d As New BoardState()
-        _d.MoveCount = lvl
+        Dim newState As New BoardState()
+        newState.MoveCount = lvl
 
         ' The chosen cell needs at least one non-zero entry. With an all-zero pattern the plus
         ' branch below can retry forever. GenerateRandomBoard never produces such a cell.
         Dim c1 As Integer = RandomGen.Next(0, ColumnCount)
         Dim c2 As Integer = RandomGen.Next(0, RowCount)
 
-        _d.TargetColumn = c1
-        _d.TargetRow = c2
+        newState.TargetColumn = c1
+        newState.TargetRow = c2
 
-        Dim Me_tile As Integer() = New Integer(3) {}
+        Dim targetTile As Integer() = New Integer(3) {}
         For i As Integer = 0 To 3
-            Me_tile(i) = BoardCells(c1, c2, i)
+            targetTile(i) = BoardCells(c1, c2, i)
         Next
         For level As Integer = lvl - 1 To 1 Step -1
-            Dim Me_num As Integer = 0
+            Dim filledCount As Integer = 0
             For j As Integer = 0 To 3
-                If Me_tile(j) <> 0 Then
-                    Me_num = Me_num + 1
+                If targetTile(j) <> 0 Then
+                    filledCount = filledCount + 1
                 End If
             Next
-            Dim Me_dw As Boolean
+            Dim splitLevel As Boolean
             ' A single tile cannot be split into a smaller non-empty part, so it must grow. Four
             ' tiles leave no empty slot to grow into, so they must shrink.
-            If Me_num = 1 Then
-                Me_dw = False
-            ElseIf Me_num = 4 Then
-                Me_dw = True
+            If filledCount = 1 Then
+                splitLevel = False
+            ElseIf filledCount = 4 Then
+                splitLevel = True
             Else
-                Me_dw = Not (RandomGen.Next() Mod 2 = 0)
+                splitLevel = Not (RandomGen.Next() Mod 2 = 0)
             End If
-            _d.SeparatorFlags(level) = Me_dw
-            If Me_dw Then
+            newState.SeparatorFlags(level) = splitLevel
+            If splitLevel Then
                 'derive lower level
-                Dim Me_remains As Integer
+                Dim keptCount As Integer
                 Do
-                    Me_remains = 0
+                    keptCount = 0
                     For j As Integer = 0 To 3
-                        If Me_tile(j) = 0 Then
-                            _d.Cells(level, j) = 0
+                        If targetTile(j) = 0 Then
+                            newState.Cells(level, j) = 0
                         Else
                             If RandomGen.Next() Mod 2 = 0 Then
-                                _d.Cells(level, j) = Me_tile(j)
-                                Me_remains = Me_remains + 1
+                                newState.Cells(level, j) = targetTile(j)
+                                keptCount = keptCount + 1
                             Else
-                                _d.Cells(level, j) = 0
+                                newState.Cells(level, j) = 0
                             End If
                         End If
                     Next
@@ -259,14 +259,14 @@ RerandomizeGunPosition:
                     ' The split-off part must be non-empty and smaller than the whole, so the
                     ' running pattern never becomes empty. Example: from 1020 only 1000 or 0020 is
                     ' accepted.
-                    If Me_remains = 0 Or Me_remains = Me_num Then Continue Do
+                    If keptCount = 0 Or keptCount = filledCount Then Continue Do
 
                     ' Redraw if this level repeats the one generated just before it (level + 1).
                     ' The first pass (lvl - 1) has nothing to compare with.
                     If level <> lvl - 1 Then
                         Dim sameaslast As Boolean = True
                         For j As Integer = 0 To 3
-                            If _d.Cells(level, j) <> _d.Cells(level + 1, j) Then
+                            If newState.Cells(level, j) <> newState.Cells(level + 1, j) Then
                                 sameaslast = False
                                 Exit For
                             End If
@@ -280,34 +280,34 @@ RerandomizeGunPosition:
                 ' Take the split-off tiles out of the running pattern; what stays is the earlier
                 ' pattern in the chain.
                 For j As Integer = 0 To 3
-                    If _d.Cells(level, j) <> 0 Then Me_tile(j) = 0
+                    If newState.Cells(level, j) <> 0 Then targetTile(j) = 0
                 Next
             Else
                 'raise higher level
-                Dim Me_appear As Integer
+                Dim addedCount As Integer
                 Do
-                    Me_appear = 0
+                    addedCount = 0
                     For j As Integer = 0 To 3
-                        If Me_tile(j) <> 0 Then
-                            _d.Cells(level, j) = 0
+                        If targetTile(j) <> 0 Then
+                            newState.Cells(level, j) = 0
                         Else
                             If RandomGen.Next() Mod 2 = 0 Then
-                                _d.Cells(level, j) = RandomGen.Next(1, 4)
-                                Me_appear = Me_appear + 1
+                                newState.Cells(level, j) = RandomGen.Next(1, 4)
+                                addedCount = addedCount + 1
                             Else
-                                _d.Cells(level, j) = 0
+                                newState.Cells(level, j) = 0
                             End If
                         End If
                     Next
 
                     ' At least one new tile must appear in a free slot. New values are 1 to 3
                     ' because the upper bound of Next is exclusive.
-                    If Me_appear = 0 Then Continue Do
+                    If addedCount = 0 Then Continue Do
 
                     If level <> lvl - 1 Then
                         Dim sameaslast As Boolean = True
                         For j As Integer = 0 To 3
-                            If _d.Cells(level, j) <> _d.Cells(level + 1, j) Then
+                            If newState.Cells(level, j) <> newState.Cells(level + 1, j) Then
                                 sameaslast = False
                                 Exit For
                             End If
@@ -319,17 +319,17 @@ RerandomizeGunPosition:
                 Loop
 
                 For j As Integer = 0 To 3
-                    If _d.Cells(level, j) <> 0 Then Me_tile(j) = _d.Cells(level, j)
+                    If newState.Cells(level, j) <> 0 Then targetTile(j) = newState.Cells(level, j)
                 Next
             End If
         Next
 
         ' The pattern left after all levels is the chain's starting cell.
         For i As Integer = 0 To 3
-            _d.Cells(0, i) = Me_tile(i)
+            newState.Cells(0, i) = targetTile(i)
         Next
 
-        Return _d
+        Return newState
     End Function
 
     ''' <summary>
