@@ -506,7 +506,7 @@ Partial Public Class frmSuDoku
         Loop Until a > 81
     End Sub
 
-    Private Sub GroupWmid()
+    Private Sub PickDrawnPuzzle()
         ' InterpretProblem reads puzzleIndex, so the timer value taken here is the index it will
         ' load.
         puzzleIndex = drawnPuzzle

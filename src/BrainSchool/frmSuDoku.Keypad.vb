@@ -238,7 +238,7 @@ Partial Public Class frmSuDoku
     ''' gives 0.
     ''' </summary>
     Private Function GetField3x3(ByVal mnRowS As Integer, ByVal mnColS As Integer) As Integer
-        Dim mn0 As Integer
+        Dim pressedKey As Integer
         'Relationship between actual keypad and the result:
         '     1  4  7
         '     2  5  8
@@ -247,32 +247,32 @@ Partial Public Class frmSuDoku
             Case 1, 2, 3
                 Select Case mnRowS
                     Case 1, 2, 3
-                        mn0 = 1
+                        pressedKey = 1
                     Case 4, 5, 6
-                        mn0 = 2
+                        pressedKey = 2
                     Case 7, 8, 9
-                        mn0 = 3
+                        pressedKey = 3
                 End Select
             Case 4, 5, 6
                 Select Case mnRowS
                     Case 1, 2, 3
-                        mn0 = 4
+                        pressedKey = 4
                     Case 4, 5, 6
-                        mn0 = 5
+                        pressedKey = 5
                     Case 7, 8, 9
-                        mn0 = 6
+                        pressedKey = 6
                 End Select
             Case 7, 8, 9
                 Select Case mnRowS
                     Case 1, 2, 3
-                        mn0 = 7
+                        pressedKey = 7
                     Case 4, 5, 6
-                        mn0 = 8
+                        pressedKey = 8
                     Case 7, 8, 9
-                        mn0 = 9
+                        pressedKey = 9
                 End Select
         End Select
-        Return mn0
+        Return pressedKey
     End Function
 
 

@@ -374,7 +374,7 @@ Partial Public Class frmSuDoku
     ''' Generates: the full grid of the chosen puzzle goes onto the board.
     ''' </summary>
     Private Sub GeneratePuzzle()
-        GroupWmid()
+        PickDrawnPuzzle()
         For a As Integer = 0 To 80
             cellValues(a Mod 9 + 1, a \ 9 + 1) = CInt(Mid(fullGridText, a + 1, 1))
         Next
@@ -404,8 +404,8 @@ Partial Public Class frmSuDoku
                 If solutionGrid(r, c) = swapDigitA Then solutionGrid(r, c) = CByte(swapDigitB) Else If solutionGrid(r, c) = swapDigitB Then solutionGrid(r, c) = CByte(swapDigitA)
             Next
         Next
-        If drawnTransform = 2 Or drawnTransform = 4 Then SqAC2(True)
-        If drawnTransform = 3 Or drawnTransform = 4 Then SqAC3(True)
+        If drawnTransform = 2 Or drawnTransform = 4 Then MirrorRows(True)
+        If drawnTransform = 3 Or drawnTransform = 4 Then MirrorColumns(True)
     End Sub
 
     ''' <summary>

@@ -227,28 +227,28 @@ Partial Public Class frmSuDoku
     ''' Mirrors the board on the second index: column ju trades places with 10 - ju, so 1 and 9 swap
     ''' and 5 stays put. Index 0 is never touched. Calling this twice restores the board.
     ''' </summary>
-    Private Sub SqAC3(ByVal IsC As Boolean)
-        Dim uword4(9, 9) As Integer
+    Private Sub MirrorColumns(ByVal IsC As Boolean)
+        Dim mirroredValues(9, 9) As Integer
 
 
-        Dim uword23(9, 9) As Integer
-        Dim uword22(9, 9) As Integer
-        Dim uword24(9, 9) As Integer
-        Dim u4rd(9, 9, 9) As Byte
+        Dim mirroredGivens(9, 9) As Integer
+        Dim mirroredSolution(9, 9) As Integer
+        Dim mirroredColours(9, 9) As Integer
+        Dim mirroredNotes(9, 9, 9) As Byte
 
 
         ' The board is copied into temporary arrays first. Writing the mirror in place would
         ' overwrite cells before their partners were read.
         For iu As Integer = 1 To 9
             For ju As Integer = 1 To 9
-                uword4(iu, 10 - ju) = Game(iu, ju)
-                uword23(iu, 10 - ju) = DonNum(iu, ju)
-                uword24(iu, 10 - ju) = Marks(iu, ju)
-                uword22(iu, 10 - ju) = JustMark(iu, ju)
+                mirroredValues(iu, 10 - ju) = Game(iu, ju)
+                mirroredGivens(iu, 10 - ju) = DonNum(iu, ju)
+                mirroredColours(iu, 10 - ju) = Marks(iu, ju)
+                mirroredSolution(iu, 10 - ju) = JustMark(iu, ju)
                 ' All nine note slots move with the cell unchanged, because only the cell position
                 ' is mirrored, not the digits.
                 For ik As Integer = 1 To 9
-                    u4rd(iu, 10 - ju, ik) = Note(iu, ju, ik)
+                    mirroredNotes(iu, 10 - ju, ik) = Note(iu, ju, ik)
                 Next
             Next
         Next
@@ -256,38 +256,38 @@ Partial Public Class frmSuDoku
 
         For iu As Integer = 1 To 9
             For ju As Integer = 1 To 9
-                Game(iu, ju) = uword4(iu, ju)
+                Game(iu, ju) = mirroredValues(iu, ju)
                 ' These values came from Byte arrays, so CByte cannot overflow here.
-                DonNum(iu, ju) = CByte(uword23(iu, ju))
-                Marks(iu, ju) = CByte(uword24(iu, ju))
-                JustMark(iu, ju) = CByte(uword22(iu, ju))
+                DonNum(iu, ju) = CByte(mirroredGivens(iu, ju))
+                Marks(iu, ju) = CByte(mirroredColours(iu, ju))
+                JustMark(iu, ju) = CByte(mirroredSolution(iu, ju))
                 For ik As Integer = 1 To 9
-                    Note(iu, ju, ik) = u4rd(iu, ju, ik)
+                    Note(iu, ju, ik) = mirroredNotes(iu, ju, ik)
                 Next
             Next
         Next
     End Sub
 
     ''' <summary>
-    ''' Same as SqAC3 but mirrors the first index: row iu trades places with 10 - iu.
+    ''' Same as MirrorColumns but mirrors the first index: row iu trades places with 10 - iu.
     ''' </summary>
-    Private Sub SqAC2(ByVal IsC As Boolean)
-        Dim uword4(9, 9) As Integer
+    Private Sub MirrorRows(ByVal IsC As Boolean)
+        Dim mirroredValues(9, 9) As Integer
 
 
-        Dim uword23(9, 9) As Integer
-        Dim uword22(9, 9) As Integer
-        Dim uword24(9, 9) As Integer
-        Dim u4rd(9, 9, 9) As Byte
+        Dim mirroredGivens(9, 9) As Integer
+        Dim mirroredSolution(9, 9) As Integer
+        Dim mirroredColours(9, 9) As Integer
+        Dim mirroredNotes(9, 9, 9) As Byte
 
         For iu As Integer = 1 To 9
             For ju As Integer = 1 To 9
-                uword4(10 - iu, ju) = Game(iu, ju)
-                uword23(10 - iu, ju) = DonNum(iu, ju)
-                uword24(10 - iu, ju) = Marks(iu, ju)
-                uword22(10 - iu, ju) = JustMark(iu, ju)
+                mirroredValues(10 - iu, ju) = Game(iu, ju)
+                mirroredGivens(10 - iu, ju) = DonNum(iu, ju)
+                mirroredColours(10 - iu, ju) = Marks(iu, ju)
+                mirroredSolution(10 - iu, ju) = JustMark(iu, ju)
                 For ik As Integer = 1 To 9
-                    u4rd(10 - iu, ju, ik) = Note(iu, ju, ik)
+                    mirroredNotes(10 - iu, ju, ik) = Note(iu, ju, ik)
                 Next
             Next
         Next
@@ -295,12 +295,12 @@ Partial Public Class frmSuDoku
 
         For iu As Integer = 1 To 9
             For ju As Integer = 1 To 9
-                Game(iu, ju) = uword4(iu, ju)
-                DonNum(iu, ju) = CByte(uword23(iu, ju))
-                Marks(iu, ju) = CByte(uword24(iu, ju))
-                JustMark(iu, ju) = CByte(uword22(iu, ju))
+                Game(iu, ju) = mirroredValues(iu, ju)
+                DonNum(iu, ju) = CByte(mirroredGivens(iu, ju))
+                Marks(iu, ju) = CByte(mirroredColours(iu, ju))
+                JustMark(iu, ju) = CByte(mirroredSolution(iu, ju))
                 For ik As Integer = 1 To 9
-                    Note(iu, ju, ik) = u4rd(iu, ju, ik)
+                    Note(iu, ju, ik) = mirroredNotes(iu, ju, ik)
                 Next
             Next
         Next
