@@ -4,7 +4,7 @@ Partial Public Class frmBrainSchool
 
 #Region "Declarations"
     ''' <summary>
-    ''' Row top in the Immersive skin. The other skins use their own literal starting values.
+    ''' Row top in the LargeScreen layout. The other skins use their own literal starting values.
     ''' </summary>
     Private Const CellSize As Integer = 40
     ''' <summary>
@@ -23,7 +23,7 @@ Partial Public Class frmBrainSchool
     Private _textBrush As SolidBrush
     ''' <summary>
     ''' Brush for the title shadow. It is drawn only when IsSelected is set, which happens only in
-    ''' the compact GamerTag skin.
+    ''' the compact SmallScreen layout.
     ''' </summary>
     Private _shadowBrush As SolidBrush
 #End Region
@@ -40,7 +40,7 @@ Partial Public Class frmBrainSchool
         Dim tHeight As Integer
         Dim tWidth As Integer
 
-        ' Immersive is tested before GamerTag, so it wins when both are set. Immersive rows start
+        ' LargeScreen is tested before SmallScreen, so it wins when both are set. Its rows start
         ' at CellSize (40) and step 106, so row tops are 40, 146, 252, 358 and 464.
         If Imaging.AppState.ScreenLayout.LargeScreen Then
             CapY = CellSize
@@ -49,7 +49,7 @@ Partial Public Class frmBrainSchool
             menuFont = Imaging.AppState.BoldText10Font
             IsSelected = False
         ElseIf Imaging.AppState.ScreenLayout.SmallScreen Then
-            ' The LikeXP layout is half the Immersive one (start 20, step 53, text at x 22), with
+            ' The SmallScreenDetailed layout is half the LargeScreen one (start 20, step 53, text at x 22), with
             ' the same 10 pt font and no shadow.
             If Imaging.AppState.ScreenLayout.SmallScreenDetailed Then
                 CapY = 20
@@ -87,7 +87,7 @@ Partial Public Class frmBrainSchool
         ' shadow.
         If IsSelected Then _graphics.DrawString(StringDecoder.TextCodec.Decode("TQBhAGcAaQBjACAASABhAHQAcwA="), menuFont, _shadowBrush, tWidth + 1, CapY - _scrollOffset + 1)
         ' The title's y subtracts _scrollOffset here, while the gauge and icon get CapY as it is.
-        ' For example, an Immersive third row (CapY 252) with _scrollOffset 100 puts the text at y
+        ' For example, a LargeScreen third row (CapY 252) with _scrollOffset 100 puts the text at y
         ' 152.
         _graphics.DrawString(StringDecoder.TextCodec.Decode("TQBhAGcAaQBjACAASABhAHQAcwA="), menuFont, _textBrush, tWidth, CapY - _scrollOffset)
         ' Each row's position depends on every row above it, so inserting or removing a row moves

@@ -35,7 +35,7 @@ Partial Public Class frmBrainSchool
                     ' ignored. For example, flags 1 to 5 of True, True, False, True, False give 4.
                     If Global.Imaging.AppState.PupilRecords(Global.Imaging.AppState.CurrentPupil).Exercise01Completed(index) Then level = index
                 Next index
-            ' Same steps as the first case, using the Activity02 arrays. Every case below follows
+            ' Same steps as the first case, using the Exercise02 arrays. Every case below follows
             ' this pattern with its own numbered pair of arrays. An edit to the availability order
             ' or the loop bounds has to be made in all twenty cases to keep results consistent.
             Case StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA==")

@@ -93,10 +93,10 @@ Partial Public Class frmBrainSchool
             count4 = CountMatchesAtIndex1(AppState.CurrentPupil)
             count5 = CountMatchesInSlot1(AppState.CurrentPupil)
             count6 = CountMatchesAtIndex12(AppState.CurrentPupil)
-            ' The six counts line up with Weight1 to Weight6 and with Icon1 to Icon6 by position,
+            ' The six counts line up with the six PointValues and with Icon1 to Icon6 by position,
             ' so reordering any one of these breaks the pairing. For example, a count1 of 3 with
-            ' Weight1 of 10 and a count2 of 1 with Weight2 of 5 (all other counts zero) gives a
-            ' level score of 35.
+            ' BeginnerTime of 10 and a count2 of 1 with IntermediateTime of 5 (all other counts
+            ' zero) gives a level score of 35.
             levelScore = count1 * AppState.PointValues.BeginnerTime + count2 * AppState.PointValues.IntermediateTime + count3 * _
                          AppState.PointValues.AdvancedTime + count4 * AppState.PointValues.ExpertTime + count5 * AppState.PointValues.MasterTime + count6 * _
                          AppState.PointValues.GrandMasterTime

@@ -5,8 +5,8 @@ Partial Public Class frmBrainSchool
     ''' <summary>
     ''' Records the finished level of the current activity in the entry PupilRecords(CurrentPupil). It
     ''' marks that level completed, unlocks the next level for levels 1 to 4, sets the two result
-    ''' flags in RoundState, and then refreshes the menu. Each activity reads its own
-    ''' ActivityNLevel, so the level for the activity being played must be set before this runs.
+    ''' flags in RoundState, and then refreshes the menu. Every activity reads RoundState.Level, so
+    ''' the level being played must be set before this runs.
     ''' Running it twice for the same level does no harm: completed and unlocked entries only ever
     ''' go from False to True, and the second run leaves NewlyCompleted False.
     ''' </summary>
@@ -43,7 +43,7 @@ Partial Public Class frmBrainSchool
 
                         ' Unlocking runs even when the level was completed earlier, so replaying a
                         ' level sets the next unlock again. Example: finishing level 2 sets
-                        ' Activity1Unlocked(3), and finishing level 4 sets Activity1Unlocked(5),
+                        ' Exercise03Unlocked(3), and finishing level 4 sets Exercise03Unlocked(5),
                         ' so Unlocked needs indexes 2 to 5.
                         Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise03Unlocked(Imaging.AppState.RoundState.Level + 1) = True
                     ' Level 5 is the last level. Nothing past it is unlocked, so no index 6 is
@@ -72,7 +72,7 @@ Partial Public Class frmBrainSchool
                             Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise05Completed(Imaging.AppState.RoundState.Level) = True
                         End If
 
-                        ' Example: finishing level 1 sets Activity2Unlocked(2).
+                        ' Example: finishing level 1 sets Exercise05Unlocked(2).
                         Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise05Unlocked(Imaging.AppState.RoundState.Level + 1) = True
                     Case 5
                         If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise05Completed(5) Then
@@ -91,7 +91,7 @@ Partial Public Class frmBrainSchool
                             Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise02Completed(Imaging.AppState.RoundState.Level) = True
                         End If
 
-                        ' Example: finishing level 3 sets Activity3Unlocked(4).
+                        ' Example: finishing level 3 sets Exercise02Unlocked(4).
                         Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise02Unlocked(Imaging.AppState.RoundState.Level + 1) = True
                     Case 5
                         If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise02Completed(5) Then
@@ -110,7 +110,7 @@ Partial Public Class frmBrainSchool
                             Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise04Completed(Imaging.AppState.RoundState.Level) = True
                         End If
 
-                        ' Example: finishing level 4 sets Activity4Unlocked(5), the highest index
+                        ' Example: finishing level 4 sets Exercise04Unlocked(5), the highest index
                         ' unlocked.
                         Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise04Unlocked(Imaging.AppState.RoundState.Level + 1) = True
                     Case 5
@@ -130,7 +130,7 @@ Partial Public Class frmBrainSchool
                             Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise01Completed(Imaging.AppState.RoundState.Level) = True
                         End If
 
-                        ' Runs on replays too, so Activity5Unlocked(Level + 1) is True after any
+                        ' Runs on replays too, so Exercise01Unlocked(Level + 1) is True after any
                         ' finish of levels 1 to 4.
                         Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise01Unlocked(Imaging.AppState.RoundState.Level + 1) = True
                     Case 5
@@ -150,7 +150,7 @@ Partial Public Class frmBrainSchool
                             Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise09Completed(Imaging.AppState.RoundState.Level) = True
                         End If
 
-                        ' Example: finishing level 2 sets Activity6Unlocked(3).
+                        ' Example: finishing level 2 sets Exercise09Unlocked(3).
                         Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise09Unlocked(Imaging.AppState.RoundState.Level + 1) = True
                     Case 5
                         If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise09Completed(5) Then
@@ -169,7 +169,7 @@ Partial Public Class frmBrainSchool
                             Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise06Completed(Imaging.AppState.RoundState.Level) = True
                         End If
 
-                        ' Example: finishing level 1 sets Activity7Unlocked(2).
+                        ' Example: finishing level 1 sets Exercise06Unlocked(2).
                         Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise06Unlocked(Imaging.AppState.RoundState.Level + 1) = True
                     Case 5
                         If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise06Completed(5) Then
@@ -188,7 +188,7 @@ Partial Public Class frmBrainSchool
                             Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise07Completed(Imaging.AppState.RoundState.Level) = True
                         End If
 
-                        ' Example: finishing level 3 sets Activity8Unlocked(4).
+                        ' Example: finishing level 3 sets Exercise07Unlocked(4).
                         Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise07Unlocked(Imaging.AppState.RoundState.Level + 1) = True
                     Case 5
                         If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise07Completed(5) Then
@@ -207,7 +207,7 @@ Partial Public Class frmBrainSchool
                             Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise20Completed(Imaging.AppState.RoundState.Level) = True
                         End If
 
-                        ' Example: finishing level 4 sets Activity9Unlocked(5).
+                        ' Example: finishing level 4 sets Exercise20Unlocked(5).
                         Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise20Unlocked(Imaging.AppState.RoundState.Level + 1) = True
                     Case 5
                         If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise20Completed(5) Then
@@ -226,7 +226,7 @@ Partial Public Class frmBrainSchool
                             Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise15Completed(Imaging.AppState.RoundState.Level) = True
                         End If
 
-                        ' Example: finishing level 2 sets Activity10Unlocked(3).
+                        ' Example: finishing level 2 sets Exercise15Unlocked(3).
                         Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise15Unlocked(Imaging.AppState.RoundState.Level + 1) = True
                     Case 5
                         If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise15Completed(5) Then
@@ -245,7 +245,7 @@ Partial Public Class frmBrainSchool
                             Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise14Completed(Imaging.AppState.RoundState.Level) = True
                         End If
 
-                        ' Example: finishing level 1 sets Activity11Unlocked(2).
+                        ' Example: finishing level 1 sets Exercise14Unlocked(2).
                         Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise14Unlocked(Imaging.AppState.RoundState.Level + 1) = True
                     Case 5
                         If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise14Completed(5) Then
@@ -264,7 +264,7 @@ Partial Public Class frmBrainSchool
                             Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise18Completed(Imaging.AppState.RoundState.Level) = True
                         End If
 
-                        ' Example: finishing level 3 sets Activity12Unlocked(4).
+                        ' Example: finishing level 3 sets Exercise18Unlocked(4).
                         Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise18Unlocked(Imaging.AppState.RoundState.Level + 1) = True
                     Case 5
                         If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise18Completed(5) Then
@@ -283,7 +283,7 @@ Partial Public Class frmBrainSchool
                             Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise19Completed(Imaging.AppState.RoundState.Level) = True
                         End If
 
-                        ' Example: finishing level 4 sets Activity13Unlocked(5).
+                        ' Example: finishing level 4 sets Exercise19Unlocked(5).
                         Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise19Unlocked(Imaging.AppState.RoundState.Level + 1) = True
                     Case 5
                         If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise19Completed(5) Then
@@ -302,7 +302,7 @@ Partial Public Class frmBrainSchool
                             Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise10Completed(Imaging.AppState.RoundState.Level) = True
                         End If
 
-                        ' Example: finishing level 2 sets Activity14Unlocked(3).
+                        ' Example: finishing level 2 sets Exercise10Unlocked(3).
                         Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise10Unlocked(Imaging.AppState.RoundState.Level + 1) = True
                     Case 5
                         If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise10Completed(5) Then
@@ -321,7 +321,7 @@ Partial Public Class frmBrainSchool
                             Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise16Completed(Imaging.AppState.RoundState.Level) = True
                         End If
 
-                        ' Example: finishing level 1 sets Activity15Unlocked(2).
+                        ' Example: finishing level 1 sets Exercise16Unlocked(2).
                         Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise16Unlocked(Imaging.AppState.RoundState.Level + 1) = True
                     Case 5
                         If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise16Completed(5) Then
@@ -340,7 +340,7 @@ Partial Public Class frmBrainSchool
                             Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise08Completed(Imaging.AppState.RoundState.Level) = True
                         End If
 
-                        ' Example: finishing level 3 sets Activity16Unlocked(4).
+                        ' Example: finishing level 3 sets Exercise08Unlocked(4).
                         Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise08Unlocked(Imaging.AppState.RoundState.Level + 1) = True
                     Case 5
                         If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise08Completed(5) Then
@@ -359,7 +359,7 @@ Partial Public Class frmBrainSchool
                             Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise11Completed(Imaging.AppState.RoundState.Level) = True
                         End If
 
-                        ' Example: finishing level 4 sets Activity17Unlocked(5).
+                        ' Example: finishing level 4 sets Exercise11Unlocked(5).
                         Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise11Unlocked(Imaging.AppState.RoundState.Level + 1) = True
                     Case 5
                         If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise11Completed(5) Then
@@ -378,7 +378,7 @@ Partial Public Class frmBrainSchool
                             Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise17Completed(Imaging.AppState.RoundState.Level) = True
                         End If
 
-                        ' Example: finishing level 2 sets Activity18Unlocked(3).
+                        ' Example: finishing level 2 sets Exercise17Unlocked(3).
                         Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise17Unlocked(Imaging.AppState.RoundState.Level + 1) = True
                     Case 5
                         If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise17Completed(5) Then
@@ -397,7 +397,7 @@ Partial Public Class frmBrainSchool
                             Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise13Completed(Imaging.AppState.RoundState.Level) = True
                         End If
 
-                        ' Example: finishing level 1 sets Activity19Unlocked(2).
+                        ' Example: finishing level 1 sets Exercise13Unlocked(2).
                         Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise13Unlocked(Imaging.AppState.RoundState.Level + 1) = True
                     Case 5
                         If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise13Completed(5) Then
@@ -416,7 +416,7 @@ Partial Public Class frmBrainSchool
                             Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise12Completed(Imaging.AppState.RoundState.Level) = True
                         End If
 
-                        ' Example: finishing level 3 sets Activity20Unlocked(4).
+                        ' Example: finishing level 3 sets Exercise12Unlocked(4).
                         Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise12Unlocked(Imaging.AppState.RoundState.Level + 1) = True
                     Case 5
                         If Not Imaging.AppState.PupilRecords(Imaging.AppState.CurrentPupil).Exercise12Completed(5) Then
