@@ -19,7 +19,7 @@ Public Class KakuroTests
     ''' keypad, which stays where it is, and taps it.
     ''' </summary>
     Private Shared Sub Enter(ByVal game As frmKakuro, ByVal col As Integer, ByVal row As Integer, ByVal digit As Integer)
-        MainWindow.Click(game.picSuDokuGrid, (col - 1) * 53 + 26, (row - 1) * 53 + 26)
+        MainWindow.Click(game.picKakuroGrid, (col - 1) * 53 + 26, (row - 1) * 53 + 26)
         Assert.True(game.picNewKeypad.Visible)
         Dim keypad As Point = game.picNewKeypad.Location
         Dim x As Integer = 40 * ((digit - 1) Mod 3) + 20
@@ -86,10 +86,10 @@ Public Class KakuroTests
                 Assert.Equal(down.Sum(), totals(line, 3).Down)
             Next
         Next
-        MainWindow.Click(game.picSuDokuGrid, 2 * 53 + 40, 5 * 53 + 10)
+        MainWindow.Click(game.picKakuroGrid, 2 * 53 + 40, 5 * 53 + 10)
         Assert.StartsWith(Field(Of frmKakuro.Tot(,))(game, "clueTotals")(3, 6).Across & " in 6 cells", game.Text)
         Field(Of ProgramFlags)(game, "gameFlags").GameFinishedKakuroComplete = True
-        Assert.Equal(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), MainWindow.MessageCaption(Sub() MainWindow.Click(game.picSuDokuGrid, 6 * 53 + 26, 6 * 53 + 26)))
+        Assert.Equal(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"), MainWindow.MessageCaption(Sub() MainWindow.Click(game.picKakuroGrid, 6 * 53 + 26, 6 * 53 + 26)))
         game.Close()
         form.Dispose()
     End Sub

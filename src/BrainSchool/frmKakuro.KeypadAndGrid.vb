@@ -46,7 +46,7 @@ Partial Public Class frmKakuro
     Private gameFlags As ProgramFlags
     Private screenShape As Orient
 
-    Friend WithEvents picSuDokuGrid As PictureBox
+    Friend WithEvents picKakuroGrid As PictureBox
     Friend WithEvents picNewKeypad As PictureBox
 
     Private Sub generateEditCellImage()
@@ -346,7 +346,7 @@ Partial Public Class frmKakuro
     ''' <summary>
     ''' Moving the form marks the grid for a full refresh and clears gridClickActive.
     ''' </summary>
-    Private Sub frmSudoku_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmKakuro_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         gameFlags.GridNeedsARefresh = True
         gridClickActive = False
     End Sub
@@ -412,7 +412,7 @@ Partial Public Class frmKakuro
         Loop Until drawCol > 9
         ' Assigning the bitmap back to the picture box makes it show what was just drawn on
         ' gridBuffer.
-        picSuDokuGrid.Image = gridBuffer
+        picKakuroGrid.Image = gridBuffer
 
     End Sub
 
@@ -432,7 +432,7 @@ Partial Public Class frmKakuro
             gridGraphics.DrawRectangle(selectionPen, (activeCol - 1) * gridCellSize + 3 + 2, (activeRow - 1) * gridCellSize + 3 + 2, gridCellSize - 2, gridCellSize - 2)
         End If
 
-        picSuDokuGrid.Image = gridBuffer
+        picKakuroGrid.Image = gridBuffer
     End Sub
 
 End Class

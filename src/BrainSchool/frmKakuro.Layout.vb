@@ -22,18 +22,18 @@ Partial Public Class frmKakuro
     End Sub
 
     Private Sub InitializeComponent()
-        picSuDokuGrid = New PictureBox
+        picKakuroGrid = New PictureBox
         picNewKeypad = New PictureBox
         timRandom = New Timer
         timRandom.Interval = 1000
-        picSuDokuGrid.Location = New Point(0, 0)
+        picKakuroGrid.Location = New Point(0, 0)
         picNewKeypad.Location = New Point(3, 3)
         picNewKeypad.Visible = False
         ClientSize = New Size(480, 640)
         BackColor = Color.White
         Text = "Kakuro"
         Controls.Add(picNewKeypad)
-        Controls.Add(picSuDokuGrid)
+        Controls.Add(picKakuroGrid)
     End Sub
 
     ''' <summary>
@@ -51,7 +51,7 @@ Partial Public Class frmKakuro
         gameFlags = New ProgramFlags With {.KeypadIsDraggable = True, .KeypadIsSticky = True, .AutohideKeypad = True}
         screenShape = New Orient
         m_Orientation = screenShape
-        AddHandler LocationChanged, AddressOf frmSudoku_LocationChanged
+        AddHandler LocationChanged, AddressOf frmKakuro_LocationChanged
         SetLayout()
         Randomize()
         timRandom_Tick(Nothing, EventArgs.Empty)
@@ -77,7 +77,7 @@ Partial Public Class frmKakuro
         m_Staffhight = gridCellSize
         Dim side As Integer = 9 * gridCellSize + 4
         Dim keypad As Integer = If(screenShape.Square, 54, If(screenShape.QVGA, 80, 160))
-        picSuDokuGrid.Size = New Size(side, side)
+        picKakuroGrid.Size = New Size(side, side)
         picNewKeypad.Size = New Size(keypad, keypad)
         gridBuffer = New Bitmap(side, side)
         gridGraphics = Graphics.FromImage(gridBuffer)
@@ -127,7 +127,7 @@ Partial Public Class frmKakuro
         shade5 = darker(shade4)
     End Sub
 
-    Private Sub picSuDokuGrid_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles picSuDokuGrid.MouseDown
+    Private Sub picSuDokuGrid_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles picKakuroGrid.MouseDown
         HandleGridClick(e.X, e.Y, False)
     End Sub
 
@@ -363,7 +363,7 @@ Partial Public Class frmKakuro
         gridGraphics.DrawImage(gridBackground, 0, 0)
         DrawGridCells()
         If activeCol > 0 And activeRow > 0 Then DrawSelectionSquare()
-        picSuDokuGrid.Refresh()
+        picKakuroGrid.Refresh()
     End Sub
 
     ''' <summary>
