@@ -635,7 +635,7 @@ Partial Public Class frmSuDoku
             ' to 50 and 1 to 5.
             swapDigitA = CInt(1 + (Rnd() * 8))
             swapDigitB = CInt(1 + (Rnd() * 8))
-            drawnPuzzle = CInt(1 + (Rnd() * 49))
+            drawnPuzzle = CInt(1 + (Rnd() * (MAX_PUZZLES - 1)))
             drawnTransform = CInt(1 + (Rnd() * 4))
             drawOnNextTick = True
         Else

@@ -466,7 +466,7 @@ Inherits System.Windows.Forms.Form
         ' 8.6, which becomes 9. The lines below work the same way, giving 1 to 50 and 1 to 5.
         swapDigitA = CInt(1 + Rnd() * 8)
         swapDigitB = CInt(1 + Rnd() * 8)
-        drawnPuzzle = CInt(1 + Rnd() * 49)
+        drawnPuzzle = CInt(1 + Rnd() * (MAX_PUZZLES - 1))
         drawnTransform = CInt(1 + Rnd() * 4)
 
         ' This ReDims cellTexts and problemCells, so it must run before CopyCellValues(), which writes into them.
