@@ -59,71 +59,71 @@ Partial Public Class frmBrainSchool
     End Sub
 
     Private Sub StartMagicHats()
-        LaunchGame(StringDecoder.TextCodec.Decode("TQBhAGcAaQBjAEgAYQB0AHMA"))
+        LaunchGame(gszMagicHat)
     End Sub
 
     Private Sub StartHeaviest()
-        LaunchGame(StringDecoder.TextCodec.Decode("SABlAGEAdgBpAGUAcwB0AA=="))
+        LaunchGame(gszHeaviest)
     End Sub
 
     Private Sub StartShapeMaths()
-        LaunchGame(StringDecoder.TextCodec.Decode("UwBoAGEAcABlAE0AYQB0AGgAcwA="))
+        LaunchGame(gszShapeMaths)
     End Sub
 
     Private Sub StartPlasticPuzzle()
-        LaunchGame(StringDecoder.TextCodec.Decode("UABsAGEAcwB0AGkAYwBQAHUAegB6AGwAZQA="))
+        LaunchGame(gszPlasticPuzzle)
     End Sub
 
     Private Sub StartSimpleSums()
-        LaunchGame(StringDecoder.TextCodec.Decode("UwBpAG0AcABsAGUAUwB1AG0AcwA="))
+        LaunchGame(gszSimpleSums)
     End Sub
 
     Private Sub StartKakuro()
-        LaunchGame(StringDecoder.TextCodec.Decode("SwBhAGsAdQByAG8A"))
+        LaunchGame(gszKakuro)
     End Sub
 
     Private Sub StartMaze()
-        LaunchGame(StringDecoder.TextCodec.Decode("TQBhAHoAZQBDAHIAYQB6AGUA"))
+        LaunchGame(gszMaze)
     End Sub
 
     Private Sub StartNumberPatterns()
-        LaunchGame(StringDecoder.TextCodec.Decode("TgB1AG0AYgBlAHIAUABhAHQAdABlAHIAbgBzAA=="))
+        LaunchGame(gszNumberPatterns)
     End Sub
 
     Private Sub StartTwins()
-        LaunchGame(StringDecoder.TextCodec.Decode("VAB3AGkAbgBzAA=="))
+        LaunchGame(gszTwins)
     End Sub
 
     Private Sub StartPaperPuzzle()
-        LaunchGame(StringDecoder.TextCodec.Decode("UABhAHAAZQByAFAAdQB6AHoAbABlAA=="))
+        LaunchGame(gszPaperPuzzle)
     End Sub
 
     Private Sub StartMusicLessons()
-        LaunchGame(StringDecoder.TextCodec.Decode("TQB1AHMAaQBjAEwAZQBzAHMAbwBuAHMA"))
+        LaunchGame(gszMusicLessons)
     End Sub
 
     Private Sub StartRomanHistory()
-        LaunchGame(StringDecoder.TextCodec.Decode("UgBvAG0AYQBuAEgAaQBzAHQAbwByAHkA"))
+        LaunchGame(gszRomanHistory)
     End Sub
 
     Private Sub StartSuDoku()
-        LaunchGame(StringDecoder.TextCodec.Decode("UwB1AEQAbwBrAHUA"))
+        LaunchGame(gszSuDoku)
     End Sub
 
     Private Sub StartTTables()
-        LaunchGame(StringDecoder.TextCodec.Decode("VABUAGEAYgBsAGUAcwA="))
+        LaunchGame(gszTables)
     End Sub
 
     Private Sub StartClassRegister()
-        LaunchGame(StringDecoder.TextCodec.Decode("QwBsAGEAcwBzAFIAZQBnAGkAcwB0AGUAcgA="))
+        LaunchGame(gszClassRegister)
     End Sub
 
     Private Sub StartSyllables()
-        LaunchGame(StringDecoder.TextCodec.Decode("UwB5AGwAbABhAGIAbABlAHMA"))
+        LaunchGame(gszSyllables)
     End Sub
 
     Private Sub StartSchoolBus()
-        LaunchGame(StringDecoder.TextCodec.Decode("UwBjAGgAbwBvAGwAQgB1AHMA"))
+        LaunchGame(gszSchoolBus)
     End Sub
 
     Private Sub timDisplayLevelInfo_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timDisplayLevelInfo.Tick
